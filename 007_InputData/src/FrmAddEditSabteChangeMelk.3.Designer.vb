@@ -1,0 +1,61 @@
+Partial Class FrmAddEditSabteChangeMelk
+    Inherits WinCreatorComponent.FrmWithOperation
+
+    Friend WithEvents UltraMskPriceVam2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskPriceKol2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtForoshandeFax2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtForoshandeMobil2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents txtAddressMelk2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents txtIdForosh2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TxtForoshandePhone2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents TxtAddressForoshande2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents BtnIdForosh2 As System.Windows.Forms.Button
+    Friend WithEvents txtForoshande2 As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox8 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtDesc As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents TxtShomare As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtDate As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskPriceSub2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskPriceSub1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtIdRahgiri As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox3 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraGroupBox7 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents TxtDescAll As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents UltraGroupBox4 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraGroupBox6 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraGroupBox9 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents CheckKharidarSabet As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents CheckKharidarNerkh As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents UltraMskPriceKolKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskPriceNerkhKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtNerkhKharidar As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnNerkhKharidar As System.Windows.Forms.Button
+    Friend WithEvents UltraMskSabetKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraGroupBox10 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents CheckForoshandeSabet As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents CheckForoshandeNerkh As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents UltraMskPriceKolForoshande As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskPriceNerkhForoshande As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents txtNerkhForoshande As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnNerkhForoshande As System.Windows.Forms.Button
+
+End Class

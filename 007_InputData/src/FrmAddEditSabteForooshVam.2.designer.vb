@@ -1,0 +1,63 @@
+Partial Class FrmAddEditSabteForooshVam
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents txtIdForosh As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TxtForoshandePhone As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents TxtAddressForoshande As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents BtnIdForosh As System.Windows.Forms.Button
+    Friend WithEvents txtForoshande As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtKharidarFax As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtKharidarMobil As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtKharidarPhone As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents TxtAddressKharidar As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents BtnKharidar As System.Windows.Forms.Button
+    Friend WithEvents txtKharidar As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtForoshandeFax As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents txtForoshandeMobil As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox3 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtDate As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents UltraMskPriceKol As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtShomare As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents txtDesc As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskPriceVam As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraGroupBox7 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents TxtDesAll As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents UltraGroupBox4 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraGroupBox6 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents CheckKharidarSabet As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents CheckKharidarNerkh As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents UltraMskPriceKolKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskPriceNerkhKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtNerkhKharidar As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnNerkhKharidar As System.Windows.Forms.Button
+    Friend WithEvents UltraMskSabetKharidar As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraGroupBox5 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents CheckForoshandeSabet As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents CheckForoshandeNerkh As WinCreatorComponent.BravotroCheckBox
+    Friend WithEvents UltraMskPriceKolForoshande As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskPriceNerkhForoshande As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+
+End Class

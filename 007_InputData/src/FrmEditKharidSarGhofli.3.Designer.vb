@@ -1,0 +1,4 @@
+Partial Class FrmEditKharidSarGhofli
+    Inherits System.Windows.Forms.Form
+
+End Class

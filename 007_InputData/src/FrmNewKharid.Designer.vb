@@ -1,0 +1,1102 @@
+Partial Class FrmNewKharid
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance3 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance7 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance27 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance31 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance5 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance6 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance4 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance17 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance32 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance33 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance34 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance8 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance26 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance30 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance29 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance28 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance36 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance25 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance37 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance15 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmNewKharid))
+        Dim Appearance13 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance14 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance9 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance35 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim UltraTab1 As Infragistics.Win.UltraWinTabControl.UltraTab = New Infragistics.Win.UltraWinTabControl.UltraTab
+        Dim UltraTab2 As Infragistics.Win.UltraWinTabControl.UltraTab = New Infragistics.Win.UltraWinTabControl.UltraTab
+        Dim UltraTab3 As Infragistics.Win.UltraWinTabControl.UltraTab = New Infragistics.Win.UltraWinTabControl.UltraTab
+        Dim UltraTab4 As Infragistics.Win.UltraWinTabControl.UltraTab = New Infragistics.Win.UltraWinTabControl.UltraTab
+        Me.UltraTabPageControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.UltraGroupBox5 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.Label42 = New System.Windows.Forms.Label
+        Me.UGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.txtPersonsFax = New WinCreatorComponent.BravotroTextBox
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.txtPersonsMobil = New WinCreatorComponent.BravotroTextBox
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.TxtPersonsPhone = New WinCreatorComponent.BravotroTextBox
+        Me.TxtAddressPersons = New WinCreatorComponent.BravotroTextBox
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label28 = New System.Windows.Forms.Label
+        Me.BtnPersonsProperties = New System.Windows.Forms.Button
+        Me.txtPersons = New WinCreatorComponent.BravotroTextBox
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.UltraTabPageControl4 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+        Me.UltraGroupBox2 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.UltraLabel1 = New Infragistics.Win.Misc.UltraLabel
+        Me.Label40 = New System.Windows.Forms.Label
+        Me.Label41 = New System.Windows.Forms.Label
+        Me.txtDate = New WinCreatorComponent.BravotroMaskedTextBox
+        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.txtDesc = New WinCreatorComponent.BravotroTextBox
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.UltraMskInfrastructureMax = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+        Me.UltraMskInfrastructureMin = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+        Me.UltraMskBedRooms = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+        Me.BtnMelkType = New System.Windows.Forms.Button
+        Me.txtMelkType = New WinCreatorComponent.BravotroTextBox
+        Me.BtnMantaghe = New System.Windows.Forms.Button
+        Me.txtMantaghe = New WinCreatorComponent.BravotroTextBox
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.UltraGroupBox4 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.UltraMskPriceMax = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+        Me.ULabel1 = New Infragistics.Win.Misc.UltraLabel
+        Me.UltraMskPriceMin = New Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.Label35 = New System.Windows.Forms.Label
+        Me.Label36 = New System.Windows.Forms.Label
+        Me.Label37 = New System.Windows.Forms.Label
+        Me.UltraTabPageControl2 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.UltraTabPageControl8 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ListView1 = New System.Windows.Forms.ListView
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.UltraTabPageControl3 = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+        Me.Panel6 = New System.Windows.Forms.Panel
+        Me.LVDataMainPic = New System.Windows.Forms.ListView
+        Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader5 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker
+        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
+        Me.BtnCancel = New System.Windows.Forms.Button
+        Me.UltraGroupBox3 = New WinCreatorComponent.UltraGroupBox(Me.components)
+        Me.BtnAccept = New System.Windows.Forms.Button
+        Me.BtnClear = New System.Windows.Forms.Button
+        Me.UltraTabControl1 = New Infragistics.Win.UltraWinTabControl.UltraTabControl
+        Me.UltraTabSharedControlsPage1 = New Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+        Me.UltraTabPageControl1.SuspendLayout()
+        Me.Panel3.SuspendLayout()
+        CType(Me.UltraGroupBox5, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox5.SuspendLayout()
+        CType(Me.UGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UGroupBox1.SuspendLayout()
+        Me.UltraTabPageControl4.SuspendLayout()
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox2.SuspendLayout()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox1.SuspendLayout()
+        CType(Me.UltraGroupBox4, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox4.SuspendLayout()
+        Me.UltraTabPageControl2.SuspendLayout()
+        Me.UltraTabPageControl8.SuspendLayout()
+        Me.Panel4.SuspendLayout()
+        Me.ContextMenuStrip2.SuspendLayout()
+        Me.ContextMenuStrip1.SuspendLayout()
+        Me.UltraTabPageControl3.SuspendLayout()
+        Me.Panel6.SuspendLayout()
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox3.SuspendLayout()
+        CType(Me.UltraTabControl1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraTabControl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'UltraTabPageControl1
+        '
+        Me.UltraTabPageControl1.Controls.Add(Me.Panel3)
+        Me.UltraTabPageControl1.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl1.Name = "UltraTabPageControl1"
+        Me.UltraTabPageControl1.Size = New System.Drawing.Size(645, 482)
+        '
+        'Panel3
+        '
+        Me.Panel3.AutoScroll = True
+        Me.Panel3.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.Panel3.BackColor = System.Drawing.Color.AliceBlue
+        Me.Panel3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Panel3.Controls.Add(Me.UltraGroupBox5)
+        Me.Panel3.Controls.Add(Me.UGroupBox1)
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel3.Location = New System.Drawing.Point(0, 0)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(645, 482)
+        Me.Panel3.TabIndex = 0
+        '
+        'UltraGroupBox5
+        '
+        Appearance1.BackColor = System.Drawing.Color.AliceBlue
+        Appearance1.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance1.BorderColor = System.Drawing.Color.Silver
+        Appearance1.BorderColor2 = System.Drawing.Color.Silver
+        Appearance1.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox5.Appearance = Appearance1
+        Appearance3.BackColor = System.Drawing.Color.AliceBlue
+        Appearance3.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox5.ContentAreaAppearance = Appearance3
+        Me.UltraGroupBox5.Controls.Add(Me.Label42)
+        Appearance2.BackColor = System.Drawing.Color.AliceBlue
+        Appearance2.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox5.HeaderAppearance = Appearance2
+        Me.UltraGroupBox5.Location = New System.Drawing.Point(9, 21)
+        Me.UltraGroupBox5.Name = "UltraGroupBox5"
+        Me.UltraGroupBox5.Size = New System.Drawing.Size(628, 43)
+        Me.UltraGroupBox5.TabIndex = 0
+        Me.UltraGroupBox5.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'Label42
+        '
+        Me.Label42.BackColor = System.Drawing.Color.Transparent
+        Me.Label42.Location = New System.Drawing.Point(11, 11)
+        Me.Label42.Name = "Label42"
+        Me.Label42.Size = New System.Drawing.Size(606, 20)
+        Me.Label42.TabIndex = 0
+        Me.Label42.Text = "براي فعال شدن آيتم هاي موجود در قسمتهاي بعد ابتدا بايد نام خريدار را انتخاب نمائ" & _
+            "يد."
+        '
+        'UGroupBox1
+        '
+        Me.UGroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance7.BorderColor = System.Drawing.Color.Silver
+        Appearance7.BorderColor2 = System.Drawing.Color.Silver
+        Appearance7.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UGroupBox1.Appearance = Appearance7
+        Me.UGroupBox1.CaptionAlignment = Infragistics.Win.Misc.GroupBoxCaptionAlignment.Right
+        Appearance27.BackColor = System.Drawing.Color.AliceBlue
+        Appearance27.BackColor2 = System.Drawing.Color.AliceBlue
+        Appearance27.BorderColor = System.Drawing.Color.DarkGray
+        Appearance27.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance27.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UGroupBox1.ContentAreaAppearance = Appearance27
+        Me.UGroupBox1.Controls.Add(Me.txtPersonsFax)
+        Me.UGroupBox1.Controls.Add(Me.Label39)
+        Me.UGroupBox1.Controls.Add(Me.txtPersonsMobil)
+        Me.UGroupBox1.Controls.Add(Me.Label14)
+        Me.UGroupBox1.Controls.Add(Me.TxtPersonsPhone)
+        Me.UGroupBox1.Controls.Add(Me.TxtAddressPersons)
+        Me.UGroupBox1.Controls.Add(Me.Label27)
+        Me.UGroupBox1.Controls.Add(Me.Label28)
+        Me.UGroupBox1.Controls.Add(Me.BtnPersonsProperties)
+        Me.UGroupBox1.Controls.Add(Me.txtPersons)
+        Me.UGroupBox1.Controls.Add(Me.Label29)
+        Appearance31.BackColor = System.Drawing.Color.AliceBlue
+        Appearance31.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance31.BorderColor = System.Drawing.Color.DarkGray
+        Appearance31.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance31.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UGroupBox1.HeaderAppearance = Appearance31
+        Me.UGroupBox1.HeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded3
+        Me.UGroupBox1.HeaderPosition = Infragistics.Win.Misc.GroupBoxHeaderPosition.LeftTop
+        Me.UGroupBox1.Location = New System.Drawing.Point(7, 82)
+        Me.UGroupBox1.Name = "UGroupBox1"
+        Me.UGroupBox1.Size = New System.Drawing.Size(628, 136)
+        Me.UGroupBox1.TabIndex = 1
+        Me.UGroupBox1.Text = "انتخاب شخص"
+        Me.UGroupBox1.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'txtPersonsFax
+        '
+        Me.txtPersonsFax.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPersonsFax.Location = New System.Drawing.Point(13, 100)
+        Me.txtPersonsFax.Name = "txtPersonsFax"
+        Me.txtPersonsFax.ReadOnly = True
+        Me.txtPersonsFax.Size = New System.Drawing.Size(114, 21)
+        Me.txtPersonsFax.TabIndex = 10
+        Me.txtPersonsFax.TabStop = False
+        '
+        'Label39
+        '
+        Me.Label39.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label39.BackColor = System.Drawing.Color.Transparent
+        Me.Label39.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label39.Location = New System.Drawing.Point(128, 100)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(45, 21)
+        Me.Label39.TabIndex = 9
+        Me.Label39.Text = "فاكس"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtPersonsMobil
+        '
+        Me.txtPersonsMobil.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPersonsMobil.Location = New System.Drawing.Point(181, 100)
+        Me.txtPersonsMobil.Name = "txtPersonsMobil"
+        Me.txtPersonsMobil.ReadOnly = True
+        Me.txtPersonsMobil.Size = New System.Drawing.Size(114, 21)
+        Me.txtPersonsMobil.TabIndex = 8
+        Me.txtPersonsMobil.TabStop = False
+        '
+        'Label14
+        '
+        Me.Label14.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label14.BackColor = System.Drawing.Color.Transparent
+        Me.Label14.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label14.Location = New System.Drawing.Point(297, 100)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(46, 21)
+        Me.Label14.TabIndex = 7
+        Me.Label14.Text = "موبايل"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'TxtPersonsPhone
+        '
+        Me.TxtPersonsPhone.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TxtPersonsPhone.Location = New System.Drawing.Point(348, 100)
+        Me.TxtPersonsPhone.Name = "TxtPersonsPhone"
+        Me.TxtPersonsPhone.ReadOnly = True
+        Me.TxtPersonsPhone.Size = New System.Drawing.Size(197, 21)
+        Me.TxtPersonsPhone.TabIndex = 6
+        Me.TxtPersonsPhone.TabStop = False
+        '
+        'TxtAddressPersons
+        '
+        Me.TxtAddressPersons.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TxtAddressPersons.Location = New System.Drawing.Point(13, 68)
+        Me.TxtAddressPersons.Name = "TxtAddressPersons"
+        Me.TxtAddressPersons.ReadOnly = True
+        Me.TxtAddressPersons.Size = New System.Drawing.Size(532, 21)
+        Me.TxtAddressPersons.TabIndex = 4
+        Me.TxtAddressPersons.TabStop = False
+        '
+        'Label27
+        '
+        Me.Label27.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label27.BackColor = System.Drawing.Color.Transparent
+        Me.Label27.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label27.Location = New System.Drawing.Point(546, 100)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(70, 21)
+        Me.Label27.TabIndex = 5
+        Me.Label27.Text = "تلفن"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label28
+        '
+        Me.Label28.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label28.BackColor = System.Drawing.Color.Transparent
+        Me.Label28.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label28.Location = New System.Drawing.Point(546, 68)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(70, 21)
+        Me.Label28.TabIndex = 3
+        Me.Label28.Text = "آدرس خريدار"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'BtnPersonsProperties
+        '
+        Me.BtnPersonsProperties.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnPersonsProperties.BackColor = System.Drawing.Color.Transparent
+        Me.BtnPersonsProperties.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnPersonsProperties.Location = New System.Drawing.Point(327, 38)
+        Me.BtnPersonsProperties.Name = "BtnPersonsProperties"
+        Me.BtnPersonsProperties.Size = New System.Drawing.Size(20, 23)
+        Me.BtnPersonsProperties.TabIndex = 1
+        Me.BtnPersonsProperties.Text = "..."
+        Me.BtnPersonsProperties.UseVisualStyleBackColor = False
+        '
+        'txtPersons
+        '
+        Me.txtPersons.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPersons.Location = New System.Drawing.Point(348, 39)
+        Me.txtPersons.Name = "txtPersons"
+        Me.txtPersons.ReadOnly = True
+        Me.txtPersons.Size = New System.Drawing.Size(197, 21)
+        Me.txtPersons.TabIndex = 2
+        '
+        'Label29
+        '
+        Me.Label29.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label29.BackColor = System.Drawing.Color.Transparent
+        Me.Label29.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label29.Location = New System.Drawing.Point(546, 39)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(70, 22)
+        Me.Label29.TabIndex = 0
+        Me.Label29.Text = "نام خريدار"
+        Me.Label29.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'UltraTabPageControl4
+        '
+        Me.UltraTabPageControl4.Controls.Add(Me.UltraGroupBox2)
+        Me.UltraTabPageControl4.Controls.Add(Me.UltraGroupBox1)
+        Me.UltraTabPageControl4.Controls.Add(Me.UltraGroupBox4)
+        Me.UltraTabPageControl4.Location = New System.Drawing.Point(1, 20)
+        Me.UltraTabPageControl4.Name = "UltraTabPageControl4"
+        Me.UltraTabPageControl4.Size = New System.Drawing.Size(645, 482)
+        '
+        'UltraGroupBox2
+        '
+        Me.UltraGroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance5.BackColor = System.Drawing.Color.AliceBlue
+        Appearance5.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox2.Appearance = Appearance5
+        Me.UltraGroupBox2.CaptionAlignment = Infragistics.Win.Misc.GroupBoxCaptionAlignment.Right
+        Appearance6.BackColor = System.Drawing.Color.AliceBlue
+        Appearance6.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance6.BackGradientStyle = Infragistics.Win.GradientStyle.Vertical
+        Appearance6.BackHatchStyle = Infragistics.Win.BackHatchStyle.ZigZag
+        Appearance6.BorderColor = System.Drawing.Color.DarkGray
+        Appearance6.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance6.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox2.ContentAreaAppearance = Appearance6
+        Me.UltraGroupBox2.Controls.Add(Me.UltraLabel1)
+        Me.UltraGroupBox2.Controls.Add(Me.Label40)
+        Me.UltraGroupBox2.Controls.Add(Me.Label41)
+        Me.UltraGroupBox2.Controls.Add(Me.txtDate)
+        Appearance4.BackColor = System.Drawing.Color.AliceBlue
+        Appearance4.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance4.BorderColor = System.Drawing.Color.DarkGray
+        Appearance4.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance4.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox2.HeaderAppearance = Appearance4
+        Me.UltraGroupBox2.HeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded3
+        Me.UltraGroupBox2.HeaderPosition = Infragistics.Win.Misc.GroupBoxHeaderPosition.LeftTop
+        Me.UltraGroupBox2.Location = New System.Drawing.Point(4, 361)
+        Me.UltraGroupBox2.Name = "UltraGroupBox2"
+        Me.UltraGroupBox2.Size = New System.Drawing.Size(635, 57)
+        Me.UltraGroupBox2.TabIndex = 23
+        Me.UltraGroupBox2.Text = "تاريخ "
+        Me.UltraGroupBox2.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'UltraLabel1
+        '
+        Appearance17.BackColor = System.Drawing.Color.Transparent
+        Me.UltraLabel1.Appearance = Appearance17
+        Me.UltraLabel1.Location = New System.Drawing.Point(550, 105)
+        Me.UltraLabel1.Name = "UltraLabel1"
+        Me.UltraLabel1.Size = New System.Drawing.Size(63, 16)
+        Me.UltraLabel1.TabIndex = 19
+        Me.UltraLabel1.Text = "تاريخ عمليات"
+        '
+        'Label40
+        '
+        Me.Label40.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label40.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label40.Location = New System.Drawing.Point(531, 31)
+        Me.Label40.Name = "Label40"
+        Me.Label40.Size = New System.Drawing.Size(87, 21)
+        Me.Label40.TabIndex = 0
+        Me.Label40.Text = "تاريخ عمليات"
+        Me.Label40.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label41
+        '
+        Me.Label41.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label41.AutoSize = True
+        Me.Label41.BackColor = System.Drawing.Color.Transparent
+        Me.Label41.Location = New System.Drawing.Point(155, 68)
+        Me.Label41.Name = "Label41"
+        Me.Label41.Size = New System.Drawing.Size(24, 13)
+        Me.Label41.TabIndex = 11
+        Me.Label41.Text = "ريال"
+        '
+        'txtDate
+        '
+        Me.txtDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDate.Location = New System.Drawing.Point(463, 31)
+        Me.txtDate.Mask = "0000/00/00"
+        Me.txtDate.Name = "txtDate"
+        Me.txtDate.Size = New System.Drawing.Size(65, 21)
+        Me.txtDate.TabIndex = 0
+        '
+        'UltraGroupBox1
+        '
+        Me.UltraGroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance32.BackColor = System.Drawing.Color.AliceBlue
+        Appearance32.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance32.BorderColor = System.Drawing.Color.Silver
+        Appearance32.BorderColor2 = System.Drawing.Color.Silver
+        Appearance32.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox1.Appearance = Appearance32
+        Me.UltraGroupBox1.BorderStyle = Infragistics.Win.Misc.GroupBoxBorderStyle.ThickSoft
+        Me.UltraGroupBox1.CaptionAlignment = Infragistics.Win.Misc.GroupBoxCaptionAlignment.Right
+        Appearance33.BackColor = System.Drawing.Color.AliceBlue
+        Appearance33.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.ContentAreaAppearance = Appearance33
+        Me.UltraGroupBox1.Controls.Add(Me.txtDesc)
+        Me.UltraGroupBox1.Controls.Add(Me.Label38)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraMskInfrastructureMax)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraMskInfrastructureMin)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraMskBedRooms)
+        Me.UltraGroupBox1.Controls.Add(Me.BtnMelkType)
+        Me.UltraGroupBox1.Controls.Add(Me.txtMelkType)
+        Me.UltraGroupBox1.Controls.Add(Me.BtnMantaghe)
+        Me.UltraGroupBox1.Controls.Add(Me.txtMantaghe)
+        Me.UltraGroupBox1.Controls.Add(Me.Label23)
+        Me.UltraGroupBox1.Controls.Add(Me.Label10)
+        Me.UltraGroupBox1.Controls.Add(Me.Label6)
+        Me.UltraGroupBox1.Controls.Add(Me.Label3)
+        Me.UltraGroupBox1.Controls.Add(Me.Label2)
+        Appearance34.BackColor = System.Drawing.Color.AliceBlue
+        Appearance34.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.HeaderAppearance = Appearance34
+        Me.UltraGroupBox1.HeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded3
+        Me.UltraGroupBox1.HeaderPosition = Infragistics.Win.Misc.GroupBoxHeaderPosition.LeftTop
+        Me.UltraGroupBox1.Location = New System.Drawing.Point(4, 7)
+        Me.UltraGroupBox1.Name = "UltraGroupBox1"
+        Me.UltraGroupBox1.Size = New System.Drawing.Size(636, 257)
+        Me.UltraGroupBox1.TabIndex = 0
+        Me.UltraGroupBox1.Text = "مشخصات ساختمان"
+        Me.UltraGroupBox1.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'txtDesc
+        '
+        Me.txtDesc.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDesc.Location = New System.Drawing.Point(8, 193)
+        Me.txtDesc.MaxLength = 500
+        Me.txtDesc.Multiline = True
+        Me.txtDesc.Name = "txtDesc"
+        Me.txtDesc.ScrollBars = System.Windows.Forms.ScrollBars.Both
+        Me.txtDesc.Size = New System.Drawing.Size(547, 53)
+        Me.txtDesc.TabIndex = 7
+        '
+        'Label38
+        '
+        Me.Label38.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label38.BackColor = System.Drawing.Color.Transparent
+        Me.Label38.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label38.Location = New System.Drawing.Point(557, 194)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(72, 52)
+        Me.Label38.TabIndex = 8
+        Me.Label38.Text = "توضيحات"
+        Me.Label38.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'UltraMskInfrastructureMax
+        '
+        Me.UltraMskInfrastructureMax.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance8.TextHAlignAsString = "Right"
+        Me.UltraMskInfrastructureMax.Appearance = Appearance8
+        Me.UltraMskInfrastructureMax.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.Currency
+        Me.UltraMskInfrastructureMax.InputMask = "nnn,nnn.nn"
+        Me.UltraMskInfrastructureMax.Location = New System.Drawing.Point(369, 166)
+        Me.UltraMskInfrastructureMax.Name = "UltraMskInfrastructureMax"
+        Me.UltraMskInfrastructureMax.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.UltraMskInfrastructureMax.Size = New System.Drawing.Size(74, 21)
+        Me.UltraMskInfrastructureMax.TabIndex = 6
+        Me.UltraMskInfrastructureMax.Text = "0.00"
+        '
+        'UltraMskInfrastructureMin
+        '
+        Me.UltraMskInfrastructureMin.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance26.TextHAlignAsString = "Right"
+        Me.UltraMskInfrastructureMin.Appearance = Appearance26
+        Me.UltraMskInfrastructureMin.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.Currency
+        Me.UltraMskInfrastructureMin.InputMask = "nnn,nnn.nn"
+        Me.UltraMskInfrastructureMin.Location = New System.Drawing.Point(481, 166)
+        Me.UltraMskInfrastructureMin.Name = "UltraMskInfrastructureMin"
+        Me.UltraMskInfrastructureMin.NullText = ""
+        Me.UltraMskInfrastructureMin.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.UltraMskInfrastructureMin.Size = New System.Drawing.Size(74, 21)
+        Me.UltraMskInfrastructureMin.TabIndex = 5
+        Me.UltraMskInfrastructureMin.Text = "0.00"
+        '
+        'UltraMskBedRooms
+        '
+        Me.UltraMskBedRooms.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance30.TextHAlignAsString = "Right"
+        Me.UltraMskBedRooms.Appearance = Appearance30
+        Me.UltraMskBedRooms.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.Currency
+        Me.UltraMskBedRooms.InputMask = "nn"
+        Me.UltraMskBedRooms.Location = New System.Drawing.Point(531, 139)
+        Me.UltraMskBedRooms.MaxValue = New Decimal(New Integer() {99, 0, 0, 0})
+        Me.UltraMskBedRooms.MinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.UltraMskBedRooms.Name = "UltraMskBedRooms"
+        Me.UltraMskBedRooms.Nullable = False
+        Me.UltraMskBedRooms.Size = New System.Drawing.Size(24, 21)
+        Me.UltraMskBedRooms.TabIndex = 4
+        Me.UltraMskBedRooms.Text = "0"
+        '
+        'BtnMelkType
+        '
+        Me.BtnMelkType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnMelkType.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnMelkType.Location = New System.Drawing.Point(8, 113)
+        Me.BtnMelkType.Name = "BtnMelkType"
+        Me.BtnMelkType.Size = New System.Drawing.Size(22, 23)
+        Me.BtnMelkType.TabIndex = 3
+        Me.BtnMelkType.Text = "..."
+        Me.BtnMelkType.UseVisualStyleBackColor = True
+        '
+        'txtMelkType
+        '
+        Me.txtMelkType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtMelkType.Location = New System.Drawing.Point(31, 113)
+        Me.txtMelkType.Name = "txtMelkType"
+        Me.txtMelkType.ReadOnly = True
+        Me.txtMelkType.Size = New System.Drawing.Size(524, 21)
+        Me.txtMelkType.TabIndex = 2
+        '
+        'BtnMantaghe
+        '
+        Me.BtnMantaghe.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnMantaghe.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnMantaghe.Location = New System.Drawing.Point(8, 37)
+        Me.BtnMantaghe.Name = "BtnMantaghe"
+        Me.BtnMantaghe.Size = New System.Drawing.Size(22, 23)
+        Me.BtnMantaghe.TabIndex = 1
+        Me.BtnMantaghe.Text = "..."
+        Me.BtnMantaghe.UseVisualStyleBackColor = True
+        '
+        'txtMantaghe
+        '
+        Me.txtMantaghe.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtMantaghe.Location = New System.Drawing.Point(31, 37)
+        Me.txtMantaghe.Multiline = True
+        Me.txtMantaghe.Name = "txtMantaghe"
+        Me.txtMantaghe.ReadOnly = True
+        Me.txtMantaghe.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtMantaghe.Size = New System.Drawing.Size(524, 70)
+        Me.txtMantaghe.TabIndex = 0
+        '
+        'Label23
+        '
+        Me.Label23.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label23.BackColor = System.Drawing.Color.Transparent
+        Me.Label23.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label23.Location = New System.Drawing.Point(445, 166)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(30, 21)
+        Me.Label23.TabIndex = 6
+        Me.Label23.Text = "تا"
+        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label10
+        '
+        Me.Label10.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label10.Location = New System.Drawing.Point(557, 166)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(72, 21)
+        Me.Label10.TabIndex = 4
+        Me.Label10.Text = "زيربنا از"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label6
+        '
+        Me.Label6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label6.Location = New System.Drawing.Point(557, 139)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(72, 21)
+        Me.Label6.TabIndex = 2
+        Me.Label6.Text = "تعداد خواب"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label3
+        '
+        Me.Label3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label3.Location = New System.Drawing.Point(557, 112)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(72, 22)
+        Me.Label3.TabIndex = 13
+        Me.Label3.Text = "نوع ملك"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label2.Location = New System.Drawing.Point(557, 37)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(72, 70)
+        Me.Label2.TabIndex = 10
+        Me.Label2.Text = "منطقه"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'UltraGroupBox4
+        '
+        Me.UltraGroupBox4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance29.BackColor = System.Drawing.Color.AliceBlue
+        Appearance29.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox4.Appearance = Appearance29
+        Me.UltraGroupBox4.CaptionAlignment = Infragistics.Win.Misc.GroupBoxCaptionAlignment.Right
+        Appearance28.BackColor = System.Drawing.Color.AliceBlue
+        Appearance28.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance28.BackGradientStyle = Infragistics.Win.GradientStyle.Vertical
+        Appearance28.BackHatchStyle = Infragistics.Win.BackHatchStyle.ZigZag
+        Appearance28.BorderColor = System.Drawing.Color.DarkGray
+        Appearance28.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance28.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox4.ContentAreaAppearance = Appearance28
+        Me.UltraGroupBox4.Controls.Add(Me.UltraMskPriceMax)
+        Me.UltraGroupBox4.Controls.Add(Me.ULabel1)
+        Me.UltraGroupBox4.Controls.Add(Me.UltraMskPriceMin)
+        Me.UltraGroupBox4.Controls.Add(Me.Label34)
+        Me.UltraGroupBox4.Controls.Add(Me.Label35)
+        Me.UltraGroupBox4.Controls.Add(Me.Label36)
+        Me.UltraGroupBox4.Controls.Add(Me.Label37)
+        Appearance36.BackColor = System.Drawing.Color.AliceBlue
+        Appearance36.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance36.BorderColor = System.Drawing.Color.DarkGray
+        Appearance36.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance36.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox4.HeaderAppearance = Appearance36
+        Me.UltraGroupBox4.HeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded3
+        Me.UltraGroupBox4.HeaderPosition = Infragistics.Win.Misc.GroupBoxHeaderPosition.LeftTop
+        Me.UltraGroupBox4.Location = New System.Drawing.Point(4, 280)
+        Me.UltraGroupBox4.Name = "UltraGroupBox4"
+        Me.UltraGroupBox4.Size = New System.Drawing.Size(635, 71)
+        Me.UltraGroupBox4.TabIndex = 2
+        Me.UltraGroupBox4.Text = "مبلغ "
+        Me.UltraGroupBox4.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'UltraMskPriceMax
+        '
+        Me.UltraMskPriceMax.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance25.TextHAlignAsString = "Right"
+        Me.UltraMskPriceMax.Appearance = Appearance25
+        Me.UltraMskPriceMax.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.Currency
+        Me.UltraMskPriceMax.InputMask = "n,nnn,nnn,nnn,nnn,nnn"
+        Me.UltraMskPriceMax.Location = New System.Drawing.Point(64, 34)
+        Me.UltraMskPriceMax.Name = "UltraMskPriceMax"
+        Me.UltraMskPriceMax.NullText = ""
+        Me.UltraMskPriceMax.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.UltraMskPriceMax.Size = New System.Drawing.Size(120, 21)
+        Me.UltraMskPriceMax.TabIndex = 1
+        Me.UltraMskPriceMax.Text = "0"
+        '
+        'ULabel1
+        '
+        Appearance37.BackColor = System.Drawing.Color.Transparent
+        Me.ULabel1.Appearance = Appearance37
+        Me.ULabel1.Location = New System.Drawing.Point(550, 105)
+        Me.ULabel1.Name = "ULabel1"
+        Me.ULabel1.Size = New System.Drawing.Size(63, 16)
+        Me.ULabel1.TabIndex = 19
+        Me.ULabel1.Text = "تاريخ عمليات"
+        '
+        'UltraMskPriceMin
+        '
+        Me.UltraMskPriceMin.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance15.TextHAlignAsString = "Right"
+        Me.UltraMskPriceMin.Appearance = Appearance15
+        Me.UltraMskPriceMin.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.Currency
+        Me.UltraMskPriceMin.InputMask = "{LOC}nnn,nnn,nnn,nnn"
+        Me.UltraMskPriceMin.Location = New System.Drawing.Point(382, 34)
+        Me.UltraMskPriceMin.Name = "UltraMskPriceMin"
+        Me.UltraMskPriceMin.NullText = ""
+        Me.UltraMskPriceMin.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.UltraMskPriceMin.Size = New System.Drawing.Size(120, 21)
+        Me.UltraMskPriceMin.TabIndex = 0
+        Me.UltraMskPriceMin.Text = "0"
+        '
+        'Label34
+        '
+        Me.Label34.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label34.BackColor = System.Drawing.Color.Transparent
+        Me.Label34.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label34.Location = New System.Drawing.Point(27, 34)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(33, 21)
+        Me.Label34.TabIndex = 11
+        Me.Label34.Text = "ريال"
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label35
+        '
+        Me.Label35.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label35.BackColor = System.Drawing.Color.Transparent
+        Me.Label35.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label35.Location = New System.Drawing.Point(187, 34)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(115, 21)
+        Me.Label35.TabIndex = 2
+        Me.Label35.Text = "حداكثر توان خريد"
+        Me.Label35.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label36
+        '
+        Me.Label36.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label36.BackColor = System.Drawing.Color.Transparent
+        Me.Label36.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label36.Location = New System.Drawing.Point(342, 34)
+        Me.Label36.Name = "Label36"
+        Me.Label36.Size = New System.Drawing.Size(35, 21)
+        Me.Label36.TabIndex = 8
+        Me.Label36.Text = "ريال"
+        Me.Label36.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label37
+        '
+        Me.Label37.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label37.BackColor = System.Drawing.Color.Transparent
+        Me.Label37.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label37.Location = New System.Drawing.Point(505, 34)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(115, 21)
+        Me.Label37.TabIndex = 0
+        Me.Label37.Text = "حداقل توان خريد"
+        Me.Label37.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'UltraTabPageControl2
+        '
+        Me.UltraTabPageControl2.Controls.Add(Me.Panel2)
+        Me.UltraTabPageControl2.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl2.Name = "UltraTabPageControl2"
+        Me.UltraTabPageControl2.Size = New System.Drawing.Size(645, 482)
+        '
+        'Panel2
+        '
+        Me.Panel2.AutoScroll = True
+        Me.Panel2.BackColor = System.Drawing.Color.AliceBlue
+        Me.Panel2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(645, 482)
+        Me.Panel2.TabIndex = 3
+        '
+        'UltraTabPageControl8
+        '
+        Me.UltraTabPageControl8.Controls.Add(Me.Panel4)
+        Me.UltraTabPageControl8.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl8.Name = "UltraTabPageControl8"
+        Me.UltraTabPageControl8.Size = New System.Drawing.Size(645, 482)
+        '
+        'Panel4
+        '
+        Me.Panel4.AutoScroll = True
+        Me.Panel4.BackColor = System.Drawing.Color.LightSteelBlue
+        Me.Panel4.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Panel4.ContextMenuStrip = Me.ContextMenuStrip2
+        Me.Panel4.Controls.Add(Me.ListView1)
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel4.Location = New System.Drawing.Point(0, 0)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(645, 482)
+        Me.Panel4.TabIndex = 4
+        '
+        'ContextMenuStrip2
+        '
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem15, Me.ToolStripMenuItem16})
+        Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
+        Me.ContextMenuStrip2.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ContextMenuStrip2.Size = New System.Drawing.Size(128, 70)
+        '
+        'ToolStripMenuItem2
+        '
+        Me.ToolStripMenuItem2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripMenuItem2.Image = CType(resources.GetObject("ToolStripMenuItem2.Image"), System.Drawing.Image)
+        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
+        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(127, 22)
+        Me.ToolStripMenuItem2.Text = "بازخواني"
+        Me.ToolStripMenuItem2.Visible = False
+        '
+        'ToolStripMenuItem15
+        '
+        Me.ToolStripMenuItem15.Name = "ToolStripMenuItem15"
+        Me.ToolStripMenuItem15.Size = New System.Drawing.Size(127, 22)
+        Me.ToolStripMenuItem15.Text = "انتخاب همه"
+        '
+        'ToolStripMenuItem16
+        '
+        Me.ToolStripMenuItem16.Name = "ToolStripMenuItem16"
+        Me.ToolStripMenuItem16.Size = New System.Drawing.Size(127, 22)
+        Me.ToolStripMenuItem16.Text = "بدون انتخاب"
+        '
+        'ListView1
+        '
+        Me.ListView1.CheckBoxes = True
+        Me.ListView1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.ListView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ListView1.FullRowSelect = True
+        Me.ListView1.Location = New System.Drawing.Point(0, 0)
+        Me.ListView1.Name = "ListView1"
+        Me.ListView1.RightToLeftLayout = True
+        Me.ListView1.ShowItemToolTips = True
+        Me.ListView1.Size = New System.Drawing.Size(641, 478)
+        Me.ListView1.TabIndex = 2
+        Me.ListView1.UseCompatibleStateImageBehavior = False
+        Me.ListView1.View = System.Windows.Forms.View.List
+        '
+        'ContextMenuStrip1
+        '
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1})
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
+        Me.ContextMenuStrip1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ContextMenuStrip1.Size = New System.Drawing.Size(114, 26)
+        '
+        'ToolStripMenuItem1
+        '
+        Me.ToolStripMenuItem1.Image = CType(resources.GetObject("ToolStripMenuItem1.Image"), System.Drawing.Image)
+        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
+        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(113, 22)
+        Me.ToolStripMenuItem1.Text = "بازخواني"
+        '
+        'UltraTabPageControl3
+        '
+        Me.UltraTabPageControl3.Controls.Add(Me.Panel6)
+        Me.UltraTabPageControl3.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl3.Name = "UltraTabPageControl3"
+        Me.UltraTabPageControl3.Size = New System.Drawing.Size(645, 482)
+        '
+        'Panel6
+        '
+        Me.Panel6.BackColor = System.Drawing.Color.AliceBlue
+        Me.Panel6.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Panel6.Controls.Add(Me.LVDataMainPic)
+        Me.Panel6.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel6.Location = New System.Drawing.Point(0, 0)
+        Me.Panel6.Name = "Panel6"
+        Me.Panel6.Size = New System.Drawing.Size(645, 482)
+        Me.Panel6.TabIndex = 4
+        '
+        'LVDataMainPic
+        '
+        Me.LVDataMainPic.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader5, Me.ColumnHeader6})
+        Me.LVDataMainPic.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LVDataMainPic.FullRowSelect = True
+        Me.LVDataMainPic.GridLines = True
+        Me.LVDataMainPic.Location = New System.Drawing.Point(0, 0)
+        Me.LVDataMainPic.Name = "LVDataMainPic"
+        Me.LVDataMainPic.RightToLeftLayout = True
+        Me.LVDataMainPic.Size = New System.Drawing.Size(641, 478)
+        Me.LVDataMainPic.TabIndex = 0
+        Me.LVDataMainPic.UseCompatibleStateImageBehavior = False
+        Me.LVDataMainPic.View = System.Windows.Forms.View.Details
+        '
+        'ColumnHeader1
+        '
+        Me.ColumnHeader1.Text = "رديف"
+        Me.ColumnHeader1.Width = 38
+        '
+        'ColumnHeader2
+        '
+        Me.ColumnHeader2.Text = "نام فايل"
+        Me.ColumnHeader2.Width = 247
+        '
+        'ColumnHeader3
+        '
+        Me.ColumnHeader3.Text = "اندازه"
+        Me.ColumnHeader3.Width = 81
+        '
+        'ColumnHeader4
+        '
+        Me.ColumnHeader4.Text = "پسوند"
+        Me.ColumnHeader4.Width = 61
+        '
+        'ColumnHeader5
+        '
+        Me.ColumnHeader5.Text = "تاريخ ايجاد"
+        Me.ColumnHeader5.Width = 80
+        '
+        'ColumnHeader6
+        '
+        Me.ColumnHeader6.Text = "شرح"
+        Me.ColumnHeader6.Width = 134
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "ref_32.ico")
+        '
+        'ToolStripMenuItem7
+        '
+        Me.ToolStripMenuItem7.Enabled = False
+        Me.ToolStripMenuItem7.Image = CType(resources.GetObject("ToolStripMenuItem7.Image"), System.Drawing.Image)
+        Me.ToolStripMenuItem7.Name = "ToolStripMenuItem7"
+        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(173, 22)
+        Me.ToolStripMenuItem7.Text = "برگشت از تمام صفحه"
+        '
+        'BtnCancel
+        '
+        Me.BtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnCancel.BackColor = System.Drawing.Color.Transparent
+        Me.BtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.BtnCancel.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.BtnCancel.Location = New System.Drawing.Point(481, 541)
+        Me.BtnCancel.Name = "BtnCancel"
+        Me.BtnCancel.Size = New System.Drawing.Size(70, 22)
+        Me.BtnCancel.TabIndex = 3
+        Me.BtnCancel.Text = "انصراف"
+        Me.BtnCancel.UseVisualStyleBackColor = False
+        '
+        'UltraGroupBox3
+        '
+        Appearance13.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Appearance13.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Me.UltraGroupBox3.Appearance = Appearance13
+        Me.UltraGroupBox3.CaptionAlignment = Infragistics.Win.Misc.GroupBoxCaptionAlignment.Right
+        Appearance14.BackColor = System.Drawing.Color.AliceBlue
+        Appearance14.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance14.BackHatchStyle = Infragistics.Win.BackHatchStyle.ZigZag
+        Appearance14.BorderColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Appearance14.BorderColor2 = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Appearance14.BorderColor3DBase = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Me.UltraGroupBox3.ContentAreaAppearance = Appearance14
+        Me.UltraGroupBox3.Controls.Add(Me.BtnAccept)
+        Me.UltraGroupBox3.Controls.Add(Me.BtnClear)
+        Me.UltraGroupBox3.Controls.Add(Me.BtnCancel)
+        Me.UltraGroupBox3.Controls.Add(Me.UltraTabControl1)
+        Me.UltraGroupBox3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.UltraGroupBox3.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UltraGroupBox3.ForeColor = System.Drawing.Color.Black
+        Appearance9.BackColor = System.Drawing.Color.DodgerBlue
+        Appearance9.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(232, Byte), Integer))
+        Appearance9.BorderColor = System.Drawing.Color.Transparent
+        Appearance9.BorderColor2 = System.Drawing.Color.Transparent
+        Appearance9.BorderColor3DBase = System.Drawing.Color.Transparent
+        Appearance9.ForeColor = System.Drawing.Color.White
+        Me.UltraGroupBox3.HeaderAppearance = Appearance9
+        Me.UltraGroupBox3.HeaderBorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded3
+        Me.UltraGroupBox3.HeaderPosition = Infragistics.Win.Misc.GroupBoxHeaderPosition.LeftTop
+        Me.UltraGroupBox3.Location = New System.Drawing.Point(0, 0)
+        Me.UltraGroupBox3.MovableG = True
+        Me.UltraGroupBox3.Name = "UltraGroupBox3"
+        Me.UltraGroupBox3.Size = New System.Drawing.Size(651, 580)
+        Me.UltraGroupBox3.TabIndex = 0
+        Me.UltraGroupBox3.Text = "ثبت ملك جديد"
+        Me.UltraGroupBox3.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2003
+        '
+        'BtnAccept
+        '
+        Me.BtnAccept.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnAccept.BackColor = System.Drawing.Color.Transparent
+        Me.BtnAccept.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.BtnAccept.Location = New System.Drawing.Point(566, 541)
+        Me.BtnAccept.Name = "BtnAccept"
+        Me.BtnAccept.Size = New System.Drawing.Size(70, 22)
+        Me.BtnAccept.TabIndex = 2
+        Me.BtnAccept.Text = "تاييد"
+        Me.BtnAccept.UseVisualStyleBackColor = False
+        '
+        'BtnClear
+        '
+        Me.BtnClear.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnClear.BackColor = System.Drawing.Color.Transparent
+        Me.BtnClear.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.BtnClear.Location = New System.Drawing.Point(370, 541)
+        Me.BtnClear.Name = "BtnClear"
+        Me.BtnClear.Size = New System.Drawing.Size(96, 22)
+        Me.BtnClear.TabIndex = 4
+        Me.BtnClear.Text = "پاك كردن صفحه"
+        Me.BtnClear.UseVisualStyleBackColor = False
+        '
+        'UltraTabControl1
+        '
+        Appearance35.BackColor = System.Drawing.Color.Transparent
+        Me.UltraTabControl1.ActiveTabAppearance = Appearance35
+        Me.UltraTabControl1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UltraTabControl1.Controls.Add(Me.UltraTabSharedControlsPage1)
+        Me.UltraTabControl1.Controls.Add(Me.UltraTabPageControl1)
+        Me.UltraTabControl1.Controls.Add(Me.UltraTabPageControl2)
+        Me.UltraTabControl1.Controls.Add(Me.UltraTabPageControl8)
+        Me.UltraTabControl1.Controls.Add(Me.UltraTabPageControl4)
+        Me.UltraTabControl1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.UltraTabControl1.ImageTransparentColor = System.Drawing.Color.Empty
+        Me.UltraTabControl1.Location = New System.Drawing.Point(2, 28)
+        Me.UltraTabControl1.Name = "UltraTabControl1"
+        Me.UltraTabControl1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.UltraTabControl1.SharedControlsPage = Me.UltraTabSharedControlsPage1
+        Me.UltraTabControl1.Size = New System.Drawing.Size(647, 503)
+        Me.UltraTabControl1.Style = Infragistics.Win.UltraWinTabControl.UltraTabControlStyle.Office2003Ribbon
+        Me.UltraTabControl1.TabIndex = 0
+        Me.UltraTabControl1.TabOrientation = Infragistics.Win.UltraWinTabs.TabOrientation.RightTop
+        UltraTab1.TabPage = Me.UltraTabPageControl1
+        UltraTab1.Text = "انتخاب خريدار"
+        UltraTab2.TabPage = Me.UltraTabPageControl4
+        UltraTab2.Text = "اطلاعات اوليه"
+        UltraTab3.TabPage = Me.UltraTabPageControl2
+        UltraTab3.Text = "امكانات ليستي"
+        UltraTab4.TabPage = Me.UltraTabPageControl8
+        UltraTab4.Text = "امكانات انتخابي"
+        Me.UltraTabControl1.Tabs.AddRange(New Infragistics.Win.UltraWinTabControl.UltraTab() {UltraTab1, UltraTab2, UltraTab3, UltraTab4})
+        Me.UltraTabControl1.ViewStyle = Infragistics.Win.UltraWinTabControl.ViewStyle.OutlookNavigationBar
+        '
+        'UltraTabSharedControlsPage1
+        '
+        Me.UltraTabSharedControlsPage1.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabSharedControlsPage1.Name = "UltraTabSharedControlsPage1"
+        Me.UltraTabSharedControlsPage1.Size = New System.Drawing.Size(645, 482)
+        '
+        'FrmNewKharid
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.LightSteelBlue
+        Me.CancelButton = Me.BtnCancel
+        Me.ClientSize = New System.Drawing.Size(651, 580)
+        Me.Controls.Add(Me.UltraGroupBox3)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "FrmNewKharid"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.UltraTabPageControl1.ResumeLayout(False)
+        Me.Panel3.ResumeLayout(False)
+        CType(Me.UltraGroupBox5, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox5.ResumeLayout(False)
+        CType(Me.UGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UGroupBox1.ResumeLayout(False)
+        Me.UGroupBox1.PerformLayout()
+        Me.UltraTabPageControl4.ResumeLayout(False)
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox2.ResumeLayout(False)
+        Me.UltraGroupBox2.PerformLayout()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox1.ResumeLayout(False)
+        Me.UltraGroupBox1.PerformLayout()
+        CType(Me.UltraGroupBox4, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox4.ResumeLayout(False)
+        Me.UltraGroupBox4.PerformLayout()
+        Me.UltraTabPageControl2.ResumeLayout(False)
+        Me.UltraTabPageControl8.ResumeLayout(False)
+        Me.Panel4.ResumeLayout(False)
+        Me.ContextMenuStrip2.ResumeLayout(False)
+        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.UltraTabPageControl3.ResumeLayout(False)
+        Me.Panel6.ResumeLayout(False)
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox3.ResumeLayout(False)
+        CType(Me.UltraTabControl1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraTabControl1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,170 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmSearchForosh
+    Inherits System.Windows.Forms.Form
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' WithEvents makes Handles clauses attach and detach automatically whenever the field is
+    ''' reassigned. Friend exposes each control to other code in the same assembly.
+    ''' </summary>
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents BtnCancel As System.Windows.Forms.Button
+    Friend WithEvents BtnAccept As System.Windows.Forms.Button
+    Friend WithEvents BtnClear As System.Windows.Forms.Button
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents DateRahnEjare1 As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents UGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtPersonsFax As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents txtPersonsMobil As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TxtPersonsPhone As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents TxtAddressPersons As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraMskInfrastructure1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents BtnMelkType As System.Windows.Forms.Button
+    Friend WithEvents txtMelkType As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnMantaghe As System.Windows.Forms.Button
+    Friend WithEvents txtMantaghe As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents LVDataMainPic As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem16 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UltraTabControl1 As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl8 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraGroupBox3 As WinCreatorComponent.UltraGroupBox
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraGroupBox5 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UltraGroupBox4 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraMskPriceEjareMax As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents ULabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents BtnPersonsProperties As System.Windows.Forms.Button
+    Friend WithEvents txtPersons As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskArea2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskArea1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskEstates1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskEstates2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskInfrastructure2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskOfStates1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskOfStates2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents DateRahnEjare2 As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents UltraMskPriceEjareMin As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraMskBedRoom2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents UltraMskBedRoom1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraGroupBox6 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents RBtnChNot As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RBtnChAll As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RBtnChYes As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents UltraGroupBox7 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents CmbVam As WinCreatorComponent.BravotroComboBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents UltraVam2 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents UltraVam1 As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+
+    ''' <summary>
+    ''' Starts as an empty string rather than Nothing, so string operations on it do not throw
+    ''' before it is set.
+    ''' </summary>
+    Dim ConnStr As String = ""
+
+    Dim StrSe As String = ""
+    ''' <summary>
+    ''' These lists are public and created along with the form, so code outside the form can read
+    ''' them. ArrayList holds Object, so readers must cast each entry.
+    ''' </summary>
+    Public ArryOfListView As New ArrayList
+    Public ArryOfListView1 As New ArrayList
+    Public ArrayOfMantaghe As New ArrayList
+    Public ArrayOfMelkType As New ArrayList
+    Public ArrayOfPersons As New ArrayList
+    Dim Str As String = ""
+    ''' <summary>
+    ''' Typed Object, so whatever is stored here is late-bound and any conversion happens at run
+    ''' time.
+    ''' </summary>
+    Dim StrId As Object
+    ''' <summary>
+    ''' Starts False for every new instance of the form.
+    ''' </summary>
+    Dim FlagStatus As Boolean = False
+
+    Dim SharedPathFile As String = ""
+    Dim UserName As String = ""
+    ''' <summary>
+    ''' No ListView is created here; this stays Nothing until some code assigns one.
+    ''' </summary>
+    Private Lst As ListView
+    ''' <summary>
+    ''' The $ suffix declares a String; it starts empty rather than Nothing, so it can be compared
+    ''' or concatenated before its first assignment.
+    ''' </summary>
+    Private NewSalId$ = ""
+
+    ''' <summary>
+    ''' InitializeComponent must run before any control field is read; until then every WithEvents
+    ''' field is Nothing and no Handles clause is wired.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            ' Components are disposed only on an explicit Dispose call; when this runs from the
+            ' finalizer, those objects may already have been finalized. The container stays
+            ' Nothing if the form holds no components that need one, hence the check.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' Placed in Finally so the base form still releases its window handle and child
+            ' controls even when disposing the component container throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+End Class

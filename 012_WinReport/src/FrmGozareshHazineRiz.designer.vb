@@ -1,0 +1,530 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmGozareshHazineRiz
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance14 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance15 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance9 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance16 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance18 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance17 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance3 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance4 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance6 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance5 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance7 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.UltraGroupBox4 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.CHGroup = New WinCreatorComponent.BravotroCheckBox
+        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
+        Me.BtnExit = New System.Windows.Forms.Button
+        Me.BtnPreview = New System.Windows.Forms.Button
+        Me.UltraGroupBox3 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.RDHazineSelect = New WinCreatorComponent.BravotroRadioButton
+        Me.RDHazine = New WinCreatorComponent.BravotroRadioButton
+        Me.txtHazine = New WinCreatorComponent.BravotroTextBox
+        Me.BtnHazine = New System.Windows.Forms.Button
+        Me.UltraGroupBox2 = New Infragistics.Win.Misc.UltraGroupBox
+        Me.RdAllMah = New WinCreatorComponent.BravotroRadioButton
+        Me.CmbSal = New WinCreatorComponent.BravotroComboBox
+        Me.RdSal = New WinCreatorComponent.BravotroRadioButton
+        Me.CmbMah2 = New WinCreatorComponent.BravotroComboBox
+        Me.CmbMah1 = New WinCreatorComponent.BravotroComboBox
+        Me.CmbMah = New WinCreatorComponent.BravotroComboBox
+        Me.RdMah = New WinCreatorComponent.BravotroRadioButton
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.RdMahBetween = New WinCreatorComponent.BravotroRadioButton
+        Me.txtDate2 = New WinCreatorComponent.BravotroMaskedTextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.txtDate1 = New WinCreatorComponent.BravotroMaskedTextBox
+        Me.txtDate = New WinCreatorComponent.BravotroMaskedTextBox
+        Me.RdDateBetween = New WinCreatorComponent.BravotroRadioButton
+        Me.RDDate = New WinCreatorComponent.BravotroRadioButton
+        Me.UltraLabel1 = New Infragistics.Win.Misc.UltraLabel
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox1.SuspendLayout()
+        CType(Me.UltraGroupBox4, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox4.SuspendLayout()
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox3.SuspendLayout()
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'UltraGroupBox1
+        '
+        Appearance1.BackColor = System.Drawing.Color.AliceBlue
+        Appearance1.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance1.BorderColor = System.Drawing.Color.Silver
+        Appearance1.BorderColor2 = System.Drawing.Color.Silver
+        Appearance1.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox1.Appearance = Appearance1
+        Appearance14.BackColor = System.Drawing.Color.AliceBlue
+        Appearance14.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.ContentAreaAppearance = Appearance14
+        Me.UltraGroupBox1.Controls.Add(Me.UltraGroupBox4)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraGroupBox3)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraGroupBox2)
+        Me.UltraGroupBox1.Dock = System.Windows.Forms.DockStyle.Fill
+        Appearance15.BackColor = System.Drawing.Color.AliceBlue
+        Appearance15.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.HeaderAppearance = Appearance15
+        Me.UltraGroupBox1.Location = New System.Drawing.Point(0, 0)
+        Me.UltraGroupBox1.Name = "UltraGroupBox1"
+        Me.UltraGroupBox1.Size = New System.Drawing.Size(681, 251)
+        Me.UltraGroupBox1.TabIndex = 0
+        Me.UltraGroupBox1.ViewStyle = CType(3, Infragistics.Win.Misc.GroupBoxViewStyle)
+        '
+        'UltraGroupBox4
+        '
+        Me.UltraGroupBox4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance2.BackColor = System.Drawing.Color.Transparent
+        Appearance2.BackColor2 = System.Drawing.Color.Transparent
+        Appearance2.BackColorDisabled = System.Drawing.Color.Transparent
+        Appearance2.BackColorDisabled2 = System.Drawing.Color.Transparent
+        Appearance2.BorderColor = System.Drawing.Color.Silver
+        Appearance2.BorderColor2 = System.Drawing.Color.Silver
+        Appearance2.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox4.Appearance = Appearance2
+        Me.UltraGroupBox4.BorderStyle = CType(13, Infragistics.Win.Misc.GroupBoxBorderStyle)
+        Me.UltraGroupBox4.CaptionAlignment = CType(2, Infragistics.Win.Misc.GroupBoxCaptionAlignment)
+        Appearance9.BackColor = System.Drawing.Color.Transparent
+        Appearance9.BackColor2 = System.Drawing.Color.Transparent
+        Appearance9.BorderColor = System.Drawing.Color.DarkGray
+        Appearance9.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance9.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox4.ContentAreaAppearance = Appearance9
+        Me.UltraGroupBox4.Controls.Add(Me.CHGroup)
+        Me.UltraGroupBox4.Controls.Add(Me.ProgressBar1)
+        Me.UltraGroupBox4.Controls.Add(Me.BtnExit)
+        Me.UltraGroupBox4.Controls.Add(Me.BtnPreview)
+        Appearance16.BorderColor = System.Drawing.Color.Transparent
+        Me.UltraGroupBox4.HeaderAppearance = Appearance16
+        Me.UltraGroupBox4.Location = New System.Drawing.Point(4, 184)
+        Me.UltraGroupBox4.Name = "UltraGroupBox4"
+        Me.UltraGroupBox4.Size = New System.Drawing.Size(671, 61)
+        Me.UltraGroupBox4.TabIndex = 6
+        Me.UltraGroupBox4.ViewStyle = CType(3, Infragistics.Win.Misc.GroupBoxViewStyle)
+        '
+        'CHGroup
+        '
+        Me.CHGroup.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CHGroup.AutoSize = True
+        Me.CHGroup.BackColor = System.Drawing.Color.Transparent
+        Me.CHGroup.Checked = True
+        Me.CHGroup.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.CHGroup.Location = New System.Drawing.Point(504, 8)
+        Me.CHGroup.Name = "CHGroup"
+        Me.CHGroup.Size = New System.Drawing.Size(157, 17)
+        Me.CHGroup.TabIndex = 6
+        Me.CHGroup.Text = "گروه بندي در صفحات جداگانه"
+        Me.CHGroup.UseVisualStyleBackColor = False
+        '
+        'ProgressBar1
+        '
+        Me.ProgressBar1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ProgressBar1.Location = New System.Drawing.Point(7, 33)
+        Me.ProgressBar1.Name = "ProgressBar1"
+        Me.ProgressBar1.Size = New System.Drawing.Size(491, 19)
+        Me.ProgressBar1.TabIndex = 5
+        '
+        'BtnExit
+        '
+        Me.BtnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnExit.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.BtnExit.Location = New System.Drawing.Point(506, 32)
+        Me.BtnExit.Name = "BtnExit"
+        Me.BtnExit.Size = New System.Drawing.Size(75, 23)
+        Me.BtnExit.TabIndex = 4
+        Me.BtnExit.Text = "انصراف"
+        Me.BtnExit.UseVisualStyleBackColor = True
+        '
+        'BtnPreview
+        '
+        Me.BtnPreview.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnPreview.Location = New System.Drawing.Point(587, 32)
+        Me.BtnPreview.Name = "BtnPreview"
+        Me.BtnPreview.Size = New System.Drawing.Size(75, 23)
+        Me.BtnPreview.TabIndex = 3
+        Me.BtnPreview.Text = "پيش نمايش چاپ"
+        Me.BtnPreview.UseVisualStyleBackColor = True
+        '
+        'UltraGroupBox3
+        '
+        Me.UltraGroupBox3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance18.BackColor = System.Drawing.Color.AliceBlue
+        Appearance18.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance18.BorderColor = System.Drawing.Color.Silver
+        Appearance18.BorderColor2 = System.Drawing.Color.Silver
+        Appearance18.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox3.Appearance = Appearance18
+        Me.UltraGroupBox3.BorderStyle = CType(13, Infragistics.Win.Misc.GroupBoxBorderStyle)
+        Me.UltraGroupBox3.CaptionAlignment = CType(2, Infragistics.Win.Misc.GroupBoxCaptionAlignment)
+        Appearance17.BackColor = System.Drawing.Color.AliceBlue
+        Appearance17.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance17.BorderColor = System.Drawing.Color.DarkGray
+        Appearance17.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance17.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox3.ContentAreaAppearance = Appearance17
+        Me.UltraGroupBox3.Controls.Add(Me.RDHazineSelect)
+        Me.UltraGroupBox3.Controls.Add(Me.RDHazine)
+        Me.UltraGroupBox3.Controls.Add(Me.txtHazine)
+        Me.UltraGroupBox3.Controls.Add(Me.BtnHazine)
+        Appearance3.BackColor = System.Drawing.Color.AliceBlue
+        Appearance3.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox3.HeaderAppearance = Appearance3
+        Me.UltraGroupBox3.HeaderBorderStyle = CType(10, Infragistics.Win.UIElementBorderStyle)
+        Me.UltraGroupBox3.HeaderPosition = CType(3, Infragistics.Win.Misc.GroupBoxHeaderPosition)
+        Me.UltraGroupBox3.Location = New System.Drawing.Point(4, 7)
+        Me.UltraGroupBox3.Name = "UltraGroupBox3"
+        Me.UltraGroupBox3.Size = New System.Drawing.Size(293, 173)
+        Me.UltraGroupBox3.TabIndex = 4
+        Me.UltraGroupBox3.Text = "انتخاب هزينه ها"
+        Me.UltraGroupBox3.ViewStyle = CType(3, Infragistics.Win.Misc.GroupBoxViewStyle)
+        '
+        'RDHazineSelect
+        '
+        Me.RDHazineSelect.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RDHazineSelect.AutoSize = True
+        Me.RDHazineSelect.BackColor = System.Drawing.Color.Transparent
+        Me.RDHazineSelect.Location = New System.Drawing.Point(120, 55)
+        Me.RDHazineSelect.Name = "RDHazineSelect"
+        Me.RDHazineSelect.Size = New System.Drawing.Size(160, 17)
+        Me.RDHazineSelect.TabIndex = 5
+        Me.RDHazineSelect.Text = "نام هزينه  هاي مورد نظر شما"
+        Me.RDHazineSelect.UseVisualStyleBackColor = False
+        '
+        'RDHazine
+        '
+        Me.RDHazine.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RDHazine.AutoSize = True
+        Me.RDHazine.BackColor = System.Drawing.Color.Transparent
+        Me.RDHazine.Checked = True
+        Me.RDHazine.Location = New System.Drawing.Point(145, 32)
+        Me.RDHazine.Name = "RDHazine"
+        Me.RDHazine.Size = New System.Drawing.Size(135, 17)
+        Me.RDHazine.TabIndex = 4
+        Me.RDHazine.TabStop = True
+        Me.RDHazine.Text = "تمامي حساب  هزينه ها"
+        Me.RDHazine.UseVisualStyleBackColor = False
+        '
+        'txtHazine
+        '
+        Me.txtHazine.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtHazine.Location = New System.Drawing.Point(38, 80)
+        Me.txtHazine.Multiline = True
+        Me.txtHazine.Name = "txtHazine"
+        Me.txtHazine.ReadOnly = True
+        Me.txtHazine.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtHazine.Size = New System.Drawing.Size(242, 87)
+        Me.txtHazine.TabIndex = 7
+        '
+        'BtnHazine
+        '
+        Me.BtnHazine.Enabled = False
+        Me.BtnHazine.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnHazine.Location = New System.Drawing.Point(10, 79)
+        Me.BtnHazine.Name = "BtnHazine"
+        Me.BtnHazine.Size = New System.Drawing.Size(22, 21)
+        Me.BtnHazine.TabIndex = 6
+        Me.BtnHazine.Text = "..."
+        Me.BtnHazine.UseVisualStyleBackColor = True
+        '
+        'UltraGroupBox2
+        '
+        Me.UltraGroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Appearance4.BackColor = System.Drawing.Color.AliceBlue
+        Appearance4.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox2.Appearance = Appearance4
+        Me.UltraGroupBox2.CaptionAlignment = CType(2, Infragistics.Win.Misc.GroupBoxCaptionAlignment)
+        Appearance6.BackColor = System.Drawing.Color.AliceBlue
+        Appearance6.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance6.BackGradientStyle = CType(2, Infragistics.Win.GradientStyle)
+        Appearance6.BackHatchStyle = CType(1, Infragistics.Win.BackHatchStyle)
+        Appearance6.BorderColor = System.Drawing.Color.DarkGray
+        Appearance6.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance6.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox2.ContentAreaAppearance = Appearance6
+        Me.UltraGroupBox2.Controls.Add(Me.RdAllMah)
+        Me.UltraGroupBox2.Controls.Add(Me.CmbSal)
+        Me.UltraGroupBox2.Controls.Add(Me.RdSal)
+        Me.UltraGroupBox2.Controls.Add(Me.CmbMah2)
+        Me.UltraGroupBox2.Controls.Add(Me.CmbMah1)
+        Me.UltraGroupBox2.Controls.Add(Me.CmbMah)
+        Me.UltraGroupBox2.Controls.Add(Me.RdMah)
+        Me.UltraGroupBox2.Controls.Add(Me.Label2)
+        Me.UltraGroupBox2.Controls.Add(Me.RdMahBetween)
+        Me.UltraGroupBox2.Controls.Add(Me.txtDate2)
+        Me.UltraGroupBox2.Controls.Add(Me.Label1)
+        Me.UltraGroupBox2.Controls.Add(Me.txtDate1)
+        Me.UltraGroupBox2.Controls.Add(Me.txtDate)
+        Me.UltraGroupBox2.Controls.Add(Me.RdDateBetween)
+        Me.UltraGroupBox2.Controls.Add(Me.RDDate)
+        Me.UltraGroupBox2.Controls.Add(Me.UltraLabel1)
+        Appearance5.BackColor = System.Drawing.Color.AliceBlue
+        Appearance5.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance5.BorderColor = System.Drawing.Color.DarkGray
+        Appearance5.BorderColor2 = System.Drawing.Color.DarkGray
+        Appearance5.BorderColor3DBase = System.Drawing.Color.DarkGray
+        Me.UltraGroupBox2.HeaderAppearance = Appearance5
+        Me.UltraGroupBox2.HeaderBorderStyle = CType(10, Infragistics.Win.UIElementBorderStyle)
+        Me.UltraGroupBox2.HeaderPosition = CType(3, Infragistics.Win.Misc.GroupBoxHeaderPosition)
+        Me.UltraGroupBox2.Location = New System.Drawing.Point(299, 7)
+        Me.UltraGroupBox2.Name = "UltraGroupBox2"
+        Me.UltraGroupBox2.Size = New System.Drawing.Size(376, 173)
+        Me.UltraGroupBox2.TabIndex = 3
+        Me.UltraGroupBox2.Text = "انتخاب زمان"
+        Me.UltraGroupBox2.ViewStyle = CType(3, Infragistics.Win.Misc.GroupBoxViewStyle)
+        '
+        'RdAllMah
+        '
+        Me.RdAllMah.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RdAllMah.AutoSize = True
+        Me.RdAllMah.BackColor = System.Drawing.Color.Transparent
+        Me.RdAllMah.Location = New System.Drawing.Point(280, 100)
+        Me.RdAllMah.Name = "RdAllMah"
+        Me.RdAllMah.Size = New System.Drawing.Size(84, 17)
+        Me.RdAllMah.TabIndex = 43
+        Me.RdAllMah.Text = "تمامي ماهها"
+        Me.RdAllMah.UseVisualStyleBackColor = False
+        '
+        'CmbSal
+        '
+        Me.CmbSal.FormattingEnabled = True
+        Me.CmbSal.Location = New System.Drawing.Point(226, 28)
+        Me.CmbSal.Name = "CmbSal"
+        Me.CmbSal.Size = New System.Drawing.Size(66, 21)
+        Me.CmbSal.TabIndex = 42
+        '
+        'RdSal
+        '
+        Me.RdSal.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RdSal.AutoSize = True
+        Me.RdSal.BackColor = System.Drawing.Color.Transparent
+        Me.RdSal.Checked = True
+        Me.RdSal.Location = New System.Drawing.Point(292, 32)
+        Me.RdSal.Name = "RdSal"
+        Me.RdSal.Size = New System.Drawing.Size(71, 17)
+        Me.RdSal.TabIndex = 41
+        Me.RdSal.TabStop = True
+        Me.RdSal.Text = "سال كاري"
+        Me.RdSal.UseVisualStyleBackColor = False
+        '
+        'CmbMah2
+        '
+        Me.CmbMah2.FormattingEnabled = True
+        Me.CmbMah2.Items.AddRange(New Object() {"فروردين", "ارديبهشت", "خرداد", "تير", "مرداد", "شهريور", "مهر", "آبان", "آذر", "دي", "بهمن", "اسفند"})
+        Me.CmbMah2.Location = New System.Drawing.Point(113, 144)
+        Me.CmbMah2.Name = "CmbMah2"
+        Me.CmbMah2.Size = New System.Drawing.Size(66, 21)
+        Me.CmbMah2.TabIndex = 38
+        '
+        'CmbMah1
+        '
+        Me.CmbMah1.FormattingEnabled = True
+        Me.CmbMah1.Items.AddRange(New Object() {"فروردين", "ارديبهشت", "خرداد", "تير", "مرداد", "شهريور", "مهر", "آبان", "آذر", "دي", "بهمن", "اسفند"})
+        Me.CmbMah1.Location = New System.Drawing.Point(226, 144)
+        Me.CmbMah1.Name = "CmbMah1"
+        Me.CmbMah1.Size = New System.Drawing.Size(66, 21)
+        Me.CmbMah1.TabIndex = 37
+        '
+        'CmbMah
+        '
+        Me.CmbMah.FormattingEnabled = True
+        Me.CmbMah.Items.AddRange(New Object() {"فروردين", "ارديبهشت", "خرداد", "تير", "مرداد", "شهريور", "مهر", "آبان", "آذر", "دي", "بهمن", "اسفند"})
+        Me.CmbMah.Location = New System.Drawing.Point(226, 122)
+        Me.CmbMah.Name = "CmbMah"
+        Me.CmbMah.Size = New System.Drawing.Size(66, 21)
+        Me.CmbMah.TabIndex = 36
+        '
+        'RdMah
+        '
+        Me.RdMah.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RdMah.AutoSize = True
+        Me.RdMah.BackColor = System.Drawing.Color.Transparent
+        Me.RdMah.Location = New System.Drawing.Point(299, 122)
+        Me.RdMah.Name = "RdMah"
+        Me.RdMah.Size = New System.Drawing.Size(65, 17)
+        Me.RdMah.TabIndex = 32
+        Me.RdMah.Text = "ماه خاص"
+        Me.RdMah.UseVisualStyleBackColor = False
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Location = New System.Drawing.Point(191, 147)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(30, 13)
+        Me.Label2.TabIndex = 31
+        Me.Label2.Text = "تا ماه"
+        '
+        'RdMahBetween
+        '
+        Me.RdMahBetween.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RdMahBetween.AutoSize = True
+        Me.RdMahBetween.BackColor = System.Drawing.Color.Transparent
+        Me.RdMahBetween.Location = New System.Drawing.Point(315, 143)
+        Me.RdMahBetween.Name = "RdMahBetween"
+        Me.RdMahBetween.Size = New System.Drawing.Size(49, 17)
+        Me.RdMahBetween.TabIndex = 30
+        Me.RdMahBetween.Text = "از ماه"
+        Me.RdMahBetween.UseVisualStyleBackColor = False
+        '
+        'txtDate2
+        '
+        Me.txtDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDate2.Location = New System.Drawing.Point(114, 75)
+        Me.txtDate2.Mask = "0000/00/00"
+        Me.txtDate2.Name = "txtDate2"
+        Me.txtDate2.Size = New System.Drawing.Size(65, 21)
+        Me.txtDate2.TabIndex = 29
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.AutoSize = True
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Location = New System.Drawing.Point(185, 79)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(37, 13)
+        Me.Label1.TabIndex = 28
+        Me.Label1.Text = "تا تاريخ"
+        '
+        'txtDate1
+        '
+        Me.txtDate1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDate1.Location = New System.Drawing.Point(226, 75)
+        Me.txtDate1.Mask = "0000/00/00"
+        Me.txtDate1.Name = "txtDate1"
+        Me.txtDate1.Size = New System.Drawing.Size(65, 21)
+        Me.txtDate1.TabIndex = 27
+        '
+        'txtDate
+        '
+        Me.txtDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtDate.Location = New System.Drawing.Point(226, 52)
+        Me.txtDate.Mask = "0000/00/00"
+        Me.txtDate.Name = "txtDate"
+        Me.txtDate.Size = New System.Drawing.Size(65, 21)
+        Me.txtDate.TabIndex = 26
+        '
+        'RdDateBetween
+        '
+        Me.RdDateBetween.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RdDateBetween.AutoSize = True
+        Me.RdDateBetween.BackColor = System.Drawing.Color.Transparent
+        Me.RdDateBetween.Location = New System.Drawing.Point(308, 75)
+        Me.RdDateBetween.Name = "RdDateBetween"
+        Me.RdDateBetween.Size = New System.Drawing.Size(56, 17)
+        Me.RdDateBetween.TabIndex = 25
+        Me.RdDateBetween.Text = "از تاريخ"
+        Me.RdDateBetween.UseVisualStyleBackColor = False
+        '
+        'RDDate
+        '
+        Me.RDDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RDDate.AutoSize = True
+        Me.RDDate.BackColor = System.Drawing.Color.Transparent
+        Me.RDDate.Location = New System.Drawing.Point(292, 52)
+        Me.RDDate.Name = "RDDate"
+        Me.RDDate.Size = New System.Drawing.Size(72, 17)
+        Me.RDDate.TabIndex = 24
+        Me.RDDate.Text = "تاريخ خاص"
+        Me.RDDate.UseVisualStyleBackColor = False
+        '
+        'UltraLabel1
+        '
+        Appearance7.BackColor = System.Drawing.Color.Transparent
+        Me.UltraLabel1.Appearance = Appearance7
+        Me.UltraLabel1.Location = New System.Drawing.Point(550, 105)
+        Me.UltraLabel1.Name = "UltraLabel1"
+        Me.UltraLabel1.Size = New System.Drawing.Size(63, 16)
+        Me.UltraLabel1.TabIndex = 1
+        Me.UltraLabel1.Text = "تاريخ عمليات"
+        '
+        'FrmGozareshHazineRiz
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.BtnExit
+        Me.ClientSize = New System.Drawing.Size(681, 251)
+        Me.Controls.Add(Me.UltraGroupBox1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FrmGozareshHazineRiz"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = " گزارش از ريز حساب هزينه ها"
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox1.ResumeLayout(False)
+        CType(Me.UltraGroupBox4, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox4.ResumeLayout(False)
+        Me.UltraGroupBox4.PerformLayout()
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox3.ResumeLayout(False)
+        Me.UltraGroupBox3.PerformLayout()
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox2.ResumeLayout(False)
+        Me.UltraGroupBox2.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtDate2 As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtDate1 As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents txtDate As WinCreatorComponent.BravotroMaskedTextBox
+    Friend WithEvents RdDateBetween As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RDDate As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RdMahBetween As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents RdMah As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents UltraGroupBox3 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents RDHazineSelect As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RDHazine As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents txtHazine As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnHazine As System.Windows.Forms.Button
+    Friend WithEvents UltraGroupBox4 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents BtnExit As System.Windows.Forms.Button
+    Friend WithEvents BtnPreview As System.Windows.Forms.Button
+    Friend WithEvents CmbMah2 As WinCreatorComponent.BravotroComboBox
+    Friend WithEvents CmbMah1 As WinCreatorComponent.BravotroComboBox
+    Friend WithEvents CmbMah As WinCreatorComponent.BravotroComboBox
+    Friend WithEvents CmbSal As WinCreatorComponent.BravotroComboBox
+    Friend WithEvents RdSal As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents RdAllMah As WinCreatorComponent.BravotroRadioButton
+    Friend WithEvents CHGroup As WinCreatorComponent.BravotroCheckBox
+End Class
