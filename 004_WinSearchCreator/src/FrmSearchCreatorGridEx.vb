@@ -1,0 +1,42 @@
+' The filter of a report grid: the rows whose chosen column holds the typed text stay in the grid.
+Public Class FrmSearchCreatorGridEx
+    Inherits Form
+
+    Private WithEvents CmbColumn As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Top}
+    Private WithEvents TxtValue As New TextBox With {.Dock = DockStyle.Top}
+    Private WithEvents BtnFilter As New Button With {.Text = "اعمال فیلتر", .Dock = DockStyle.Bottom}
+    Private Table As DataTable
+
+    Public Sub New()
+        Me.Text = "فیلتر گزارش"
+        Me.RightToLeft = RightToLeft.Yes
+        Me.ClientSize = New Size(280, 90)
+        Me.Controls.Add(TxtValue)
+        Me.Controls.Add(CmbColumn)
+        Me.Controls.Add(BtnFilter)
+    End Sub
+
+    ' The grid is the report's grid; its bound table's view is filtered.
+    Public Overloads Function ShowDialog(ByVal Grid As Object, ByVal Owner As IWin32Window) As DialogResult
+        Dim Source As Object = Grid.DataSource
+        If TypeOf Source Is DataView Then Table = CType(Source, DataView).Table Else Table = TryCast(Source, DataTable)
+        If Table Is Nothing Then Return DialogResult.Cancel
+        CmbColumn.Items.Clear()
+        For Each Col As DataColumn In Table.Columns
+            CmbColumn.Items.Add(Col.ColumnName)
+        Next
+        If CmbColumn.Items.Count > 0 Then CmbColumn.SelectedIndex = 0
+        Return MyBase.ShowDialog(Owner)
+    End Function
+
+    Private Sub BtnFilter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnFilter.Click
+        Dim Value As String = Replace(Trim(TxtValue.Text), "'", "''")
+        If Value = "" Then
+            Table.DefaultView.RowFilter = ""
+        Else
+            Table.DefaultView.RowFilter = "Convert([" & CmbColumn.Text & "], 'System.String') Like '%" & Value & "%'"
+        End If
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
+End Class
