@@ -1,0 +1,21 @@
+Imports System.ComponentModel
+
+''' <summary>The project's option button: a RadioButton on which Enter moves to the next control.</summary>
+Public Class BravotroRadioButton
+    Inherits System.Windows.Forms.RadioButton
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal Container As IContainer)
+        MyClass.New()
+        If Container IsNot Nothing Then Container.Add(Me)
+    End Sub
+
+    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+        MyBase.OnKeyPress(e)
+        EnterMove.MoveNextOnEnter(Me, e)
+    End Sub
+
+End Class
