@@ -88,8 +88,23 @@ Public Class CompanyStore
             End Using
         End Using
         Dim CompanyConn As String = ConnStrFor(Main, DbName)
-        SchemaLoader.LoadScripts(CompanyConn, SchemaLoader.ScriptFolder())
-        InsertRow(CompanyConn, Id, CName)
+        Try
+            SchemaLoader.LoadScripts(CompanyConn, SchemaLoader.ScriptFolder())
+            InsertRow(CompanyConn, Id, CName)
+        Catch
+            ' A half-made database is removed, so the agency can be made again.
+            Try
+                SqlConnection.ClearAllPools()
+                Using Cnn As New SqlConnection(Main)
+                    Using Cmd As New SqlCommand("DROP DATABASE [" & DbName.Replace("]", "]]") & "]", Cnn)
+                        Cnn.Open()
+                        Cmd.ExecuteNonQuery()
+                    End Using
+                End Using
+            Catch
+            End Try
+            Throw
+        End Try
         InsertRow(Main, Id, CName)
         Return Id
     End Function

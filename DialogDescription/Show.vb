@@ -31,10 +31,8 @@ Public Class Show
                                     ByVal Detail As String, ByVal ShowDetail As Boolean, ByVal ShowCancel As Boolean) As DialogResult
         Using Frm As New DialogClass.frmMessageBox()
             Frm.SetMessage(Kind, Message, Detail, ShowDetail, ShowCancel)
+            ' The active top-level window (the main window when an MDI child is active) owns the box.
             Dim Owner As Form = Form.ActiveForm
-            If Owner IsNot Nothing AndAlso Owner.IsMdiContainer AndAlso Owner.ActiveMdiChild IsNot Nothing Then
-                Owner = Owner.ActiveMdiChild
-            End If
             If Owner IsNot Nothing AndAlso Owner.Visible AndAlso Not Owner.IsDisposed Then
                 Return Frm.ShowDialog(Owner)
             End If

@@ -32,23 +32,23 @@ Namespace CssEnum
             [CDate]
             [CDecimal]
             [CStr]
-            [Currency]
-            DBBigInt
+            [Currency] = Money
+            DBBigInt = 9
             DBDateTime
             DBVarChar
             DTDecimal
             DTString
-            DataTypeNumeric
-            DataTypeString
-            [Date]
+            DataTypeNumeric = Money
+            DataTypeString = [String]
+            [Date] = 16
             DateS
             DateShamsi
             [DateTime]
             DateType
             [Decimal]
             DigitType
-            [Int]
-            [Integer]
+            [Int] = [Integer]
+            [Integer] = 24
             [Long]
             MiladiDate
             Money
@@ -56,8 +56,8 @@ Namespace CssEnum
             [Number]
             NumberC
             NumberGreaterThanZero
-            [Numeric]
-            NumericType
+            [Numeric] = Money
+            NumericType = 33
             NvarcharType
             PersianDate
             ShamsiDate
@@ -66,10 +66,10 @@ Namespace CssEnum
             StrType
             StringType
             TarikhShamsi
-            Tedad
-            [Text]
-            TextBox
-            VarChar
+            Tedad = [Integer]
+            [Text] = [String]
+            TextBox = [String]
+            VarChar = 45
             decimalType
             sh_Date
             sh_Decimal
@@ -78,9 +78,9 @@ Namespace CssEnum
             tDate
             tNumeric
             tarikh
-            tpInteger
-            tpString
-            [Boolean]
+            tpInteger = [Integer]
+            tpString = [String]
+            [Boolean] = 56
             twoDecimalNumber
             fourDecimalNumber
             decimalNumber
@@ -114,18 +114,22 @@ End Namespace
 Namespace DormeliaEnum
 
     Public Class ShareDormeliaEnum
+        ''' <summary>
+        ''' The same kinds of column data under the names the reports use: each stands for the
+        ''' ShareCssEnum kind of the same value (PublicDataTypeForColumn.DataType holds them as such).
+        ''' </summary>
         Public Enum DataType
-            CurrencyDataType2
-            Moneyql
-            [Number]
-            [String]
-            TextDataType
-            ctNumberic
-            ctString
-            dtInteger
-            dtString
-            [Str]
-            CurrencyDataType
+            CurrencyDataType2 = CssEnum.ShareCssEnum.DataType.Money
+            Moneyql = CssEnum.ShareCssEnum.DataType.Money
+            [Number] = CssEnum.ShareCssEnum.DataType.Money
+            [String] = CssEnum.ShareCssEnum.DataType.[String]
+            TextDataType = CssEnum.ShareCssEnum.DataType.[String]
+            ctNumberic = CssEnum.ShareCssEnum.DataType.Money
+            ctString = CssEnum.ShareCssEnum.DataType.[String]
+            dtInteger = CssEnum.ShareCssEnum.DataType.[Integer]
+            dtString = CssEnum.ShareCssEnum.DataType.[String]
+            [Str] = CssEnum.ShareCssEnum.DataType.[String]
+            CurrencyDataType = CssEnum.ShareCssEnum.DataType.Money
         End Enum
     End Class
 

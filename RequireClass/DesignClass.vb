@@ -21,8 +21,8 @@ Public Class DesignClass
     ''' <summary>Which program of the family is running (set by the main window at start).</summary>
     Public Shared StaticIdSoftware As SoftwareCollection.SoftwareName = SoftwareCollection.SoftwareName.None
 
-    ''' <summary>The company (agency) the user logged in to.</summary>
-    Public Shared Property GetSetIdCoPro As Object = 0
+    ''' <summary>The company (agency) the user logged in to (tblCoPro.Id); the first one until the log-in sets it.</summary>
+    Public Shared Property GetSetIdCoPro As Object = 1
 
     ''' <summary>That company's database name.</summary>
     Public Shared Property GetSetDBNameWithCompany As String = ""

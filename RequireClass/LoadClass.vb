@@ -154,6 +154,44 @@ Namespace LoadClass
                            "INNER JOIN tblFacility f ON f.Id = d.IdFacility", StrSearch, StrSearch2, ShowError)
             End Function
 
+            ' The lists of BasicData's FrmSal, FrmOstan, FrmNama, FrmKarbari, FrmJahat, FrmHazine,
+            ' FrmNerkhEjare, FrmNerkhKarshenas and FrmDaramad (the income headings, tblMoein under IdKol 105).
+            Public Function FillDsSal(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, StartDay, EndDay, IsActive FROM tblSal", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsOstan(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblOstan", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsNama(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblNama", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsKarbari(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblTypeKarbari", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsJahat(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblJahat", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsHazine(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblHazine", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsNerkhEjare(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, SoratKasr, MakhrajKasr FROM tblNerkhEjare", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsNerkhKarshenas(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblNerkhKarshenas", StrSearch, "", ShowError)
+            End Function
+
+            Public Function FillDsDaramad(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
+                Return Run(ConnStr, "SELECT Id, Name FROM tblMoein WHERE IdKol = 105", StrSearch, "", ShowError)
+            End Function
+
             ''' <summary>Rows of a view under a condition and order, as a DataTable in Obj.</summary>
             Private Function FillDt(ByVal ConnStr As String, ByVal Source As String, ByVal Where As String, ByVal OrderBy As String) As ResultBack.PublicResultBackProfessional
                 Dim R As New ResultBack.PublicResultBackProfessional
@@ -175,6 +213,10 @@ Namespace LoadClass
 
             Public Function FillDtVIEW_SabteChangeMelk(ByVal ConnStr As String, ByVal Where As String, ByVal OrderBy As String) As ResultBack.PublicResultBackProfessional
                 Return FillDt(ConnStr, "VIEW_SabteChangeMelk", Where, OrderBy)
+            End Function
+
+            Public Function FillDtVIEW_SabteMelk(ByVal ConnStr As String, ByVal Where As String, ByVal OrderBy As String) As ResultBack.PublicResultBackProfessional
+                Return FillDt(ConnStr, "VIEW_SabteMelk", Where, OrderBy)
             End Function
 
             Public Function FillDtVIEW_SabtePhone(ByVal ConnStr As String, ByVal Where As String, ByVal OrderBy As String) As ResultBack.PublicResultBackProfessional

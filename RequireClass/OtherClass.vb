@@ -3,8 +3,18 @@ Imports System.IO
 ''' <summary>Small helpers the forms share: help, joining search texts, the main window's title ...</summary>
 Public Class OtherClass
 
-    ''' <summary>Opens the program's help (Help.chm beside the program) at the topic of the form.</summary>
+    ''' <summary>
+    ''' Called from each form's Load: F1 on the form then opens the program's help (Help.chm beside
+    ''' the program) at the topic of the form.
+    ''' </summary>
     Public Shared Sub CallHelp(ByVal sender As Object, ByVal Frm As Control, ByVal Topic As String)
+        AddHandler Frm.HelpRequested, Sub(s As Object, e As HelpEventArgs)
+                                          e.Handled = True
+                                          ShowHelpTopic(Frm, Topic)
+                                      End Sub
+    End Sub
+
+    Private Shared Sub ShowHelpTopic(ByVal Frm As Control, ByVal Topic As String)
         Dim HelpFile As String = Path.Combine(Application.StartupPath, "Help.chm")
         Try
             If File.Exists(HelpFile) Then

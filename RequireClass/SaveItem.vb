@@ -15,8 +15,8 @@ Namespace SaveItem
     End Class
 
     Public Class PublicBankSaveItem
-        Public Property Id As Decimal
-        Public Property Name As String
+        Public Property Id As Object
+        Public Property Name As Object
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -24,7 +24,7 @@ Namespace SaveItem
     End Class
 
     Public Class PublicBolvarSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
         Public Property Name As Object
 
@@ -34,10 +34,10 @@ Namespace SaveItem
     End Class
 
     Public Class PublicCashierSaveItem
-        Public Property Family As String
+        Public Property Family As Object
         Public Property FN_LN As Object
-        Public Property Id As Decimal
-        Public Property Name As String
+        Public Property Id As Object
+        Public Property Name As Object
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -47,7 +47,7 @@ Namespace SaveItem
     Public Class PublicConditionsSaveItem
         Public Property DateStep As Object
         Public Property IncreaseStep As Object
-        Public Property PriceStep As Decimal
+        Public Property PriceStep As Object
     End Class
 
     Public Class PublicCustomizeSaveItem
@@ -73,7 +73,7 @@ Namespace SaveItem
     Public Class PublicDaryaftKomisiyounSaveItem
         Public Property Cashier As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Id As Object
         Public Property IdSabteChangeMelk As Object
         Public Property IdSabteMelk As Object
@@ -85,7 +85,7 @@ Namespace SaveItem
         Public Property MoameleId As Object
         Public Property MoameleType As String
         Public Property Persons As Object = New PublicPersonsSaveItem
-        Public Property PriceDaryafti As String
+        Public Property PriceDaryafti As Object
         Public Property TelPersons As Object
         Public Property UserEditor As Object
     End Class
@@ -116,7 +116,7 @@ Namespace SaveItem
     Public Class PublicFacilityDetailsSaveItem
         Public Property Facility As Object = New PublicFacilitySaveItem
         Public Property Id As Object
-        Public Property Name As String
+        Public Property Name As Object
         Public Property ViewFacility As Object
 
         Public Overrides Function ToString() As String
@@ -150,7 +150,7 @@ Namespace SaveItem
         Public Property NameMantaghe As Object
         Public Property OfStates As Object
         Public Property OfUnits As Object
-        Public Property Okaziyon As Boolean
+        Public Property Okaziyon As Object
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property Price As Object
         Public Property PriceMin As Object
@@ -171,7 +171,7 @@ Namespace SaveItem
 
     Public Class PublicFacilitySaveItem
         Public Property Id As Object
-        Public Property Name As String
+        Public Property Name As Object
         Public Property TypeFacility As Object
 
         Public Overrides Function ToString() As String
@@ -224,7 +224,7 @@ Namespace SaveItem
     Public Class PublicKarshenasSaveItem
         Public Property Address As String
         Public Property Description As String
-        Public Property Family As String
+        Public Property Family As Object
         Public Property FaxNumber As String
         Public Property FN_LN As Object
         Public Property Id As Object
@@ -239,18 +239,18 @@ Namespace SaveItem
     End Class
 
     Public Class PublicKharidFacilityHomeStaticSaveItem
-        Public Property BedRooms As String
+        Public Property BedRooms As Object
         Public Property DateKharid As Object
-        Public Property Desc As String
+        Public Property Desc As Object
         Public Property Id As Object
-        Public Property InfrastructureMax As String
-        Public Property InfrastructureMin As String
+        Public Property InfrastructureMax As Object
+        Public Property InfrastructureMin As Object
         Public Property KharidStatus As Object = New PublicTwoSaveItem
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
         Public Property MelkType As Object = New PublicMelkTypeSaveItem
         Public Property Persons As Object = New PublicPersonsSaveItem
-        Public Property PriceMax As String
-        Public Property PriceMin As String
+        Public Property PriceMax As Object
+        Public Property PriceMin As Object
         Public Property Tel As Object
         Public Property UserEditor As Object
     End Class
@@ -274,15 +274,15 @@ Namespace SaveItem
     End Class
 
     Public Class PublicKharidSarGhofliSaveItem
-        Public Property AreaMax As String
-        Public Property AreaMin As String
+        Public Property AreaMax As Object
+        Public Property AreaMin As Object
         Public Property DateOperation As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Id As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
         Public Property Persons As Object = New PublicPersonsSaveItem
-        Public Property PriceMax As String
-        Public Property PriceMin As String
+        Public Property PriceMax As Object
+        Public Property PriceMin As Object
         Public Property SarGhofliStatus As Object = New PublicTwoSaveItem
         Public Property Tel As Object
         Public Property UserEditor As Object
@@ -290,13 +290,13 @@ Namespace SaveItem
 
     Public Class PublicKharidVamSaveItem
         Public Property DateOperation As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Id As Object
         Public Property Persons As Object = New PublicPersonsSaveItem
-        Public Property PriceMax As String
-        Public Property PriceMin As String
-        Public Property PriceVamMax As String
-        Public Property PriceVamMin As String
+        Public Property PriceMax As Object
+        Public Property PriceMin As Object
+        Public Property PriceVamMax As Object
+        Public Property PriceVamMin As Object
         Public Property SaleStatus As Object = New PublicTwoSaveItem
         Public Property Tel As Object
         Public Property UserEditor As Object
@@ -322,7 +322,7 @@ Namespace SaveItem
     End Class
 
     Public Class PublicNamaSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property Name As Object
 
         Public Overrides Function ToString() As String
@@ -338,7 +338,7 @@ Namespace SaveItem
     End Class
 
     Public Class PublicNerkhGroupSaveItem
-        Public Property ActiveDeActive As Boolean
+        Public Property ActiveDeActive As Object
         Public Property Id As Object
         Public Property Name As Object
 
@@ -357,13 +357,13 @@ Namespace SaveItem
     End Class
 
     Public Class PublicNerkhSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property Name As Object
         Public Property NerkhGroup As Object = New PublicNerkhGroupSaveItem
-        Public Property PriceAz As Decimal
+        Public Property PriceAz As Object
         Public Property PriceNerkh As Object
-        Public Property PriceTa As Decimal
-        Public Property PriceTajamo As Decimal
+        Public Property PriceTa As Object
+        Public Property PriceTajamo As Object
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -411,16 +411,16 @@ Namespace SaveItem
     End Class
 
     Public Class PublicPersonsSaveItem
-        Public Property Address As String
-        Public Property Description As String
-        Public Property Family As String
-        Public Property FaxNumber As String
+        Public Property Address As Object
+        Public Property Description As Object
+        Public Property Family As Object
+        Public Property FaxNumber As Object
         Public Property FN_LN As Object
         Public Property Id As Object
-        Public Property Mobil As String
+        Public Property Mobil As Object
         Public Property Name As Object
-        Public Property TelNumber1 As String
-        Public Property TelNumber2 As String
+        Public Property TelNumber1 As Object
+        Public Property TelNumber2 As Object
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -432,7 +432,7 @@ Namespace SaveItem
         Public Property AddressMelk As Object
         Public Property DateOperation As Object
         Public Property Description As String
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property NameMantaghe As Object
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Decimal
@@ -441,7 +441,7 @@ Namespace SaveItem
         Public Property SaleStatus As Object = New PublicTwoSaveItem
         Public Property Street As Object = New PublicStreetSaveItem
         Public Property Tel As Object
-        Public Property TelNumber As String
+        Public Property TelNumber As Object
         Public Property UserEditor As Object
     End Class
 
@@ -540,7 +540,7 @@ Namespace SaveItem
     Public Class PublicRahnEjareForOrderFacilityHomeStaticSaveItem
         Public Property BedRooms As Object
         Public Property DateRahnEjare As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Id As Object
         Public Property Infrastructure As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
@@ -590,8 +590,8 @@ Namespace SaveItem
 
     Public Class PublicSabteChangeMelkConditionsSaveItem
         Public Property DateStep As Object
-        Public Property Descriptions As String
-        Public Property PriceStep As String
+        Public Property Descriptions As Object
+        Public Property PriceStep As Object
     End Class
 
     Public Class PublicSabteChangeMelkSaveItem
@@ -599,15 +599,15 @@ Namespace SaveItem
         Public Property Description As String
         Public Property Foroshande1 As Object = New PublicFacilityHomeStaticSaveItem
         Public Property Foroshande2 As Object = New PublicFacilityHomeStaticSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property IdRahgiri As String
-        Public Property IdSanad As Decimal
+        Public Property IdSanad As Object
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property NerkhForoshande As Object = New PublicNerkhSaveItem
         Public Property NerkhKarshenas As Object = New PublicNerkhKarshenasSaveItem
         Public Property NerkhKharidar As Object = New PublicNerkhSaveItem
-        Public Property PriceKhales1 As Decimal
-        Public Property PriceKhales2 As Decimal
+        Public Property PriceKhales1 As Object
+        Public Property PriceKhales2 As Object
         Public Property PriceNerkhForoshande As Object
         Public Property PriceNerkhKarshenas As Object
         Public Property PriceNerkhKharidar As Object
@@ -616,7 +616,7 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabtForoshande1 As Object
         Public Property PriceSabtForoshande2 As Object
-        Public Property PriceSub As Decimal
+        Public Property PriceSub As Object
         Public Property PriceVamSabtForoshande1 As Object
         Public Property PriceVamSabtForoshande2 As Object
         Public Property ShomareSabt As String
@@ -627,25 +627,25 @@ Namespace SaveItem
 
     Public Class PublicSabteMelkSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Foroshande As Object = New PublicFacilityHomeStaticSaveItem
-        Public Property Id As Decimal
-        Public Property IdRahgiri As String
-        Public Property IdSanad As Decimal
+        Public Property Id As Object
+        Public Property IdRahgiri As Object
+        Public Property IdSanad As Object
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property Kharidar As Object = New PublicPersonsSaveItem
         Public Property NerkhForoshande As Object = New PublicNerkhSaveItem
         Public Property NerkhKarshenas As Object = New PublicNerkhKarshenasSaveItem
         Public Property NerkhKharidar As Object = New PublicNerkhSaveItem
-        Public Property PriceNerkhForoshande As String
-        Public Property PriceNerkhKarshenas As String
-        Public Property PriceNerkhKharidar As String
-        Public Property PriceNerkhSabetForoshande As String
-        Public Property PriceNerkhSabetKarshenas As String
-        Public Property PriceNerkhSabetKharidar As String
-        Public Property PriceSabt As String
-        Public Property PriceVamSabt As String
-        Public Property ShomareSabt As String
+        Public Property PriceNerkhForoshande As Object
+        Public Property PriceNerkhKarshenas As Object
+        Public Property PriceNerkhKharidar As Object
+        Public Property PriceNerkhSabetForoshande As Object
+        Public Property PriceNerkhSabetKarshenas As Object
+        Public Property PriceNerkhSabetKharidar As Object
+        Public Property PriceSabt As Object
+        Public Property PriceVamSabt As Object
+        Public Property ShomareSabt As Object
         Public Property TelForoshande As Object
         Public Property TelKharidar As Object
         Public Property UserEditor As Object
@@ -677,9 +677,9 @@ Namespace SaveItem
 
     Public Class PublicSabtePishForooshSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Foroshande As Object = New PublicPishForooshStaticSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property IdSanad As Decimal
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property Kharidar As Object = New PublicPersonsSaveItem
@@ -694,7 +694,7 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
         Public Property PriceVamSabt As Object
-        Public Property ShomareSabt As String
+        Public Property ShomareSabt As Object
         Public Property TelForoshande As Object
         Public Property TelKharidar As Object
         Public Property UserEditor As Object
@@ -702,7 +702,7 @@ Namespace SaveItem
 
     Public Class PublicSabteRahnEjareSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Foroshande As Object = New PublicRahnEjareFacilityHomeStaticSaveItem
         Public Property Id As Object
         Public Property IdSanad As Object
@@ -714,16 +714,16 @@ Namespace SaveItem
         Public Property NerkhKharidar As Object = New PublicNerkhSaveItem
         Public Property NerkhKharidarEjare As Object = New PublicNerkhEjareSaveItem
         Public Property PriceNerkhForoshande As Object
-        Public Property PriceNerkhForoshandeEjare As String
+        Public Property PriceNerkhForoshandeEjare As Object
         Public Property PriceNerkhKarshenas As Object
         Public Property PriceNerkhKharidar As Object
-        Public Property PriceNerkhKharidarEjare As String
+        Public Property PriceNerkhKharidarEjare As Object
         Public Property PriceNerkhSabetForoshande As Object
         Public Property PriceNerkhSabetKarshenas As Object
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabtEjare As Object
         Public Property PriceSabtRahn As Object
-        Public Property ShomareSabt As String
+        Public Property ShomareSabt As Object
         Public Property TelForoshande As Object
         Public Property TelKharidar As Object
         Public Property UserEditor As Object
@@ -731,10 +731,10 @@ Namespace SaveItem
 
     Public Class PublicSabteSarGhofliSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Foroshande As Object = New PublicSarGhofliSaveItem
         Public Property Id As Object
-        Public Property IdSanad As Decimal
+        Public Property IdSanad As Object
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property Kharidar As Object = New PublicPersonsSaveItem
         Public Property NerkhForoshande As Object = New PublicNerkhSaveItem
@@ -747,7 +747,7 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKarshenas As Object
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
-        Public Property ShomareSabt As String
+        Public Property ShomareSabt As Object
         Public Property TelForoshande As Object
         Public Property TelKharidar As Object
         Public Property UserEditor As Object
@@ -755,7 +755,7 @@ Namespace SaveItem
 
     Public Class PublicSabteVamSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As Object
         Public Property Foroshande As Object = New PublicVamSaveItem
         Public Property Id As Object
         Public Property IdSanad As Object
@@ -764,14 +764,14 @@ Namespace SaveItem
         Public Property NerkhForoshande As Object = New PublicNerkhSaveItem
         Public Property NerkhKarshenas As Object = New PublicNerkhKarshenasSaveItem
         Public Property NerkhKharidar As Object = New PublicNerkhSaveItem
-        Public Property PriceNerkhForoshande As String
-        Public Property PriceNerkhKarshenas As String
-        Public Property PriceNerkhKharidar As String
-        Public Property PriceNerkhSabetForoshande As String
-        Public Property PriceNerkhSabetKarshenas As String
-        Public Property PriceNerkhSabetKharidar As String
-        Public Property PriceSabt As String
-        Public Property ShomareSabt As String
+        Public Property PriceNerkhForoshande As Object
+        Public Property PriceNerkhKarshenas As Object
+        Public Property PriceNerkhKharidar As Object
+        Public Property PriceNerkhSabetForoshande As Object
+        Public Property PriceNerkhSabetKarshenas As Object
+        Public Property PriceNerkhSabetKharidar As Object
+        Public Property PriceSabt As Object
+        Public Property ShomareSabt As Object
         Public Property TelForoshande As Object
         Public Property TelKharidar As Object
         Public Property UserEditor As Object
@@ -900,7 +900,7 @@ Namespace SaveItem
     End Class
 
     Public Class PublicTwoSaveItem
-        Public Property Id As Decimal
+        Public Property Id As Object
         Public Property Name As Object
 
         Public Overrides Function ToString() As String

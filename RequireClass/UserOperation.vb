@@ -70,7 +70,7 @@ Namespace UserOperation
         Public Shared Function CheckActiveUser(ByVal MainForm As Form, ByVal TimerActive As Timer, ByVal TimerConnect As Timer, ByVal UserName As String) As ResultBack.PublicResultBackProfessional
             Dim R As New ResultBack.PublicResultBackProfessional
             Try
-                Dim ConnStr As String = If(SessionConnStr <> "", SessionConnStr, DesignClass.ConnStrLogin)
+                Dim ConnStr As String = If(SessionConnStr <> "", SessionConnStr, New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value)
                 If ConnStr = "" Then
                     R.Result = True
                     Return R

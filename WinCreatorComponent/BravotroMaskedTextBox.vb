@@ -24,8 +24,12 @@ Public Class BravotroMaskedTextBox
     End Sub
 
     Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+        Dim Key As Char = e.KeyChar
         MyBase.OnKeyPress(e)
-        EnterMove.MoveNextOnEnter(Me, e)
+        If Key = ChrW(Keys.Enter) Then
+            EnterMove.MoveNextOnEnter(Me, e)
+            e.Handled = True
+        End If
     End Sub
 
     Protected Overrides Sub OnLeave(ByVal e As EventArgs)

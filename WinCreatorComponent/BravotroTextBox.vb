@@ -46,8 +46,12 @@ Public Class BravotroTextBox
             e.Handled = True
             Return
         End If
+        Dim Key As Char = e.KeyChar
         MyBase.OnKeyPress(e)
-        If Not Multiline Then EnterMove.MoveNextOnEnter(Me, e)
+        If Key = ChrW(Keys.Enter) AndAlso Not Multiline Then
+            EnterMove.MoveNextOnEnter(Me, e)
+            e.Handled = True
+        End If
     End Sub
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)

@@ -5,8 +5,13 @@
 ''' </summary>
 Friend Module EnterMove
 
+    ''' <summary>
+    ''' Called after the control's KeyPress ran with the key it got. The base controls mark keys they
+    ''' use themselves as handled (a masked box marks every key), so e.Handled is not asked here: the
+    ''' focus tells whether a handler already moved on.
+    ''' </summary>
     Friend Sub MoveNextOnEnter(ByVal Ctl As Control, ByVal e As KeyPressEventArgs)
-        If e.Handled OrElse e.KeyChar <> ChrW(Keys.Enter) Then Return
+        If e.KeyChar <> ChrW(Keys.Enter) Then Return
         If Ctl.IsDisposed Then Return
         Dim Frm As Form = Ctl.FindForm()
         ' A handler may have closed the form (a search box that runs its search on Enter, say).

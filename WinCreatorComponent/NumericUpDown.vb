@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-''' <summary>The project's number box: a NumericUpDown on which Enter moves to the next control.</summary>
+''' <summary>The project's number box: a NumericUpDown on which Enter takes the typed number and moves to the next control.</summary>
 Public Class NumericUpDown
     Inherits System.Windows.Forms.NumericUpDown
 
@@ -13,13 +13,16 @@ Public Class NumericUpDown
         If Container IsNot Nothing Then Container.Add(Me)
     End Sub
 
-    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-        MyBase.OnKeyPress(e)
-        If Not e.Handled AndAlso e.KeyChar = ChrW(Keys.Enter) Then
+    ''' <summary>Keys typed into the box's edit part come here (the base raises KeyPress and refuses non-digits).</summary>
+    Protected Overrides Sub OnTextBoxKeyPress(ByVal source As Object, ByVal e As KeyPressEventArgs)
+        Dim IsEnter As Boolean = (e.KeyChar = ChrW(Keys.Enter))
+        MyBase.OnTextBoxKeyPress(source, e)
+        If IsEnter Then
             ' The typed number becomes the Value before the focus leaves.
             ValidateEditText()
+            EnterMove.MoveNextOnEnter(Me, e)
+            e.Handled = True
         End If
-        EnterMove.MoveNextOnEnter(Me, e)
     End Sub
 
 End Class

@@ -28,7 +28,7 @@ Public Class Settings
         NoEnter
         ''' <summary>Ye and Ke as for Collation.</summary>
         YasKe
-        ''' <summary>Ye and Ke as for Collation, also on text that the code puts into a read-only box.</summary>
+        ''' <summary>Ye and Ke as for Collation (set on the read-only boxes that show a picked name or rate).</summary>
         YekKeReadOnlyBashad
     End Enum
 

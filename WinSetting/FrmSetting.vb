@@ -44,13 +44,14 @@ Public Class FrmSetting
 
     Private Shared Sub FillCombo(ByVal Cmb As ComboBox, ByVal EnumType As Type, ByVal Names As Dictionary(Of Integer, String), ByVal Current As Object)
         Cmb.Items.Clear()
-        Dim CurrentValue As Integer = CInt(Val(CStr(If(Current, 0))))
+        Dim CurrentValue As Integer = 0
         Try
             CurrentValue = Convert.ToInt32(Current)
         Catch
         End Try
-        For Each V As Integer In [Enum].GetValues(EnumType)
-            Dim Itm As New EnumItem With {.Value = V, .Text = If(Names.ContainsKey(V), Names(V), [Enum].GetName(EnumType, V))}
+        For Each E As Object In [Enum].GetValues(EnumType)
+            Dim V As Integer = Convert.ToInt32(E)
+            Dim Itm As New EnumItem With {.Value = V, .Text = If(Names.ContainsKey(V), Names(V), E.ToString())}
             Cmb.Items.Add(Itm)
             If V = CurrentValue Then Cmb.SelectedItem = Itm
         Next
@@ -59,12 +60,12 @@ Public Class FrmSetting
 
     Private Sub FrmSetting_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         LoadXml()
-        FillCombo(CmbStyle, GetType(UltraExplorerBarStyle), New Dictionary(Of Integer, String) From {
-                  {0, "پيش فرض"}, {1, "منوي كشويي"}, {2, "فهرست"}, {3, "پنل پيمايش"}, {4, "جعبه ابزار"}},
-                  DesignClass.GetSetUltraExplorerBarStyle)
-        FillCombo(CmbViewStyle, GetType(UltraExplorerBarViewStyle), New Dictionary(Of Integer, String) From {
-                  {0, "پيش فرض"}}, DesignClass.GetSetUltraExplorerBarViewStyle)
         Try
+            FillCombo(CmbStyle, GetType(UltraExplorerBarStyle), New Dictionary(Of Integer, String) From {
+                      {0, "پيش فرض"}, {1, "منوي كشويي"}, {2, "فهرست"}, {3, "پنل پيمايش"}, {4, "جعبه ابزار"}},
+                      DesignClass.GetSetUltraExplorerBarStyle)
+            FillCombo(CmbViewStyle, GetType(UltraExplorerBarViewStyle), New Dictionary(Of Integer, String) From {
+                      {0, "پيش فرض"}}, DesignClass.GetSetUltraExplorerBarViewStyle)
             Dim Item As SaveItem.PublicCustomizeSaveItem = New DesignClass().LoadEditableData(ConnStr())
             txtPathToSave.Text = CStr(If(Item.SharePathToDefault, ""))
             txtRDownRight.Text = CStr(If(Item.RDownRight, ""))

@@ -164,7 +164,7 @@ Public Class FrmNerkh1
     ''' Returns True when the groups were added, even when there are none; it returns False on any
     ''' error, including a DataSet without a second table.
     ''' </summary>
-    Public Function FillTreeViewForView(ByVal ds As DataSet, ByVal IdGroupNerkh) As Boolean
+    Public Function FillTreeViewForView(ByVal ds As DataSet, ByVal IdGroupNerkh As Object) As Boolean
         Try
             If ds.Tables(1).Rows.Count > 0 Then
                 For i As Integer = 0 To ds.Tables(1).Rows.Count - 1

@@ -7,7 +7,6 @@ Public Class FrmReportSelectData
     Private UserName As String = ""
     Private MenuName As String = ""
     Private Columns As New List(Of Integer)
-    Private Rows As New List(Of ListViewItem)
     Private NextRow As Integer
 
     Public WriteOnly Property SetGetDataListStyle() As ListView
@@ -44,19 +43,28 @@ Public Class FrmReportSelectData
         RdbSelected.Enabled = LVSource.SelectedItems.Count > 0
     End Sub
 
+    ' The printed report: its title, then the titles of the chosen columns, then the chosen rows' cells of those columns.
+    Public Class ReportDocument
+        Inherits PrintDocument
+        Public Title As String = ""
+        Public ReadOnly Lines As New List(Of String())
+    End Class
+
     Private Sub BtnShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnShow.Click
         Columns.Clear()
         For Each i As Integer In ChkColumns.CheckedIndices
             Columns.Add(i)
         Next
         If Columns.Count = 0 OrElse LVSource Is Nothing Then Exit Sub
-        Rows.Clear()
-        Dim Source As IEnumerable = If(RdbSelected.Checked, CType(LVSource.SelectedItems, IEnumerable), LVSource.Items)
-        For Each Item As ListViewItem In Source
-            Rows.Add(Item)
-        Next
-        Using Doc As New PrintDocument
-            AddHandler Doc.BeginPrint, Sub() NextRow = 0
+        Using Doc As New ReportDocument
+            Doc.DocumentName = Me.Text
+            Doc.Title = Me.Text & "  -  " & UserName
+            Doc.Lines.Add(Cells(Nothing))
+            Dim Source As IEnumerable = If(RdbSelected.Checked, CType(LVSource.SelectedItems, IEnumerable), LVSource.Items)
+            For Each Item As ListViewItem In Source
+                Doc.Lines.Add(Cells(Item))
+            Next
+            AddHandler Doc.BeginPrint, Sub() NextRow = 1
             AddHandler Doc.PrintPage, AddressOf PrintReportPage
             Using Preview As New PrintPreviewDialog
                 Preview.Document = Doc
@@ -65,30 +73,44 @@ Public Class FrmReportSelectData
         End Using
     End Sub
 
-    ' Draws the report's title and the chosen columns of the chosen rows, right to left, one page at a time.
+    ' The chosen columns' texts of a row (Nothing: the column titles).
+    Private Function Cells(ByVal Item As ListViewItem) As String()
+        Dim Line(Columns.Count - 1) As String
+        For c As Integer = 0 To Columns.Count - 1
+            If Item Is Nothing Then
+                Line(c) = LVSource.Columns(Columns(c)).Text
+            Else
+                Line(c) = If(Columns(c) < Item.SubItems.Count, Item.SubItems(Columns(c)).Text, "")
+            End If
+        Next
+        Return Line
+    End Function
+
+    ' Draws the title, the column titles and the rows that fit, right to left, one page at a time.
     Private Sub PrintReportPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        Dim Doc As ReportDocument = CType(sender, ReportDocument)
         Dim Area As Rectangle = e.MarginBounds
         Dim RowHeight As Integer = CInt(Me.Font.GetHeight(e.Graphics)) + 6
         Dim ColWidth As Integer = Area.Width \ Columns.Count
         Dim Format As New StringFormat(StringFormatFlags.DirectionRightToLeft)
         Dim Y As Integer = Area.Top
-        e.Graphics.DrawString(Me.Text & "  -  " & UserName, Me.Font, Brushes.Black, New RectangleF(Area.Left, Y, Area.Width, RowHeight), Format)
+        e.Graphics.DrawString(Doc.Title, Me.Font, Brushes.Black, New RectangleF(Area.Left, Y, Area.Width, RowHeight), Format)
         Y += RowHeight * 2
-        For c As Integer = 0 To Columns.Count - 1
-            e.Graphics.DrawString(LVSource.Columns(Columns(c)).Text, Me.Font, Brushes.Black, New RectangleF(Area.Right - (c + 1) * ColWidth, Y, ColWidth, RowHeight), Format)
-        Next
+        DrawLine(e.Graphics, Doc.Lines(0), Area, Y, ColWidth, RowHeight, Format)
         Y += RowHeight
         e.Graphics.DrawLine(Pens.Black, Area.Left, Y, Area.Right, Y)
-        While NextRow < Rows.Count AndAlso Y + RowHeight <= Area.Bottom
-            For c As Integer = 0 To Columns.Count - 1
-                Dim Index As Integer = Columns(c)
-                Dim Cell As String = If(Index < Rows(NextRow).SubItems.Count, Rows(NextRow).SubItems(Index).Text, "")
-                e.Graphics.DrawString(Cell, Me.Font, Brushes.Black, New RectangleF(Area.Right - (c + 1) * ColWidth, Y, ColWidth, RowHeight), Format)
-            Next
+        While NextRow < Doc.Lines.Count AndAlso Y + RowHeight <= Area.Bottom
+            DrawLine(e.Graphics, Doc.Lines(NextRow), Area, Y, ColWidth, RowHeight, Format)
             Y += RowHeight
             NextRow += 1
         End While
-        e.HasMorePages = NextRow < Rows.Count
+        e.HasMorePages = NextRow < Doc.Lines.Count
+    End Sub
+
+    Private Sub DrawLine(ByVal G As Graphics, ByVal Line() As String, ByVal Area As Rectangle, ByVal Y As Integer, ByVal ColWidth As Integer, ByVal RowHeight As Integer, ByVal Format As StringFormat)
+        For c As Integer = 0 To Line.Length - 1
+            G.DrawString(Line(c), Me.Font, Brushes.Black, New RectangleF(Area.Right - (c + 1) * ColWidth, Y, ColWidth, RowHeight), Format)
+        Next
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnCancel.Click

@@ -124,7 +124,8 @@ Public Class FrmQuickSearchByName
                 End If
             Next
         End If
-        CmbColumn.SelectedIndex = If(MSearchKind = SearchOnColumn.UseAllColumn OrElse CmbColumn.Items.Count = 1, 0, 1)
+        Dim AllColumns As Boolean = Array.IndexOf(New SearchOnColumn() {SearchOnColumn.UseAllColumn, SearchOnColumn.AllColumn, SearchOnColumn.AllItem, SearchOnColumn.EntireColumn}, MSearchKind) >= 0
+        CmbColumn.SelectedIndex = If(AllColumns OrElse CmbColumn.Items.Count = 1, 0, 1)
     End Sub
 
     ' The WHERE clause of the typed text over the chosen columns, joined to the list's own filter.
@@ -136,11 +137,15 @@ Public Class FrmQuickSearchByName
             For i As Integer = 0 To Columns.Count - 1
                 Dim Col As SaveItem.PublicDataTypeForColumn = TryCast(Columns(i).Tag, SaveItem.PublicDataTypeForColumn)
                 If Col Is Nothing OrElse (Chosen >= 0 And Chosen <> i) Then Continue For
-                If IsText(Col.DataType) Then
-                    Parts.Add(Col.ColumnName & " Like N'%" & Typed & "%'")
+                Dim Cond As String = ""
+                If IsText(Col.DataType) Or Col.IsCombo Then
+                    Cond = Col.ColumnName & " Like N'%" & Typed & "%'"
                 ElseIf IsNumeric(Typed) Then
-                    Parts.Add(Col.ColumnName & " = " & Val(Typed))
+                    Cond = Col.ColumnName & " = " & Str(Val(Typed)).Trim
                 End If
+                ' A column that shows only some rows (FixedCondition, e.g. "Bestankar <> 0") searches only those.
+                If Cond <> "" And Trim(Col.FixedCondition & "") <> "" Then Cond = "(" & Cond & " And " & Col.FixedCondition & ")"
+                If Cond <> "" Then Parts.Add(Cond)
             Next
             If Parts.Count = 0 Then Parts.Add("1 = 0")
         End If
@@ -153,19 +158,23 @@ Public Class FrmQuickSearchByName
         Return Name.Contains("str") Or Name.Contains("char") Or Name.Contains("text") Or Name.Contains("date") Or Name.Contains("tarikh")
     End Function
 
-    ' Refreshes the parent list: RefreshData(ConnStr, filter) joins the list's own filter with And;
-    ' a list whose RefreshData takes a second filter gets its own filter there.
+    ' Refreshes the parent list: a RefreshData with one filter gets the list's own filter joined with And;
+    ' one that takes a second filter gets its own filter there.
     Private Sub RefreshParent()
         If ParentList Is Nothing Then Exit Sub
         Dim Filter As String = CreateFilter(TxtSearch.Text)
         Dim Refresh As MethodInfo = ParentList.GetType().GetMethod("RefreshData")
         If Refresh Is Nothing Then Exit Sub
-        If Refresh.GetParameters().Length = 3 Then
-            Refresh.Invoke(ParentList, New Object() {ConnStr, Filter, GetSetStrSearchPlus})
+        ' The lists' RefreshData are (ConnStr, StrSearch[, StrSearch2]) or (StrSearch[, StrSearch2]).
+        Dim Params() As ParameterInfo = Refresh.GetParameters()
+        Dim Args As New List(Of Object)
+        If Params.Length > 0 AndAlso Params(0).Name = "ConnStr" Then Args.Add(ConnStr)
+        If Params.Length - Args.Count >= 2 Then
+            Args.Add(Filter) : Args.Add(GetSetStrSearchPlus)
         Else
-            If Trim(GetSetStrSearchPlus) <> "" Then Filter = If(Filter = "", GetSetStrSearchPlus, GetSetStrSearchPlus & " And " & Filter)
-            Refresh.Invoke(ParentList, New Object() {ConnStr, Filter})
+            Args.Add(OtherClass.JoinStrQueryToghether(GetSetStrSearchPlus, Filter, "And"))
         End If
+        Refresh.Invoke(ParentList, Args.ToArray())
     End Sub
 
     Private Sub TxtSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TxtSearch.TextChanged

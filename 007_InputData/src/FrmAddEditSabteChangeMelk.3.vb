@@ -292,11 +292,4 @@ Partial Public Class FrmAddEditSabteChangeMelk
     End Function
 #End Region
 
-    ''' <summary>
-    ''' Both properties are Nothing until a caller sets them.
-    ''' </summary>
-    Public Property GetSetNewSalId() As String
-
-    Public Property GetSetUserName() As String
-
 End Class

@@ -1,6 +1,6 @@
-Imports InputData.WinCreatorComponent
-Imports InputData.RequireClass
-Imports InputData.RequireClass.LoadClass.LoadDSTable
+Imports WinCreatorComponent
+Imports RequireClass
+Imports RequireClass.LoadClass.LoadDSTable
 
 Partial Public Class FrmAddEditSabteForooshMelk
     Inherits WinCreatorComponent.FrmWithOperation
@@ -131,7 +131,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
         If Rsmn.Result = True And Rsmn.ResultError = False Then
             Dim Dt As DataTable = Rsmn.Obj
             If Dt.Rows.Count > 0 Then
-                Rsmn = InputData.RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
+                Rsmn = RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
             End If
 
         End If

@@ -10,16 +10,10 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
 #Region "Public Property "
 
-    Public Property GetSetNewSalId As String
-
-    Public Property GetSetUserName As String
 
 #End Region
 
 #Region "Private Variable"
-    Public Property GetSetProperties As SaveItem.PublicSabteMelkSaveItem
-
-    Public Property GetSetItem As System.Windows.Forms.ListViewItem
 #End Region
 
 #Region "Private Function"

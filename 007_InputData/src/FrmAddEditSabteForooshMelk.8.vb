@@ -255,7 +255,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
     End Sub
 
 
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDate.KeyPress, TxtIdRahgiri.KeyPress, TxtShomare.KeyPress, UltraMskPriceKol.KeyPress, UltraMskPriceVam.KeyPress, UltraMskSabetKharidar.KeyPress, UltraMskSabetForooshande.KeyPress
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDate.KeyPress, TxtIdRahgiri.KeyPress, TxtShomare.KeyPress, UltraMskPriceKol.KeyPress, UltraMskPriceVam.KeyPress, UltraMskSabetKharidar.KeyPress, UltraMskSabetForooshande.KeyPress, UltraMskSabetKarshenas.KeyPress, CheckForoshandeNerkh.KeyPress, CheckForoshandeSabet.KeyPress, CheckKharidarNerkh.KeyPress, CheckKharidarSabet.KeyPress, CheckKarshenasNerkh.KeyPress, CheckKarshenasSabet.KeyPress
         If e.KeyChar = Microsoft.VisualBasic.ChrW(13) Then
             MyBase.SelectNextControl(CType(sender, Control), True, True, True, True)
         End If

@@ -1,8 +1,8 @@
-Imports InputData.RequireClass.Smemberfunction
-Imports InputData.RequireClass.ClassSearching
-Imports InputData.RequireClass.SthisOpration
+Imports RequireClass.Smemberfunction
+Imports RequireClass.ClassSearching
+Imports RequireClass.SthisOpration
 Imports System.Data.SqlClient
-Imports InputData.RequireClass
+Imports RequireClass
 
 
 Partial Public Class FrmAddEditSabteForooshPhone

@@ -475,7 +475,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
     ''' <summary>
     ''' Enter moves to the next control in tab order.
     ''' </summary>
-    Private Sub SelectedEvent_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraMskSabetForooshande.KeyPress, UltraMskSabetKharidar.KeyPress, TxtShomare.KeyPress, UltraMskPriceKol.KeyPress, txtDate.KeyPress
+    Private Sub SelectedEvent_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraMskSabetForooshande.KeyPress, UltraMskSabetKharidar.KeyPress, TxtShomare.KeyPress, UltraMskPriceKol.KeyPress, txtDate.KeyPress, UltraMskSabetKarshenas.KeyPress
         If e.KeyChar = ChrW(13) Then
             Me.SelectNextControl(sender, True, True, True, True)
         End If

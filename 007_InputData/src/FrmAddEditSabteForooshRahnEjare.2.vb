@@ -50,7 +50,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     ''' </summary>
     Public Property GetSetLst() As ListView
         Get
-            Return Lst
+            Return CType(Lst, ListView)
         End Get
         Set(ByVal value As ListView)
             ' ListView is a reference type, so the caller's own list control is kept here, not a

@@ -155,7 +155,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     ''' Enter moves focus forward through these plain input fields. SelectNextControl goes forward,
     ''' tab stops only, into nested containers, and wraps.
     ''' </summary>
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShomare.KeyPress, txtDate.KeyPress, UltraMskPriceKol.KeyPress, UltraMskSabetForooshande.KeyPress, UltraMskSabetKharidar.KeyPress
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShomare.KeyPress, txtDate.KeyPress, UltraMskPriceKol.KeyPress, UltraMskSabetForooshande.KeyPress, UltraMskSabetKharidar.KeyPress, UltraMskSabetKarshenas.KeyPress, CheckForoshandeNerkhEjare.KeyPress, UltraMskPriceNerkhKharidarEjare.KeyPress
         If e.KeyChar = Chr(13) Then
             Me.SelectNextControl(sender, True, True, True, True)
 

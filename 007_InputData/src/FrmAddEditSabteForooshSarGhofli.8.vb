@@ -435,7 +435,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
     ''' <summary>
     ''' Enter acts like Tab for these fields.
     ''' </summary>
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShomare.KeyPress, txtDate.KeyPress, UltraMskPriceKol.KeyPress
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShomare.KeyPress, txtDate.KeyPress, UltraMskPriceKol.KeyPress, UltraMskSabetKarshenas.KeyPress
         If e.KeyChar = Chr(Keys.Enter) Then
             Me.SelectNextControl(sender, True, True, True, True)
         End If

@@ -88,6 +88,9 @@ Partial Public Class FrmAddEditSabteForooshVam
         One
         Two
         Three
+        Four
+        Five
+        six
     End Enum
     ''' <summary>
     ''' This explicit start value equals the enum default of 0, so it stays correct only while One

@@ -171,7 +171,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
     ''' Calls the UpdateUserEditorForSabtePishForoosh stored procedure with ConnStr. ConnStr must be
     ''' set before the call.
     ''' </summary>
-    Private Function UpdateUserEditorForSabtePishForoosh(ByVal Id As String, ByVal UserEditor) As Object
+    Private Function UpdateUserEditorForSabtePishForoosh(ByVal Id As String, ByVal UserEditor As Object) As Object
         Dim cmd As New SqlClient.SqlCommand
         Dim sqlcn As New SqlClient.SqlConnection
         Try

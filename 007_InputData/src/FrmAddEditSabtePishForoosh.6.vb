@@ -4,9 +4,6 @@ Partial Public Class FrmAddEditSabtePishForoosh
     Inherits System.Windows.Forms.Form
 
 #Region "Property ..."
-    Public Property GetSetNewSalId As String
-
-    Public Property GetSetUserName As String
 
 #End Region
 

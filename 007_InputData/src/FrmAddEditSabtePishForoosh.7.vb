@@ -8,7 +8,6 @@ Partial Public Class FrmAddEditSabtePishForoosh
     Inherits System.Windows.Forms.Form
 
 #Region "Var"
-    Public Property GetSetNewSalId As String
 #End Region
 
 #Region "Controls"

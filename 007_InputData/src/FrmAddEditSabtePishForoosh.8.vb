@@ -561,7 +561,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
 
     Private Sub SelectedEvent_KeyPress(sender As Object, e As KeyPressEventArgs) _
         Handles UltraMskPriceVam.KeyPress, UltraMskPriceKol.KeyPress, UltraMskSabetForooshande.KeyPress,
-                  UltraMskSabetKharidar.KeyPress, TxtShomare.KeyPress, txtDate.KeyPress
+                  UltraMskSabetKharidar.KeyPress, TxtShomare.KeyPress, txtDate.KeyPress, UltraMskSabetKarshenas.KeyPress
         ' Return moves focus forward in tab order, wrapping at the end, instead of being typed
         ' into the field.
         If (e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Return)) Then

@@ -267,7 +267,7 @@ Public Class FrmDaryaftEjare
             If rsltGhati.Result = True And rsltGhati.ResultError = False Then
                 DateGhati = rsltGhati.Obj.DateGhati
             End If
-            If DateGhati < LVData.SelectedItems(i).Tag.DateSabt Then
+            If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim reccreator As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
                 If reccreator = True Then
                     Call DialogDescription.Show.InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & "پرداخت اجاره صورت گرفته است و امكان ويرايش اطلاعات وجود ندارد.")
@@ -337,7 +337,7 @@ Public Class FrmDaryaftEjare
             If rsltGhati.Result = True And rsltGhati.ResultError = False Then
                 DateGhati = rsltGhati.Obj.DateGhati
             End If
-            If DateGhati < LVData.SelectedItems(i).Tag.DateSabt Then
+            If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim reccreator As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
                 If reccreator = True Then
                     Call DialogDescription.Show.InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & "پرداخت اجاره صورت گرفته است و امكان حذف اطلاعات وجود ندارد.")

@@ -354,7 +354,7 @@ Public Class FrmDaryaftKomisiyoun
             If ResultBack.Result = True And ResultBack.ResultError = False Then
                 CanDelete = ResultBack.Obj.DateGhati
             End If
-            If CanDelete < LVData.SelectedItems(contin).Tag.DateSabt Then
+            If CanDelete < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(contin).Tag.DateSabt) Then
                 Dim RB As PublicResultBack = ExcuteDelData(LVData.SelectedItems(contin).Tag.Id)
                 If RB.Result = False Then
                     msgResult = msgResult & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(contin).Text & " وجود ندارد." & Chr(13) & Chr(10)

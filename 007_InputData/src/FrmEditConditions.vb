@@ -53,14 +53,14 @@ Public Class FrmEditConditions
         ' An empty "0000/00/00" mask trims down to its separators alone, so this catches a date
         ' with no digits before the range check.
         If Trim(txtDate.Text) = "/  /" Then
-            Call Show.ErrorMsgBox("", False, "لطفا تاريخ پرداخت را وارد كنيد.")
+            Call DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ پرداخت را وارد كنيد.")
             txtDate.Focus()
             DataValidation = False
             Exit Function
         Else
             Dim Date_Renamed As New ValidationData()
             If Not Date_Renamed.ValidData(txtDate.Text) Then
-                Call Show.ErrorMsgBox("", False, "لطفا تاريخ پرداخت را به شكل صحيح وارد نماييد كنيد. محدوده تاريخ بين " & Date_Renamed.MinYearMD & " و " & Date_Renamed.MaxYearMD & " ميباشد.")
+                Call DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ پرداخت را به شكل صحيح وارد نماييد كنيد. محدوده تاريخ بين " & Date_Renamed.MinYearMD & " و " & Date_Renamed.MaxYearMD & " ميباشد.")
                 txtDate.Focus()
                 DataValidation = False
                 Exit Function
@@ -69,13 +69,13 @@ Public Class FrmEditConditions
         ' IsNumeric runs first so CDbl never sees non-numeric text; a zero amount is refused as
         ' well.
         If Not IsNumeric(Me.UltraMskPrice.Text) OrElse CDbl(Me.UltraMskPrice.Text) = 0 Then
-            Call Show.ErrorMsgBox("", False, "لطفا  مبلغ را به طور صحيح انتخاب كنيد.")
+            Call DialogDescription.Show.ErrorMsgBox("", False, "لطفا  مبلغ را به طور صحيح انتخاب كنيد.")
             Me.UltraMskPrice.Focus()
             DataValidation = False
             Exit Function
         End If
         If Trim(Me.txtIncrease.Text) = "" Then
-            Call Show.ErrorMsgBox("", False, "لطفا پيشرفت كار را به طور كامل وارد كنيد.")
+            Call DialogDescription.Show.ErrorMsgBox("", False, "لطفا پيشرفت كار را به طور كامل وارد كنيد.")
             Me.txtIncrease.Focus()
             Return False
         End If
@@ -116,7 +116,7 @@ Public Class FrmEditConditions
             ReturnData.Result = True
         Catch ex As Exception
             ReturnData.Result = False
-            Call Show.ErrorMsgBox(ex.Message, True, "بروز خطا در بار گزاري اطلاعات.")
+            Call DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در بار گزاري اطلاعات.")
         Finally
             LoadDateConditions = ReturnData
         End Try

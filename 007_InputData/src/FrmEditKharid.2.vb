@@ -178,7 +178,7 @@ Partial Public Class FrmEditKharid
     End Function
 
 #Region "What will Happen When Button Is Clicked"
-    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAccept.Click
 
         ' Nothing is written until both validations and the confirmation pass.
         If Not StaticDataValidation() Then Exit Sub
@@ -217,7 +217,7 @@ Partial Public Class FrmEditKharid
 
 #End Region
 
-    Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
         Try
             GetSetItem.ForeColor = DesignClass.DefaultForeColorForListViewItem
             GetSetItem.BackColor = DesignClass.DefaultBackColorForListViewItem

@@ -321,24 +321,24 @@ Partial Public Class FrmEditKharid
 
 #End Region
 
-    Private Sub BtnMelkType_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnMelkType_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnMelkType.Click
         Me.ClickBtnMelkType()
         ' Focus moves on only when txtMelkType.Tag is set. With nothing chosen, focus stays on the
         ' button.
         If txtMelkType.Tag IsNot Nothing Then Me.SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnMantaghe_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnMantaghe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnMantaghe.Click
         Me.ClickBtnMantaghe()
         If txtMantaghe.Tag IsNot Nothing Then Me.SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnPersonsProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnPersonsProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnPersonsProperties.Click
         Me.ClickBtnPerson()
         If txtPersons.Tag IsNot Nothing Then Me.SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnClear_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnClear.Click
         Me.ClearData()
     End Sub
 

@@ -43,7 +43,7 @@ Partial Public Class FrmEditKharid
         InActive()
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
         ' Old controls are removed before the facility lists are rebuilt so new lists don't stack
         ' on the previous ones.
         Panel2.Controls.Clear()
@@ -67,7 +67,7 @@ Partial Public Class FrmEditKharid
         Panel4.Dock = DockStyle.Fill
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem7.Click
         ToolStripMenuItem7.Enabled = False
         Panel3.Visible = True
         Panel4.Visible = True
@@ -104,7 +104,7 @@ Partial Public Class FrmEditKharid
         Panel4.Dock = DockStyle.Bottom
     End Sub
 
-    Private Sub ToolStripMenuItem15_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem15_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem15.Click
         Dim lv As ListView
         Try
             ' The target list is the control the context menu was opened on, reached late-bound
@@ -118,7 +118,7 @@ Partial Public Class FrmEditKharid
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem16_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem16_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem16.Click
         Dim lv As ListView
         Try
             lv = CType(sender.Owner.SourceControl, ListView)
@@ -244,7 +244,7 @@ Partial Public Class FrmEditKharid
         Next
     End Function
 
-    Private Sub LVDataMainPic_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LVDataMainPic_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVDataMainPic.DoubleClick
         Try
             Dim lv As ListView = CType(sender, ListView)
             ' SharedPathFile is reset first so a failure before the path is built leaves it empty.

@@ -149,7 +149,7 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
     End Sub
 
 #Region "Events"
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDate.KeyPress, txtDesc.KeyPress, UltraMskInfrastructureMin.KeyPress, UltraMskInfrastructureMax.KeyPress, UltraMskBedRooms.KeyPress, UltraMskPriceMin.KeyPress, UltraMskPriceMax.KeyPress
         ' Enter (character 13) moves focus forward to the next tab stop, including nested
         ' controls, and wraps around after the last one.
         If e.KeyChar = Chr(13) Then
@@ -161,7 +161,7 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
     ''' Any key opens the person picker. Unlike the area and type handlers, focus is not moved
     ''' afterward.
     ''' </summary>
-    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPersons.KeyPress
 
         ClickBtnPerson()
         If Not txtPersons.Tag Is Nothing Then
@@ -173,13 +173,13 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
     ''' Any key opens the area picker. Focus moves on to the property type only when a choice was
     ''' made (Tag set), so the lookups chain one after another.
     ''' </summary>
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ClickBtnMantaghe()
         If Not txtMantaghe.Tag Is Nothing Then
             txtMelkType.Focus()
         End If
     End Sub
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMelkType.KeyPress
         ClickBtnMelkType()
         If Not txtMelkType.Tag Is Nothing Then
             UltraMskBedRooms.Focus()
@@ -189,22 +189,22 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
     ''' Puts "0.00" back into an emptied box so Text is never left empty. StaticDataValidation
     ''' treats that value as missing.
     ''' </summary>
-    Private Sub UltraMskInfrastructureMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskInfrastructureMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskInfrastructureMin.KeyUp
         If UltraMskInfrastructureMin.Text = "" Then
             UltraMskInfrastructureMin.Text = "0.00"
         End If
     End Sub
-    Private Sub UltraMskInfrastructureMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskInfrastructureMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskInfrastructureMax.KeyUp
         If UltraMskInfrastructureMax.Text = "" Then
             UltraMskInfrastructureMax.Text = "0.00"
         End If
     End Sub
-    Private Sub UltraMskPriceMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceMin.KeyUp
         If UltraMskPriceMin.Text = "" Then
             UltraMskPriceMin.Text = "0.00"
         End If
     End Sub
-    Private Sub UltraMskPriceMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceMax.KeyUp
         If UltraMskPriceMax.Text = "" Then
             UltraMskPriceMax.Text = "0.00"
         End If
@@ -213,7 +213,7 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
     ''' Every path re-enables the form and then focuses it. The temporary shared file is deleted
     ''' only when the job neither failed nor was cancelled.
     ''' </summary>
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Try
 
             If (Not (e.Error) Is Nothing) Then
@@ -238,13 +238,13 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
         End Try
         Me.Focus()
     End Sub
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
     End Sub
     ''' <summary>
     ''' Runs on the worker thread. The FileWorker arrives as the argument passed to the worker, and
     ''' it receives both the worker and the event args.
     ''' </summary>
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
         Dim MyWorker As FileWorker = CType(e.Argument, FileWorker)
         MyWorker.CountWords(worker, e)

@@ -123,7 +123,7 @@ Public Class FrmForoshVam
             UpdateUserEditorForVam(GetSetSV.Id, GetSetUserName)
         End If
     End Sub
-    Private Function UpdateUserEditorForVam(ByVal Id As String, ByVal UserEditor) As Object
+    Private Function UpdateUserEditorForVam(ByVal Id As String, ByVal UserEditor As Object) As Object
         Dim Cmd As New SqlClient.SqlCommand
         Dim Cnn As New SqlClient.SqlConnection
         Try

@@ -232,7 +232,7 @@ Public Class FrmJabejaea_Sandogh
             If FindDate.Result And Not FindDate.ResultError Then
                 GhatiDate = FindDate.Obj.DateGhati
             End If
-            If GhatiDate < LVData.SelectedItems(indx).Tag.DateSabt Then
+            If GhatiDate < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(indx).Tag.DateSabt) Then
                 If ActiveUserEditor(LVData.SelectedItems(indx).Tag.Id, GetSetUserName) Then
                     EditJabejaeaVajheSandogh.ShowDialog()
                 Else
@@ -300,7 +300,7 @@ Public Class FrmJabejaea_Sandogh
             If FindDate.Result And Not FindDate.ResultError Then
                 DateGhati = FindDate.Obj.DateGhati
             End If
-            If DateGhati < LVData.SelectedItems(indx).Tag.DateSabt Then
+            If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(indx).Tag.DateSabt) Then
                 Dim ResultDeleteTempTekrariItem As RequireClass.ResultBack.PublicResultBack = ExcuteDelData(LVData.SelectedItems(indx).Tag.Id)
                 If ResultDeleteTempTekrariItem.Result = False Then
                     StrShowError = StrShowError & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(indx).Text & " وجود ندارد." & vbCrLf

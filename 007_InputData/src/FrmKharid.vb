@@ -134,7 +134,7 @@ Public Class FrmKharid
     End Sub
 #End Region
 #Region "Close Form "
-    Private Function UpdateUserEditorForKharidFacilityHome(ByVal Id As String, ByVal UserEditor) As Object
+    Private Function UpdateUserEditorForKharidFacilityHome(ByVal Id As String, ByVal UserEditor As Object) As Object
         Dim CmdTyp As New SqlCommand
         Dim Conn As New SqlConnection
         Try

@@ -229,24 +229,24 @@ Partial Public Class FrmNewKharid
 #Region "Btnها"
 
 
-    Private Sub BtnMelkType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnMelkType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnMelkType.Click
         ClickBtnMelkType()
         ' Focus only moves on when a value was picked (Tag set). Cancelling the picker keeps focus
         ' on the button.
         If txtMelkType.Tag IsNot Nothing Then SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnMantaghe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnMantaghe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnMantaghe.Click
         ClickBtnMantaghe()
         If txtMantaghe.Tag IsNot Nothing Then SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnPersonsProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnPersonsProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersonsProperties.Click
         ClickBtnPerson()
         If txtPersons.Tag IsNot Nothing Then SelectNextControl(sender, True, True, True, True)
     End Sub
 
-    Private Sub BtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClear.Click
         ClearData()
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class FrmNewKharid
 #End Region
 
 #Region "Panel Function"
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         ' The old controls are removed before refilling, so repeated refreshes do not stack list
         ' views in Panel2.
         Panel2.Controls.Clear()
@@ -316,7 +316,7 @@ Partial Public Class FrmNewKharid
     ''' Restores the layout with all panels visible. Item 7 is disabled until another single-panel
     ''' view is chosen.
     ''' </summary>
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
         ToolStripMenuItem7.Enabled = False
         Panel3.Visible = True
         Panel4.Visible = True

@@ -14,7 +14,7 @@ Partial Public Class FrmNewKharid
 
 #Region "   "
 
-    Private Sub ToolStripMenuItem15_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem15_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem15.Click
         Try
             ' Works on whichever ListView opened the context menu, checking every item in it.
             Dim ListView As ListView = CType(sender.Owner.SourceControl, ListView)
@@ -25,7 +25,7 @@ Partial Public Class FrmNewKharid
             DialogDescription.Show.ErrorMsgBox(Err.Number & " : " & Err.Description, True, "بروز خطا در هنگام انجام عمليات .")
         End Try
     End Sub
-    Private Sub ToolStripMenuItem16_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem16_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem16.Click
         Try
             ' Same as the previous handler, but unchecks every item.
             Dim ListView As ListView = CType(sender.Owner.SourceControl, ListView)
@@ -190,7 +190,7 @@ Partial Public Class FrmNewKharid
         Next
     End Function
 
-    Private Sub LVDataMainPic_DoubleClick(sender As System.Object, e As System.EventArgs)
+    Private Sub LVDataMainPic_DoubleClick(sender As System.Object, e As System.EventArgs) Handles LVDataMainPic.DoubleClick
         Try
             Dim LV As ListView = CType(sender, ListView)
             SharedPathFile = ""

@@ -40,7 +40,7 @@ Partial Public Class FrmNewKharid
 #Region " All Keydown Event "
 
 
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDate.KeyPress, txtDesc.KeyPress, UltraMskInfrastructureMin.KeyPress, UltraMskInfrastructureMax.KeyPress, UltraMskBedRooms.KeyPress, UltraMskPriceMin.KeyPress, UltraMskPriceMax.KeyPress
         ' Chr(13) is Enter. Focus moves forward through tab-stop controls, including nested ones,
         ' and wraps from the last control back to the first.
         If e.KeyChar = Chr(13) Then
@@ -48,13 +48,13 @@ Partial Public Class FrmNewKharid
         End If
     End Sub
 
-    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPersons.KeyPress
         ClickBtnPerson()
         If (Me.txtPersons.Tag IsNot Nothing) Then
         End If
     End Sub
 
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ' The lookup runs on any key press, not only Enter. Focus moves on only when the lookup
         ' has set Tag.
         ClickBtnMantaghe()
@@ -63,7 +63,7 @@ Partial Public Class FrmNewKharid
         End If
     End Sub
 
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMelkType.KeyPress
         ' If no property type is chosen, Tag stays Nothing and focus stays on this box.
         ClickBtnMelkType()
         If (Me.txtMelkType.Tag IsNot Nothing) Then
@@ -75,25 +75,25 @@ Partial Public Class FrmNewKharid
     ''' An emptied field is reset to "0.00", so the minimum and maximum fields always hold a number.
     ''' The other three KeyUp handlers below follow the same rule.
     ''' </summary>
-    Private Sub UltraMskInfrastructureMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskInfrastructureMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskInfrastructureMin.KeyUp
         If UltraMskInfrastructureMin.Text = "" Then
             UltraMskInfrastructureMin.Text = "0.00"
         End If
     End Sub
 
-    Private Sub UltraMskInfrastructureMax_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskInfrastructureMax_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskInfrastructureMax.KeyUp
         If UltraMskInfrastructureMax.Text = "" Then
             UltraMskInfrastructureMax.Text = "0.00"
         End If
     End Sub
 
-    Private Sub UltraMskPriceMin_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceMin_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceMin.KeyUp
         If UltraMskPriceMin.Text = "" Then
             UltraMskPriceMin.Text = "0.00"
         End If
     End Sub
 
-    Private Sub UltraMskPriceMax_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceMax_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceMax.KeyUp
         If UltraMskPriceMax.Text = "" Then
             UltraMskPriceMax.Text = "0.00"
         End If
@@ -103,7 +103,7 @@ Partial Public Class FrmNewKharid
 
 #Region " Background_Worker Sent Files Section "
 
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Try
             ' Every branch sets Me.Enabled back to True, so the form never stays disabled after
             ' the job ends.
@@ -131,11 +131,11 @@ Partial Public Class FrmNewKharid
         Me.Focus()
     End Sub
 
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
 
     End Sub
 
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim processor As BackgroundWorker = DirectCast(sender, BackgroundWorker)
         ' e.Argument must be a FileWorker, or DirectCast throws InvalidCastException here on the
         ' worker thread.

@@ -85,7 +85,7 @@ Partial Public Class FrmNewRahn_EjareOrder
 
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
         ' It disables itself once the default layout is back, until the picture-only view is
         ' chosen again.
         ToolStripMenuItem7.Enabled = False

@@ -162,27 +162,27 @@ Partial Public Class FrmNewRahn_EjareOrder
     ''' Puts 0 back into a cleared box. The validation's zero check then rejects it like an empty
     ''' field.
     ''' </summary>
-    Private Sub UltraMskPriceEjareMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceEjareMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceEjareMin.KeyUp
         If UltraMskPriceEjareMin.Text = "" Then
             UltraMskPriceEjareMin.Text = 0
             Exit Sub
         End If
     End Sub
 
-    Private Sub UltraMskPriceRahnMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceRahnMin_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceRahnMin.KeyUp
         If UltraMskPriceRahnMin.Text = "" Then
             UltraMskPriceRahnMin.Text = 0
             Exit Sub
         End If
     End Sub
-    Private Sub UltraMskPriceEjareMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceEjareMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceEjareMax.KeyUp
         If UltraMskPriceEjareMax.Text = "" Then
             UltraMskPriceEjareMax.Text = 0
             Exit Sub
         End If
     End Sub
 
-    Private Sub UltraMskPriceRahnMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UltraMskPriceRahnMax_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPriceRahnMax.KeyUp
         If UltraMskPriceRahnMax.Text = "" Then
             UltraMskPriceRahnMax.Text = 0
             Exit Sub

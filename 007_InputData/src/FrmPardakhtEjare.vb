@@ -337,7 +337,7 @@ Public Class FrmPardakhtEjare
             If ResultBackProfessional.Result = True And ResultBackProfessional.ResultError = False Then
                 DateGhati = ResultBackProfessional.Obj.DateGhati
             End If
-            If DateGhati < LVData.SelectedItems(i).Tag.DateSabt Then
+            If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim ResultBackTerminal As ResultBack.PublicResultBack = Me.ExcuteDelData(LVData.SelectedItems(i).Tag.Id)
                 If ResultBackTerminal.Result = False Then
                     StrMessage = StrMessage & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(i).Text & " وجود ندارد." & vbCrLf

@@ -353,7 +353,7 @@ Public Class FrmPardakhtKarshenas
                 Tid = CStr(R.Obj.DateGhati)
             End If
 
-            If Tid < LVData.SelectedItems.Item(i).Tag.DateSabt = True Then
+            If Tid < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems.Item(i).Tag.DateSabt) = True Then
                 Dim Res1 As PublicResultBack
                 Res1 = Me.ExcuteDelData(LVData.SelectedItems.Item(i).Tag.Id)
                 If Res1.Result = False Then

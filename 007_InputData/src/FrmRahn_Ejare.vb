@@ -134,7 +134,7 @@ Handles LVData.MouseDoubleClick
     End Sub
 
     Private Function UpdateUserEditorForRahnEjare(ByVal Id As String, _
-    ByVal UserEditor)
+    ByVal UserEditor As Object)
         Dim Sq As New SqlCommand
         Dim Sc As New SqlConnection
 

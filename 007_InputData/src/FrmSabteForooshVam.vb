@@ -379,7 +379,7 @@ Public Class FrmSabteForooshVam
             FrmA.GetSetProperties = Me.LVData.SelectedItems(i).Tag
             FrmA.GetSetItem = Me.LVData.SelectedItems.Item(i)
             FrmA.GetSetNewSalId = GetSetNewSalId
-            FrmA.GetSetFormMode = FrmAddEditSabteForooshVam.FormMode.EditMode
+            FrmA.GetSetFormMode = FrmAddEditSabteForooshVam.FormMode.EditeMode
             Dim DateGhatiNo As String = ""
             Dim ResultBackOfFindUserEditorForDateGhati As ResultBack.PublicResultBackProfessional = (New RequireClass.FindItem).FindUserEditorForDateGhati(ConnStr)
             If ResultBackOfFindUserEditorForDateGhati.Result And Not ResultBackOfFindUserEditorForDateGhati.ResultError Then
@@ -804,7 +804,7 @@ Public Class FrmSabteForooshVam
         If FrmQuickSearch Is Nothing Then
             FrmQuickSearch = New FrmQuickSearchByName()
             FrmQuickSearch.GetSetStateSearch = FrmQuickSearchByName.StateRefreshSearch.UpdateTimeSearch
-            FrmQuickSearch.GetSetStrSearchPlus() = GetSetStrSearch
+            FrmQuickSearch.GetSetStrSearchPlus = GetSetStrSearch
             FrmQuickSearch.MSearchKind = FrmQuickSearchByName.SearchOnColumn.Text
             FrmQuickSearch.SetConnStr = ConnStr
             FrmQuickSearch.SetMyParentForm = Me
@@ -820,7 +820,7 @@ Public Class FrmSabteForooshVam
                 FrmQuickSearch.SetConnStr = ConnStr
                 FrmQuickSearch.GetSetStateSearch = FrmQuickSearchByName.StateRefreshSearch.UpdateTimeSearch
                 FrmQuickSearch.MSearchKind = FrmQuickSearchByName.SearchOnColumn.Text
-                FrmQuickSearch.GetSetStrSearchPlus() = GetSetStrSearch
+                FrmQuickSearch.GetSetStrSearchPlus = GetSetStrSearch
                 FrmQuickSearch.SetMyParentForm = Me
                 FrmQuickSearch.ColumnNames = LVData.Columns
                 FrmQuickSearch.DisplayText = Me.Text

@@ -317,7 +317,7 @@ Public Class frmSanad_Moameleh
                 lvi.SubItems.Add(Svitem.Bed)
                 lvi.SubItems.Add(Svitem.Bes)
                 lvi.SubItems.Add(Svitem.Mandeh)
-                If Not Svitem.UserEditor Is System.DBNull.Value Then
+                If Svitem.UserEditor IsNot Nothing AndAlso Not Svitem.UserEditor Is System.DBNull.Value Then
                     lvi.SubItems.Add(Svitem.UserEditor)
                 Else
                     lvi.SubItems.Add("")

@@ -114,7 +114,7 @@ Partial Public Class FrmSearchForosh
     ''' ANDed onto that. The result goes into Me.Tag for the caller. An empty string means no
     ''' filter.
     ''' </summary>
-    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAccept.Click
         Dim NewStr As String = ""
         Dim Str1 As String = CreateAllDynamicSearchFormAllList(ArryOfListView)
         Dim str2 As String = CreateAllDynamicSearchFormAllList(ArryOfListView1)
@@ -162,7 +162,7 @@ Partial Public Class FrmSearchForosh
         End If
 
     End Sub
-    Private Sub BtnMelkType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnMelkType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnMelkType.Click
 
         ClickBtnMelkType()
         ' Focus moves on only when the picker returned a selection. A cancelled pick leaves focus
@@ -171,21 +171,21 @@ Partial Public Class FrmSearchForosh
             Me.SelectNextControl(sender, True, True, True, True)
         End If
     End Sub
-    Private Sub BtnMantaghe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnMantaghe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnMantaghe.Click
         ClickBtnMantaghe()
         If Not txtMantaghe.Tag Is Nothing Then
             Me.SelectNextControl(sender, True, True, True, True)
         End If
 
     End Sub
-    Private Sub BtnPersonsProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnPersonsProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersonsProperties.Click
         ClickBtnPerson()
         If Not txtPersons.Tag Is Nothing Then
             Me.SelectNextControl(sender, True, True, True, True)
         End If
 
     End Sub
-    Private Sub BtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClear.Click
         ClearData()
 
     End Sub
@@ -232,7 +232,7 @@ Partial Public Class FrmSearchForosh
     ''' The old controls are removed before the lists are rebuilt, so stale lists don't stay in
     ''' Panel2.
     ''' </summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Panel2.Controls.Clear()
         RefreshDataDynamicListViewFacility()
     End Sub
@@ -260,7 +260,7 @@ Partial Public Class FrmSearchForosh
         Panel4.Dock = DockStyle.Fill
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
         ToolStripMenuItem7.Enabled = False
         Panel3.Visible = True
         Panel4.Visible = True
@@ -300,7 +300,7 @@ Partial Public Class FrmSearchForosh
         Panel4.Dock = DockStyle.Bottom
     End Sub
 
-    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem15.Click
         Try
 
             ' The menu item's Owner is the context menu strip, and its SourceControl is the
@@ -315,7 +315,7 @@ Partial Public Class FrmSearchForosh
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem16.Click
 
         Try
 
@@ -461,7 +461,7 @@ Partial Public Class FrmSearchForosh
     ''' and opens it through RunOnForms. The name is fixed, so each open overwrites the previous
     ''' file. Any failure falls back to the built-in image preview.
     ''' </summary>
-    Private Sub LVDataMainPic_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LVDataMainPic_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVDataMainPic.DoubleClick
         Try
 
 

@@ -236,7 +236,7 @@ Partial Public Class FrmSearchForosh
 
         Return result
     End Function
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DateRahnEjare1.KeyPress, DateRahnEjare2.KeyPress, UltraMskArea1.KeyPress, UltraMskArea2.KeyPress, UltraMskBedRoom1.KeyPress, UltraMskBedRoom2.KeyPress, UltraMskEstates1.KeyPress, UltraMskEstates2.KeyPress, UltraMskInfrastructure1.KeyPress, UltraMskInfrastructure2.KeyPress, UltraMskOfStates1.KeyPress, UltraMskOfStates2.KeyPress, UltraMskPriceEjareMin.KeyPress, UltraMskPriceEjareMax.KeyPress, UltraVam1.KeyPress, UltraVam2.KeyPress
         ' Enter moves to the next control in tab order. Only tab stops are used, nested controls
         ' are included, and the search wraps past the last control.
         If e.KeyChar = Chr(13) Then
@@ -247,7 +247,7 @@ Partial Public Class FrmSearchForosh
     ''' Any key pressed here runs the lookup. Focus moves on to the land area only when
     ''' txtPersons.Tag is set after the call, which keeps focus here if nothing was chosen.
     ''' </summary>
-    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPersons.KeyPress
         ClickBtnPerson()
         If txtPersons.Tag IsNot Nothing Then
             UltraMskArea1.Focus()
@@ -258,14 +258,14 @@ Partial Public Class FrmSearchForosh
     ''' The lookups form a chain: area, then property type, then persons, then land area. Each step
     ''' runs only when the previous box has a Tag.
     ''' </summary>
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ClickBtnMantaghe()
         If txtMantaghe.Tag IsNot Nothing Then
             txtMelkType.Focus()
         End If
     End Sub
 
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMelkType.KeyPress
         ClickBtnMelkType()
         If txtMelkType.Tag IsNot Nothing Then
             txtPersons.Focus()
@@ -275,7 +275,7 @@ Partial Public Class FrmSearchForosh
     ''' Every path sets Enabled back to True, including the error and cancel paths, and then focus
     ''' is returned to the form.
     ''' </summary>
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Try
             If e.Error IsNot Nothing Then
                 DialogDescription.Show.ErrorMsgBox("Error: " & e.Error.Message, True, "بروز خطا در هنگام تكميل عمليات.")
@@ -300,14 +300,14 @@ Partial Public Class FrmSearchForosh
         End Try
         Me.Focus()
     End Sub
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
     End Sub
 
     ''' <summary>
     ''' e.Argument must be a PicPreview.FileWorker. Anything else makes CType throw, and
     ''' BackgroundWorker then reports that exception in RunWorkerCompleted as e.Error.
     ''' </summary>
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         'Backgroundworker instance
         Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim ImageWorker As PicPreview.FileWorker = CType(e.Argument, PicPreview.FileWorker)

@@ -338,7 +338,7 @@ Partial Public Class FrmSearchForosh
     '---------------------------------------------- 
     '***4*** ""CmbVam_SelectedIndexChanged"" 
     '---------------------------------------------- 
-    Private Sub CmbVam_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbVam_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbVam.SelectedIndexChanged
         ' Every choice clears UltraVam1 so that an earlier amount is not reused. The second box
         ' and Label15 are shown only for the range choice.
         If Me.CmbVam.SelectedItem = CmbVam.Items(0) Then

@@ -324,7 +324,7 @@ Partial Public Class FrmSearchPishForosh
     ''' Enter moves to the next control in tab order (forward, tab stops only, into nested
     ''' containers, wrapping at the end), so keyboard entry can run through the form without Tab.
     ''' </summary>
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DateRahnEjare1.KeyPress, DateRahnEjare2.KeyPress, DateTahvil1.KeyPress, DateTahvil2.KeyPress, UltraMskArea1.KeyPress, UltraMskArea2.KeyPress, UltraMskBedRoom1.KeyPress, UltraMskBedRoom2.KeyPress, UltraMskEstates1.KeyPress, UltraMskEstates2.KeyPress, UltraMskInfrastructure1.KeyPress, UltraMskInfrastructure2.KeyPress, UltraMskOfStates1.KeyPress, UltraMskOfStates2.KeyPress, UltraMskPriceEjareMin.KeyPress, UltraMskPriceEjareMax.KeyPress, UltraVam1.KeyPress, UltraVam2.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(sender, True, True, True, True)
         End If
@@ -336,7 +336,7 @@ Partial Public Class FrmSearchPishForosh
     ''' Any key in this box opens the person lookup. Focus moves on to the first area bound only
     ''' when Tag holds a value after the lookup. Otherwise focus stays here.
     ''' </summary>
-    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPersons.KeyPress
         ClickBtnPerson()
         If (txtPersons.Tag IsNot Nothing) Then
             UltraMskArea1.Focus()
@@ -348,7 +348,7 @@ Partial Public Class FrmSearchPishForosh
     ''' set afterwards. Together the handlers chain region, then property type, then person, then
     ''' area.
     ''' </summary>
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ClickBtnMantaghe()
         If (txtMantaghe.Tag IsNot Nothing) Then
             txtMelkType.Focus()
@@ -358,7 +358,7 @@ Partial Public Class FrmSearchPishForosh
     ''' <summary>
     ''' After the property type lookup sets Tag, focus moves on to the person field.
     ''' </summary>
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMelkType.KeyPress
         ClickBtnMelkType()
         If (txtMelkType.Tag IsNot Nothing) Then
             txtPersons.Focus()
@@ -377,7 +377,7 @@ Partial Public Class FrmSearchPishForosh
     ''' Runs on the UI thread after the worker finishes. Every branch sets Enabled back to True, so
     ''' the form cannot stay locked whether the work failed, was cancelled or succeeded.
     ''' </summary>
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Try
             If Not (e.Error Is Nothing) Then
                 DialogDescription.Show.ErrorMsgBox("Error: " + e.Error.Message, True, "بروز خطا در هنگام تكميل عمليات.")
@@ -405,7 +405,7 @@ Partial Public Class FrmSearchPishForosh
         Me.Focus()
     End Sub
 
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
     End Sub
 
     ''' <summary>
@@ -413,7 +413,7 @@ Partial Public Class FrmSearchPishForosh
     ''' PicPreview.FileWorker, CType throws, and the exception reaches RunWorkerCompleted as
     ''' e.Error.
     ''' </summary>
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim FileWork As PicPreview.FileWorker = CType(e.Argument, PicPreview.FileWorker)
         FileWork.CountWords(worker, e)

@@ -331,7 +331,7 @@ Partial Public Class FrmSearchPishForosh
     ''' Switching the loan mode clears the entered amounts so a value typed for one mode is not
     ''' reused under another. The second box and Label15 are shown only for the between mode.
     ''' </summary>
-    Private Sub CmbVam_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbVam_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbVam.SelectedIndexChanged
         If CmbVam.SelectedItem = CmbVam.Items(0) Then
             UltraVam1.Visible = True
             UltraVam1.Text = ""

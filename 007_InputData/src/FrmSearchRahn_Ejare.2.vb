@@ -209,7 +209,7 @@ Partial Public Class FrmSearchRahn_Ejare
         Return Rslt
     End Function
 
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DateRahnEjare1.KeyPress, DateRahnEjare2.KeyPress, UltraMskArea1.KeyPress, UltraMskArea2.KeyPress, UltraMskBedRoom1.KeyPress, UltraMskBedRoom2.KeyPress, UltraMskEstates1.KeyPress, UltraMskEstates2.KeyPress, UltraMskInfrastructure1.KeyPress, UltraMskInfrastructure2.KeyPress, UltraMskOfStates1.KeyPress, UltraMskOfStates2.KeyPress, UltraMskPriceEjareMin.KeyPress, UltraMskPriceEjareMax.KeyPress, UltraMskPriceRahnMin.KeyPress, UltraMskPriceRahnMax.KeyPress
         ' Enter moves to the next tab stop, descending into containers and wrapping after the last
         ' control.
         If e.KeyChar.Equals(ChrW(13)) Then
@@ -217,7 +217,7 @@ Partial Public Class FrmSearchRahn_Ejare
         End If
     End Sub
 
-    Private Sub txtPersons_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPersons.KeyPress
         ' Any key press opens the picker; focus moves on only when Tag is set afterwards. The
         ' chain runs region, property type, persons, then land area.
         ClickBtnPerson()
@@ -229,7 +229,7 @@ Partial Public Class FrmSearchRahn_Ejare
     End Sub
 
 
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ClickBtnMantaghe()
         If Me.txtMantaghe.Tag IsNot Nothing Then
             Me.txtMelkType.Focus()
@@ -237,7 +237,7 @@ Partial Public Class FrmSearchRahn_Ejare
 
     End Sub
 
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMelkType.KeyPress
         ClickBtnMelkType()
         If Me.txtMelkType.Tag IsNot Nothing Then
             Me.txtPersons.Focus()
@@ -248,7 +248,7 @@ Partial Public Class FrmSearchRahn_Ejare
     ''' <summary>
     ''' Every path sets Enabled back to True and then focuses the form.
     ''' </summary>
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Try
             If Not e.Error Is Nothing Then
                 DialogDescription.Show.ErrorMsgBox("Error: " + e.Error.Message, True, "بروز خطا در هنگام تكميل عمليات.")
@@ -275,10 +275,10 @@ Partial Public Class FrmSearchRahn_Ejare
         Me.Focus()
     End Sub
 
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
     End Sub
 
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
         ' The argument given to RunWorkerAsync must be a FileWorker; otherwise the cast throws and
         ' the error reaches RunWorkerCompleted as e.Error.

@@ -160,14 +160,14 @@ Partial Public Class FrmSearchRahn_EjareOrder
 
     End Function
 
-    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SelectedEvent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DateRahnEjare1.KeyPress, DateRahnEjare2.KeyPress, UltraMskBedRoom1.KeyPress, UltraMskBedRoom2.KeyPress, UltraMskInfrastructure1.KeyPress, UltraMskInfrastructure2.KeyPress, UltraMskPriceEjareMin.KeyPress, UltraMskPriceEjareMax.KeyPress, UltraMskPriceRahnMin.KeyPress, UltraMskPriceRahnMax.KeyPress
         ' Enter moves focus forward to the next tab-stop control, searching nested containers and
         ' wrapping after the last one.
         If e.KeyChar = Chr(13) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
         End If
     End Sub
-    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtPersons_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPersons.KeyPress
         ' Any key runs the person step. Focus moves on to the bedroom range only when
         ' txtPersons.Tag is set afterwards; otherwise it stays here.
         ClickBtnPerson()
@@ -176,7 +176,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
         End If
     End Sub
 
-    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtMantaghe.KeyPress
         ' Focus moves to the property type only when txtMantaghe.Tag is set. This makes the chain
         ' txtMantaghe, txtMelkType, txtPersons, UltraMskBedRoom1.
         ClickBtnMantaghe()
@@ -185,7 +185,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
         End If
     End Sub
 
-    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtMelkType_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtMelkType.KeyPress
         ' Focus moves to txtPersons only when txtMelkType.Tag is set after the step.
         ClickBtnMelkType()
         If txtMelkType.Tag IsNot Nothing Then
@@ -200,7 +200,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
     ''' Every branch sets Enabled back to True, so the form never stays locked after the job ends.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, _
-            ByVal e As RunWorkerCompletedEventArgs)
+            ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
         Try
             If e.Error IsNot Nothing Then
@@ -231,11 +231,11 @@ Partial Public Class FrmSearchRahn_EjareOrder
     End Sub 'BackgroundWorker1_RunWorkerCompleted
 
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, _
-        ByVal e As ProgressChangedEventArgs)
+        ByVal e As ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
 
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, _
-                ByVal e As DoWorkEventArgs)
+                ByVal e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim MyBackgroundWorker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         ' The worker argument must be a PicPreview.FileWorker. Otherwise the cast throws, and
         ' BackgroundWorker passes that exception to RunWorkerCompleted as e.Error.

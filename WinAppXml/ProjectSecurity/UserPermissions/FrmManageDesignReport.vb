@@ -146,31 +146,57 @@ Namespace ProjectSecurity.UserPermissions.Business
                 Next
                 Exit Sub
             End If
+            If mWinGridEx Is Nothing Then Exit Sub
+            ' The grid (late bound: the report grid's type lives above this library) shows the rows of
+            ' its DataSource (a DataTable, DataView or DataSet with DataMember) through its columns.
             Dim Table As DataTable = Nothing
-            If mWinGridEx IsNot Nothing Then
-                Dim Source As Object = Nothing
-                Try
-                    Source = mWinGridEx.DataSource
-                Catch
-                    Source = Nothing
-                End Try
-                If TypeOf Source Is DataTable Then
-                    Table = CType(Source, DataTable)
-                ElseIf TypeOf Source Is DataView Then
-                    Table = CType(Source, DataView).ToTable()
-                ElseIf TypeOf Source Is DataSet AndAlso CType(Source, DataSet).Tables.Count > 0 Then
-                    Table = CType(Source, DataSet).Tables(0)
+            Dim Source As Object = Nothing
+            Dim Member As String = ""
+            Try
+                Source = mWinGridEx.DataSource
+                Member = CStr(If(mWinGridEx.DataMember, ""))
+            Catch
+                Source = Nothing
+            End Try
+            If TypeOf Source Is DataTable Then
+                Table = CType(Source, DataTable)
+            ElseIf TypeOf Source Is DataView Then
+                Table = CType(Source, DataView).ToTable()
+            ElseIf TypeOf Source Is DataSet Then
+                Dim Ds As DataSet = CType(Source, DataSet)
+                If Member <> "" AndAlso Ds.Tables.Contains(Member) Then
+                    Table = Ds.Tables(Member)
+                ElseIf Ds.Tables.Count > 0 Then
+                    Table = Ds.Tables(0)
                 End If
             End If
             If Table Is Nothing Then Exit Sub
-            For Each Col As DataColumn In Table.Columns
-                mHeaders.Add(If(Col.Caption <> "", Col.Caption, Col.ColumnName))
-            Next
+            ' The grid's visible columns, with their captions; all the table's columns when it has none.
+            Dim Fields As New List(Of String)
+            Try
+                For Each Col As Object In mWinGridEx.RootTable.Columns
+                    Dim Field As String = CStr(If(Col.DataMember, ""))
+                    If Field = "" Then Field = CStr(If(Col.Key, ""))
+                    If CBool(Col.Visible) AndAlso Table.Columns.Contains(Field) Then
+                        Fields.Add(Field)
+                        mHeaders.Add(If(CStr(If(Col.Caption, "")) <> "", CStr(Col.Caption), Field))
+                    End If
+                Next
+            Catch
+                Fields.Clear()
+                mHeaders.Clear()
+            End Try
+            If Fields.Count = 0 Then
+                For Each Col As DataColumn In Table.Columns
+                    Fields.Add(Col.ColumnName)
+                    mHeaders.Add(If(Col.Caption <> "", Col.Caption, Col.ColumnName))
+                Next
+            End If
             For Each Row As DataRow In Table.Rows
                 If Row.RowState = DataRowState.Deleted Then Continue For
-                Dim Cells(mHeaders.Count - 1) As String
-                For i As Integer = 0 To mHeaders.Count - 1
-                    Cells(i) = If(IsDBNull(Row(i)), "", CStr(Row(i)))
+                Dim Cells(Fields.Count - 1) As String
+                For i As Integer = 0 To Fields.Count - 1
+                    Cells(i) = If(IsDBNull(Row(Fields(i))), "", CStr(Row(Fields(i))))
                 Next
                 mRows.Add(Cells)
             Next

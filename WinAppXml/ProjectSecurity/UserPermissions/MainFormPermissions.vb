@@ -37,13 +37,15 @@ Namespace ProjectSecurity.UserPermissions.Business
             Return New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
         End Function
 
-        ''' <summary>Reads every menu permission stored for UserName, keyed by menu name.</summary>
-        Public Shared Function ReadPermissions(ByVal UserName As String) As Dictionary(Of String, MenuPermission)
+        ''' <summary>Reads the menu permissions stored for UserName (only MenuName's when given), keyed by menu name.</summary>
+        Public Shared Function ReadPermissions(ByVal UserName As String, Optional ByVal MenuName As String = Nothing) As Dictionary(Of String, MenuPermission)
             Dim Result As New Dictionary(Of String, MenuPermission)(StringComparer.OrdinalIgnoreCase)
             Using Cnn As New SqlConnection(ConnStr())
                 Using Cmd As New SqlCommand("SELECT MenuName, CanShow, CanNew, CanEdit, CanDelete FROM tblUserPermissionsStore " &
-                                            "WHERE UserName = @UserName AND MenuName IS NOT NULL", Cnn)
+                                            "WHERE UserName = @UserName AND MenuName IS NOT NULL" &
+                                            If(MenuName Is Nothing, "", " AND MenuName = @MenuName"), Cnn)
                     Cmd.Parameters.Add("@UserName", SqlDbType.NVarChar, 50).Value = Trim(If(UserName, ""))
+                    If MenuName IsNot Nothing Then Cmd.Parameters.Add("@MenuName", SqlDbType.NVarChar, 100).Value = Trim(MenuName)
                     Cnn.Open()
                     Using Rd As SqlDataReader = Cmd.ExecuteReader()
                         While Rd.Read()
@@ -188,7 +190,7 @@ Namespace ProjectSecurity.UserPermissions.Business
                                                              Optional ByVal DeleteItem As ToolStripItem = Nothing)
             Dim P As MenuPermission = Nothing
             Try
-                If Not ReadPermissions(UserName).TryGetValue(Trim(If(MenuName, "")), P) Then Exit Sub
+                If Not ReadPermissions(UserName, Trim(If(MenuName, ""))).TryGetValue(Trim(If(MenuName, "")), P) Then Exit Sub
             Catch ex As Exception
                 DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام خواندن دسترسي هاي كاربر.")
                 Exit Sub

@@ -1,0 +1,157 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmNewFacility
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim Appearance3 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.txtname = New WinCreatorComponent.BravotroTextBox()
+        Me.BtnCancel = New System.Windows.Forms.Button()
+        Me.BtnAccept = New System.Windows.Forms.Button()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.RdChoice = New System.Windows.Forms.RadioButton()
+        Me.RdList = New System.Windows.Forms.RadioButton()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'UltraGroupBox1
+        '
+        Appearance1.BackColor = System.Drawing.Color.AliceBlue
+        Appearance1.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Appearance1.BorderColor = System.Drawing.Color.Silver
+        Appearance1.BorderColor2 = System.Drawing.Color.Silver
+        Appearance1.BorderColor3DBase = System.Drawing.Color.Silver
+        Me.UltraGroupBox1.Appearance = Appearance1
+        Appearance2.BackColor = System.Drawing.Color.AliceBlue
+        Appearance2.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.ContentAreaAppearance = Appearance2
+        Me.UltraGroupBox1.Controls.Add(Me.txtname)
+        Me.UltraGroupBox1.Controls.Add(Me.BtnCancel)
+        Me.UltraGroupBox1.Controls.Add(Me.BtnAccept)
+        Me.UltraGroupBox1.Controls.Add(Me.Label2)
+        Me.UltraGroupBox1.Controls.Add(Me.RdChoice)
+        Me.UltraGroupBox1.Controls.Add(Me.RdList)
+        Me.UltraGroupBox1.Dock = System.Windows.Forms.DockStyle.Fill
+        Appearance3.BackColor = System.Drawing.Color.AliceBlue
+        Appearance3.BackColor2 = System.Drawing.Color.LightSteelBlue
+        Me.UltraGroupBox1.HeaderAppearance = Appearance3
+        Me.UltraGroupBox1.Location = New System.Drawing.Point(0, 0)
+        Me.UltraGroupBox1.Name = "UltraGroupBox1"
+        Me.UltraGroupBox1.Size = New System.Drawing.Size(317, 100)
+        Me.UltraGroupBox1.TabIndex = 0
+        Me.UltraGroupBox1.ViewStyle = Infragistics.Win.Misc.GroupBoxViewStyle.Office2007
+        '
+        'txtname
+        '
+        Me.txtname.Location = New System.Drawing.Point(18, 13)
+        Me.txtname.MaxLength = 50
+        Me.txtname.Name = "txtname"
+        Me.txtname.Size = New System.Drawing.Size(262, 21)
+        Me.txtname.TabIndex = 1
+        '
+        'BtnCancel
+        '
+        Me.BtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.BtnCancel.Location = New System.Drawing.Point(7, 68)
+        Me.BtnCancel.Name = "BtnCancel"
+        Me.BtnCancel.Size = New System.Drawing.Size(75, 23)
+        Me.BtnCancel.TabIndex = 3
+        Me.BtnCancel.Text = "انصراف"
+        Me.BtnCancel.UseVisualStyleBackColor = True
+        '
+        'BtnAccept
+        '
+        Me.BtnAccept.Location = New System.Drawing.Point(241, 68)
+        Me.BtnAccept.Name = "BtnAccept"
+        Me.BtnAccept.Size = New System.Drawing.Size(75, 23)
+        Me.BtnAccept.TabIndex = 2
+        Me.BtnAccept.Text = "تاييد"
+        Me.BtnAccept.UseVisualStyleBackColor = True
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Location = New System.Drawing.Point(285, 19)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(20, 13)
+        Me.Label2.TabIndex = 0
+        Me.Label2.Text = "نام"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'RdChoice
+        '
+        Me.RdChoice.AutoSize = True
+        Me.RdChoice.BackColor = System.Drawing.Color.Transparent
+        Me.RdChoice.Location = New System.Drawing.Point(200, 40)
+        Me.RdChoice.Name = "RdChoice"
+        Me.RdChoice.Size = New System.Drawing.Size(80, 17)
+        Me.RdChoice.TabIndex = 4
+        Me.RdChoice.Text = "انتخابي"
+        Me.RdChoice.UseVisualStyleBackColor = False
+        '
+        'RdList
+        '
+        Me.RdList.AutoSize = True
+        Me.RdList.BackColor = System.Drawing.Color.Transparent
+        Me.RdList.Checked = True
+        Me.RdList.Location = New System.Drawing.Point(110, 40)
+        Me.RdList.Name = "RdList"
+        Me.RdList.Size = New System.Drawing.Size(80, 17)
+        Me.RdList.TabIndex = 5
+        Me.RdList.TabStop = True
+        Me.RdList.Text = "ليستي"
+        Me.RdList.UseVisualStyleBackColor = False
+        '
+        'FrmNewFacility
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.BtnCancel
+        Me.ClientSize = New System.Drawing.Size(317, 100)
+        Me.Controls.Add(Me.UltraGroupBox1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FrmNewFacility"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = " ثبت اطلاعات امكانات"
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox1.ResumeLayout(False)
+        Me.UltraGroupBox1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtname As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnCancel As System.Windows.Forms.Button
+    Friend WithEvents BtnAccept As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents RdChoice As System.Windows.Forms.RadioButton
+    Friend WithEvents RdList As System.Windows.Forms.RadioButton
+End Class

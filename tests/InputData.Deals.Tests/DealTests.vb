@@ -1,0 +1,137 @@
+Imports Xunit
+Imports InputData
+Imports RequireClass.SaveItem
+
+' Deals (MenuItem0311 ...): the FrmAddEdit... form of a deal saves the deal and its accounting
+' voucher (tblSanad / tblSanadDetails: each party owes its commission on Kol 101 against income on
+' Kol 105, each expert's share is an expense on Kol 103 owed to him on Kol 102); the list form
+' finds it and deletes it with its voucher.
+Public Class DealTests
+
+    Private Shared Function KeyArgs() As KeyEventArgs
+        Return New KeyEventArgs(Keys.D0)
+    End Function
+
+    <Fact>
+    Public Sub PropertySaleIsSavedWithItsVoucherAndDeleted()
+        Dim Listing As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Buyer As PublicPersonsSaveItem = NewPerson("خريدار")
+        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+        Dim Expert2 As PublicKarshenasSaveItem = NewKarshenas()
+        Dim Rate As PublicNerkhKarshenasSaveItem = NewNerkhKarshenas(10)
+        Dim List As FrmSabteForooshMelk = Open(New FrmSabteForooshMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Frm As New FrmAddEditSabteForooshMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List),
+                                                          .GetSetAmlakOperation = RequireClass.CssEnum.ShareCssEnum.AmlakOperation.Forush}
+        Try
+            Open(Frm)
+            SetPicked(Frm, "txtIdForosh", CStr(Listing.Id), Listing)
+            SetPicked(Frm, "txtKharidar", Buyer.FN_LN, Buyer)
+            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+            SetText(Frm, "TxtShomare", UniqueName("ق"))
+            SetText(Frm, "TxtIdRahgiri", "R-" & Listing.Id)
+            SetText(Frm, "UltraMskPriceKol", "5000000000")
+            ' Fixed commission for seller and buyer; the expert by rate: 10% of both.
+            Check(Frm, "CheckForoshandeSabet", True)
+            SetText(Frm, "UltraMskSabetForooshande", "1000000")
+            Check(Frm, "CheckKharidarSabet", True)
+            SetText(Frm, "UltraMskSabetKharidar", "2000000")
+            Check(Frm, "CheckKarshenasNerkh", True)
+            SetPicked(Frm, "txtNerkhKarshenas", "10", Rate)
+            Raise(Frm, "UltraMskSabetForooshande_KeyUp", KeyArgs())
+            Raise(Frm, "UltraMskSabetKharidar_KeyUp", KeyArgs())
+            Assert.Equal(3000000D, CDec(Find(Frm, "UltraMskPriceKolForoshande").Text) + CDec(Find(Frm, "UltraMskPriceKolKharidar").Text))
+            Assert.Equal(300000D, CDec(Find(Frm, "UltraMskPriceNerkhKarshenas").Text))
+            ' A second expert with a fixed share, in the first extra-expert panel.
+            Dim Uc As UcKarshenasCalc = CType(Find(Frm, "UcKarshenasCalc2"), UcKarshenasCalc)
+            Uc.AllowUC = True
+            SetPicked(Uc, "txtKarshenas", Expert2.FN_LN, Expert2)
+            Check(Uc, "CheckKarshenasSabet", True)
+            SetText(Uc, "UltraMskSabetKarshenas", "50000")
+
+            Raise(Frm, "BtnAccept_Click")
+            NoErrors()
+
+            Dim Deal As DataTable = Table("SELECT Id, IdSanad, PriceNerkhSabetForoshande, PriceNerkhKarshenas FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)
+            Assert.Equal(1, Deal.Rows.Count)
+            Dim IdSanad As Object = Deal.Rows(0)("IdSanad")
+            Assert.Equal(New List(Of String) From {"101:1000000:0", "101:2000000:0", "102:0:300000", "102:0:50000", "103:300000:0", "103:50000:0", "105:0:1000000", "105:0:2000000"}, SanadRows(IdSanad))
+            Assert.True(Balanced(IdSanad))
+            Assert.Equal(2, CInt(Scalar("SELECT IdSaleStatus FROM tblFacilityHome WHERE Id = @l", "@l", Listing.Id)))
+            ' Found in the list after a refresh, then deleted with its voucher; the listing is for sale again.
+            Assert.True(List.RefreshData(ConnStr, ""))
+            Dim Itm As ListViewItem = Nothing
+            For Each R As ListViewItem In Lv(List).Items
+                If CType(R.Tag, PublicSabteMelkSaveItem).Id = CDec(Deal.Rows(0)("Id")) Then Itm = R
+            Next
+            Assert.NotNull(Itm)
+            SelectOnly(Lv(List), Itm)
+            ClickMenu(List, "ToolStripMenuItem4")
+            NoErrors()
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)))
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM tblSanadDetails WHERE IdSanad = @s", "@s", IdSanad)))
+            Assert.Equal(1, CInt(Scalar("SELECT IdSaleStatus FROM tblFacilityHome WHERE Id = @l", "@l", Listing.Id)))
+        Finally
+            Frm.Close()
+            List.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PropertyExchangeIsSavedEditedWithItsVoucher()
+        Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+        Dim List As FrmSabteChangeMelk = Open(New FrmSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Frm As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List)}
+        Try
+            Open(Frm)
+            SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
+            SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
+            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+            SetText(Frm, "TxtShomare", UniqueName("م"))
+            SetText(Frm, "TxtIdRahgiri", "X-" & Listing1.Id)
+            SetText(Frm, "UltraMskPriceKol1", "3000000000")
+            SetText(Frm, "UltraMskPriceKol2", "2000000000")
+            CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+            Assert.Equal(1000000000D, CDec(Find(Frm, "UltraMskPriceSub2").Text))
+            Check(Frm, "CheckForoshandeSabet", True)
+            SetText(Frm, "UltraMskSabetForooshande", "700000")
+            Check(Frm, "CheckKharidarSabet", True)
+            SetText(Frm, "UltraMskSabetKharidar", "800000")
+            Check(Frm, "CheckKarshenasSabet", True)
+            SetText(Frm, "UltraMskSabetKarshenas", "100000")
+            Raise(Frm, "BtnAccept_Click")
+            NoErrors()
+
+            Dim Deal As DataTable = Table("SELECT * FROM tblSabteChangeMelk WHERE IdFacilityHome1 = @l", "@l", Listing1.Id)
+            Assert.Equal(1, Deal.Rows.Count)
+            Dim IdSanad As Object = Deal.Rows(0)("IdSanad")
+            Assert.Equal(New List(Of String) From {"101:700000:0", "101:800000:0", "102:0:100000", "103:100000:0", "105:0:700000", "105:0:800000"}, SanadRows(IdSanad))
+            Assert.Equal(1000000000D, CDec(Deal.Rows(0)("PriceSub")))
+
+            ' Edit (FrmAddEditSabteChangeMelk in edit mode, its EditData): the seller's fixed commission changes.
+            Assert.True(List.RefreshData(ConnStr, ""))
+            Dim Itm As ListViewItem = Nothing
+            For Each R As ListViewItem In Lv(List).Items
+                If CDec(CType(R.Tag, PublicSabteChangeMelkSaveItem).Id) = CDec(Deal.Rows(0)("Id")) Then Itm = R
+            Next
+            Assert.NotNull(Itm)
+            Dim Edit As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List),
+                                                              .GetSetProperties = Itm.Tag, .GetSetItem = Itm, .GetSetFormMode = FrmAddEditSabteChangeMelk.FormMode.EditMode}
+            Open(Edit)
+            NoErrors()
+            Assert.Equal(CStr(Listing1.Id), Find(Edit, "txtIdForosh1").Text)
+            Assert.Equal("700000", Find(Edit, "UltraMskSabetForooshande").Text)
+            SetText(Edit, "UltraMskSabetForooshande", "900000")
+            Raise(Edit, "BtnAccept_Click")
+            NoErrors()
+            Assert.Equal(New List(Of String) From {"101:800000:0", "101:900000:0", "102:0:100000", "103:100000:0", "105:0:800000", "105:0:900000"}, SanadRows(IdSanad))
+            Assert.Equal(900000D, CDec(Scalar("SELECT PriceNerkhSabetForoshande FROM tblSabteChangeMelk WHERE Id = @i", "@i", Deal.Rows(0)("Id"))))
+            Edit.Close()
+        Finally
+            Frm.Close()
+            List.Close()
+        End Try
+    End Sub
+
+End Class
