@@ -152,8 +152,10 @@ BEGIN
   SET p_IdSanad = LAST_INSERT_ID();
 END$$
 
--- Rent received from the tenant (FrmNewDaryaftEjare): the cashier is debited, the tenant credited;
--- both rows keep the owner (IdPersonForoshandeMoein) and the tenant (IdPersonKharidarMoein).
+-- Rent received from the tenant (FrmNewDaryaftEjare): the cashier is debited and the owner credited
+-- (the agency holds the rent for him until it is paid on); both rows keep the owner
+-- (IdPersonForoshandeMoein) and the tenant (IdPersonKharidarMoein). The voucher is its own relation
+-- (IdRelationIdSanad), so that FrmSanad_DaryaftPardakhtEjare sums it with the payments that settle it.
 DROP PROCEDURE IF EXISTS InsertDaryaftEjare$$
 CREATE PROCEDURE InsertDaryaftEjare(
     IN p_DateSabt DATETIME, IN p_Description VARCHAR(200), IN p_PriceDaryafti DECIMAL(18,0), IN p_IdCashier DECIMAL(18,0),
@@ -167,8 +169,9 @@ CREATE PROCEDURE InsertDaryaftEjare(
 BEGIN
   DECLARE v_IdSanad BIGINT;
   CALL SanadNew(p_DateSabt, p_IdOperation, NULL, p_Description, p_IdSal, p_MDate, p_SDate, p_UserName, v_IdSanad);
+  UPDATE tblSanad SET IdRelationIdSanad = v_IdSanad WHERE Id = v_IdSanad;
   CALL SanadAddTwoRows(v_IdSanad, p_PriceDaryafti, p_Description, 100, NULL, NULL, p_IdCashier, NULL,
-    101, p_IdPersonKharidarMoein, NULL, NULL, p_IdPersonForoshandeMoein, p_IdPersonKharidarMoein);
+    101, p_IdPersonForoshandeMoein, NULL, NULL, p_IdPersonForoshandeMoein, p_IdPersonKharidarMoein);
   SET p_IdSanadOut = v_IdSanad;
 END$$
 
@@ -187,7 +190,7 @@ BEGIN
   WHERE Id = p_Id;
   DELETE FROM tblSanadDetails WHERE IdSanad = p_Id;
   CALL SanadAddTwoRows(p_Id, p_PriceDaryafti, p_Description, 100, NULL, NULL, p_IdCashier, NULL,
-    101, p_IdPersonKharidarMoein, NULL, NULL, p_IdPersonForoshandeMoein, p_IdPersonKharidarMoein);
+    101, p_IdPersonForoshandeMoein, NULL, NULL, p_IdPersonForoshandeMoein, p_IdPersonKharidarMoein);
 END$$
 
 -- Rent paid on to the owner (FrmNewPardakhtEjare): the owner is debited, the cashier credited; the
@@ -211,11 +214,14 @@ BEGIN
   SET p_IdSanadOut = v_IdSanad;
 END$$
 
--- Payment to an expert (FrmNewPardakhtKarshenas): the expert's account (102) is debited, the cashier credited.
+-- Payment to an expert (FrmNewPardakhtKarshenas): the expert's account (102) is debited for the deal
+-- whose share is paid (so FrmSanad_PardakhtKarshenas shows what is left of it), the cashier credited.
 DROP PROCEDURE IF EXISTS InsertPardakhtKarshenas$$
 CREATE PROCEDURE InsertPardakhtKarshenas(
     IN p_DateSabt DATETIME, IN p_Description VARCHAR(200), IN p_PriceDaryafti DECIMAL(18,0), IN p_IdCashier DECIMAL(18,0),
     IN p_IdKarshenas DECIMAL(18,0), IN p_IdOperation DECIMAL(18,0),
+    IN p_IdSabteMelk DECIMAL(18,0), IN p_IdSabteChangeMelk DECIMAL(18,0), IN p_IdSabtePhone DECIMAL(18,0), IN p_IdSabteVam DECIMAL(18,0),
+    IN p_IdSabteSarGhofli DECIMAL(18,0), IN p_IdSabtePishForoosh DECIMAL(18,0), IN p_IdSabteRahnEjare DECIMAL(18,0),
     IN p_IdSal VARCHAR(50),
     IN p_MDate DATETIME,
     IN p_SDate VARCHAR(10),
@@ -227,6 +233,9 @@ BEGIN
   CALL SanadNew(p_DateSabt, p_IdOperation, NULL, p_Description, p_IdSal, p_MDate, p_SDate, p_UserName, v_IdSanad);
   CALL SanadAddTwoRows(v_IdSanad, p_PriceDaryafti, p_Description, 102, NULL, p_IdKarshenas, NULL, NULL,
     100, NULL, p_IdKarshenas, p_IdCashier, NULL, NULL);
+  UPDATE tblSanadDetails SET IdSabteMelk = p_IdSabteMelk, IdSabteChangeMelk = p_IdSabteChangeMelk, IdSabtePhone = p_IdSabtePhone,
+    IdSabteVam = p_IdSabteVam, IdSabteSarGhofli = p_IdSabteSarGhofli, IdSabtePishForoosh = p_IdSabtePishForoosh, IdSabteRahnEjare = p_IdSabteRahnEjare
+  WHERE IdSanad = v_IdSanad AND IdKol = 102;
   SET p_IdSanadOut = v_IdSanad;
 END$$
 

@@ -33,6 +33,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
             Sv.Foroshande1.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             Sv.Foroshande1.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             Sv.Foroshande1.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            Sv.Foroshande1.Persons.Mobil = Sv1.Persons.Mobil
 
             Sv.Foroshande2.Id = Sv2.Id
             Sv.Foroshande2.AddressMelk = Sv2.AddressMelk
@@ -44,6 +45,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
             Sv.Foroshande2.Persons.TelNumber1 = Sv2.Persons.TelNumber1
             Sv.Foroshande2.Persons.TelNumber2 = Sv2.Persons.TelNumber2
             Sv.Foroshande2.Persons.FaxNumber = Sv2.Persons.FaxNumber
+            Sv.Foroshande2.Persons.Mobil = Sv2.Persons.Mobil
 
             Sv.Karshenas.Id = Sv3.Id
             Sv.Karshenas.Name = Sv3.Name
@@ -67,12 +69,12 @@ Partial Public Class FrmAddEditSabteChangeMelk
             Else
                 Sv.NerkhForoshande.Id = Nothing
                 Sv.NerkhForoshande.Name = ""
-                Sv.PriceNerkhForoshande = Nothing
+                Sv.PriceNerkhForoshande = 0
             End If
             If CheckForoshandeSabet.Checked = True Then
                 Sv.PriceNerkhSabetForoshande = Trim(UltraMskSabetForooshande.Text)
             Else
-                Sv.PriceNerkhSabetForoshande = Nothing
+                Sv.PriceNerkhSabetForoshande = 0
             End If
 
             If CheckKharidarNerkh.Checked = True Then
@@ -82,12 +84,12 @@ Partial Public Class FrmAddEditSabteChangeMelk
             Else
                 Sv.NerkhKharidar.Id = Nothing
                 Sv.NerkhKharidar.Name = ""
-                Sv.PriceNerkhKharidar = Nothing
+                Sv.PriceNerkhKharidar = 0
             End If
             If CheckKharidarSabet.Checked = True Then
                 Sv.PriceNerkhSabetKharidar = Trim(UltraMskSabetKharidar.Text)
             Else
-                Sv.PriceNerkhSabetKharidar = Nothing
+                Sv.PriceNerkhSabetKharidar = 0
             End If
 
             If CheckKarshenasNerkh.Checked = True Then
@@ -99,12 +101,12 @@ Partial Public Class FrmAddEditSabteChangeMelk
             Else
                 Sv.NerkhKarshenas.Id = Nothing
                 Sv.NerkhKarshenas.Name = ""
-                Sv.PriceNerkhKarshenas = Nothing
+                Sv.PriceNerkhKarshenas = 0
             End If
             If CheckKarshenasSabet.Checked = True Then
                 Sv.PriceNerkhSabetKarshenas = Trim(UltraMskSabetKarshenas.Text)
             Else
-                Sv.PriceNerkhSabetKarshenas = Nothing
+                Sv.PriceNerkhSabetKarshenas = 0
             End If
 
             ' Net amount is the total price minus the loan, for example 500000000 - 200000000 =

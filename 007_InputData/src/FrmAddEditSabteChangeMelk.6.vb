@@ -313,16 +313,17 @@ Partial Public Class FrmAddEditSabteChangeMelk
     Public Function UpdateDirectItem(ByVal Item As ListViewItem, ByVal Sv1 As SaveItem.PublicFacilityHomeStaticSaveItem, ByVal Sv2 As SaveItem.PublicFacilityHomeStaticSaveItem, ByVal Sv3 As SaveItem.PublicKarshenasSaveItem) As Boolean
         Try
             If Item Is Nothing Then Return False
+            ' The list form opens the edit without GetSetLst: the row's own list is the one.
+            If Lst Is Nothing Then Lst = Item.ListView
             Dim Old As SaveItem.PublicSabteChangeMelkSaveItem = Item.Tag
             Dim KeepText As String = Item.Text
             Dim Index As Integer = Item.Index
             ' AddDirectItem builds the new row at the end of the list; it then takes the old row's place.
+            IdSanad = Old.IdSanad
             Dim Count As Integer = Lst.Items.Count
             If Not AddDirectItem(Old.Id, Sv1, Sv2, Sv3) OrElse Lst.Items.Count <> Count + 1 Then Return False
             Dim NewItem As ListViewItem = Lst.Items(Lst.Items.Count - 1)
             Dim Sv As SaveItem.PublicSabteChangeMelkSaveItem = NewItem.Tag
-            Sv.IdSanad = Old.IdSanad
-            NewItem.SubItems(1).Text = CStr(Old.IdSanad)
             Lst.Items.Remove(NewItem)
             Item.SubItems.Clear()
             Item.Text = KeepText

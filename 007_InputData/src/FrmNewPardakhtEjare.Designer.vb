@@ -20,12 +20,12 @@ Partial Class FrmNewPardakhtEjare
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.LblDaryaftEjare = New System.Windows.Forms.Label
-        Me.txtDaryaftEjare = New WinCreatorComponent.BravotroTextBox(Me.components)
-        Me.BtnDaryaftEjare = New System.Windows.Forms.Button
         Me.LblMalek = New System.Windows.Forms.Label
         Me.txtMalek = New WinCreatorComponent.BravotroTextBox(Me.components)
         Me.BtnMalek = New System.Windows.Forms.Button
+        Me.LblDaryaftEjare = New System.Windows.Forms.Label
+        Me.txtDaryaftEjare = New WinCreatorComponent.BravotroTextBox(Me.components)
+        Me.BtnDaryaftEjare = New System.Windows.Forms.Button
         Me.LblCashier = New System.Windows.Forms.Label
         Me.txtCashier = New WinCreatorComponent.BravotroTextBox(Me.components)
         Me.BtnCashier = New System.Windows.Forms.Button
@@ -39,55 +39,55 @@ Partial Class FrmNewPardakhtEjare
         Me.BtnCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'LblDaryaftEjare
-        '
-        Me.LblDaryaftEjare.Location = New System.Drawing.Point(262, 15)
-        Me.LblDaryaftEjare.Name = "LblDaryaftEjare"
-        Me.LblDaryaftEjare.Size = New System.Drawing.Size(110, 17)
-        Me.LblDaryaftEjare.Text = "اجاره دريافتي"
-        '
-        'txtDaryaftEjare
-        '
-        Me.txtDaryaftEjare.Location = New System.Drawing.Point(40, 12)
-        Me.txtDaryaftEjare.Name = "txtDaryaftEjare"
-        Me.txtDaryaftEjare.ReadOnly = True
-        Me.txtDaryaftEjare.Size = New System.Drawing.Size(216, 21)
-        Me.txtDaryaftEjare.TabIndex = 0
-        Me.txtDaryaftEjare.TabStop = False
-        '
-        'BtnDaryaftEjare
-        '
-        Me.BtnDaryaftEjare.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.BtnDaryaftEjare.Location = New System.Drawing.Point(14, 11)
-        Me.BtnDaryaftEjare.Name = "BtnDaryaftEjare"
-        Me.BtnDaryaftEjare.Size = New System.Drawing.Size(24, 23)
-        Me.BtnDaryaftEjare.TabIndex = 1
-        Me.BtnDaryaftEjare.Text = "..."
-        '
         'LblMalek
         '
-        Me.LblMalek.Location = New System.Drawing.Point(262, 43)
+        Me.LblMalek.Location = New System.Drawing.Point(262, 15)
         Me.LblMalek.Name = "LblMalek"
         Me.LblMalek.Size = New System.Drawing.Size(110, 17)
         Me.LblMalek.Text = "مالك"
         '
         'txtMalek
         '
-        Me.txtMalek.Location = New System.Drawing.Point(40, 40)
+        Me.txtMalek.Location = New System.Drawing.Point(40, 12)
         Me.txtMalek.Name = "txtMalek"
         Me.txtMalek.ReadOnly = True
         Me.txtMalek.Size = New System.Drawing.Size(216, 21)
-        Me.txtMalek.TabIndex = 2
+        Me.txtMalek.TabIndex = 0
         Me.txtMalek.TabStop = False
         '
         'BtnMalek
         '
         Me.BtnMalek.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.BtnMalek.Location = New System.Drawing.Point(14, 39)
+        Me.BtnMalek.Location = New System.Drawing.Point(14, 11)
         Me.BtnMalek.Name = "BtnMalek"
         Me.BtnMalek.Size = New System.Drawing.Size(24, 23)
-        Me.BtnMalek.TabIndex = 3
+        Me.BtnMalek.TabIndex = 1
         Me.BtnMalek.Text = "..."
+        '
+        'LblDaryaftEjare
+        '
+        Me.LblDaryaftEjare.Location = New System.Drawing.Point(262, 43)
+        Me.LblDaryaftEjare.Name = "LblDaryaftEjare"
+        Me.LblDaryaftEjare.Size = New System.Drawing.Size(110, 17)
+        Me.LblDaryaftEjare.Text = "اجاره دريافتي"
+        '
+        'txtDaryaftEjare
+        '
+        Me.txtDaryaftEjare.Location = New System.Drawing.Point(40, 40)
+        Me.txtDaryaftEjare.Name = "txtDaryaftEjare"
+        Me.txtDaryaftEjare.ReadOnly = True
+        Me.txtDaryaftEjare.Size = New System.Drawing.Size(216, 21)
+        Me.txtDaryaftEjare.TabIndex = 2
+        Me.txtDaryaftEjare.TabStop = False
+        '
+        'BtnDaryaftEjare
+        '
+        Me.BtnDaryaftEjare.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnDaryaftEjare.Location = New System.Drawing.Point(14, 39)
+        Me.BtnDaryaftEjare.Name = "BtnDaryaftEjare"
+        Me.BtnDaryaftEjare.Size = New System.Drawing.Size(24, 23)
+        Me.BtnDaryaftEjare.TabIndex = 3
+        Me.BtnDaryaftEjare.Text = "..."
         '
         'LblCashier
         '
@@ -187,12 +187,12 @@ Partial Class FrmNewPardakhtEjare
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.BtnCancel
         Me.ClientSize = New System.Drawing.Size(386, 241)
-        Me.Controls.Add(Me.LblDaryaftEjare)
-        Me.Controls.Add(Me.txtDaryaftEjare)
-        Me.Controls.Add(Me.BtnDaryaftEjare)
         Me.Controls.Add(Me.LblMalek)
         Me.Controls.Add(Me.txtMalek)
         Me.Controls.Add(Me.BtnMalek)
+        Me.Controls.Add(Me.LblDaryaftEjare)
+        Me.Controls.Add(Me.txtDaryaftEjare)
+        Me.Controls.Add(Me.BtnDaryaftEjare)
         Me.Controls.Add(Me.LblCashier)
         Me.Controls.Add(Me.txtCashier)
         Me.Controls.Add(Me.BtnCashier)
@@ -218,12 +218,12 @@ Partial Class FrmNewPardakhtEjare
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents LblDaryaftEjare As System.Windows.Forms.Label
-    Friend WithEvents txtDaryaftEjare As WinCreatorComponent.BravotroTextBox
-    Friend WithEvents BtnDaryaftEjare As System.Windows.Forms.Button
     Friend WithEvents LblMalek As System.Windows.Forms.Label
     Friend WithEvents txtMalek As WinCreatorComponent.BravotroTextBox
     Friend WithEvents BtnMalek As System.Windows.Forms.Button
+    Friend WithEvents LblDaryaftEjare As System.Windows.Forms.Label
+    Friend WithEvents txtDaryaftEjare As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnDaryaftEjare As System.Windows.Forms.Button
     Friend WithEvents LblCashier As System.Windows.Forms.Label
     Friend WithEvents txtCashier As WinCreatorComponent.BravotroTextBox
     Friend WithEvents BtnCashier As System.Windows.Forms.Button

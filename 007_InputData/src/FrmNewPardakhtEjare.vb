@@ -1,8 +1,8 @@
 Imports RequireClass
 
 ''' <summary>
-''' Rent paid on to the owner (operation 9, FrmPardakhtEjare's list): the rent received that it
-''' settles is picked; the owner is debited and the cashier credited (InsertPardakhtEjare).
+''' Rent paid on to the owner (operation 9, FrmPardakhtEjare's list): the owner's rent received that
+''' it settles is picked; the owner is debited and the cashier credited (InsertPardakhtEjare).
 ''' </summary>
 Public Class FrmNewPardakhtEjare
     Private ConnStr As String = ""
@@ -43,23 +43,41 @@ Public Class FrmNewPardakhtEjare
         txtDate.Text = New ClassDateTime().GetshamsiHistory(Date.Now.ToShortDateString)
     End Sub
 
-    Private Sub BtnDaryaftEjare_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnDaryaftEjare.Click
-        Dim S As SaveItem.PublicDaryaftEjareSaveItem = PickDaryaftEjare(txtDaryaftEjare, UserName, NewSalId)
-        If S IsNot Nothing Then
-            If (New FindItem).FindInSanadForDaryaft_PardakhtEjare(ConnStr, S.Id) Then
-                DialogDescription.Show.InfoMsgBox("اين اجاره قبلا به مالك پرداخت شده است.")
-                txtDaryaftEjare.Text = ""
-                txtDaryaftEjare.Tag = Nothing
-                Exit Sub
-            End If
-            txtMalek.Text = CStr(S.Malek.FN_LN)
-            txtMalek.Tag = S.Malek
-            UltraMskPrice.Text = S.PriceDaryafti.ToString
+    Private Sub BtnMalek_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnMalek.Click
+        Dim Before As Object = txtMalek.Tag
+        PickPersons(txtMalek, UserName, NewSalId)
+        If txtMalek.Tag IsNot Before Then
+            txtDaryaftEjare.Text = ""
+            txtDaryaftEjare.Tag = Nothing
         End If
     End Sub
 
-    Private Sub BtnMalek_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnMalek.Click
-        PickPersons(txtMalek, UserName, NewSalId)
+    ''' <summary>
+    ''' The owner's rent received and not yet paid on (FrmSanad_DaryaftPardakhtEjare sums each rent
+    ''' received, operation 8, with the payments that settle it, operation 9); its rest is the amount.
+    ''' </summary>
+    Private Sub BtnDaryaftEjare_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnDaryaftEjare.Click
+        If txtMalek.Tag Is Nothing Then
+            DialogDescription.Show.ErrorMsgBox("", False, "لطفا ابتدا مالك را انتخاب كنيد.")
+            BtnMalek.Focus()
+            Exit Sub
+        End If
+        Dim Frm As New FrmSanad_DaryaftPardakhtEjare
+        Frm.ISDoubleClickOrEnter = True
+        Frm.GetSetUserName = UserName
+        Frm.GetSetNewSalId = NewSalId
+        Frm.GetSetIdPersons = CDec(txtMalek.Tag.Id)
+        Frm.GetSetIdOperationForms1 = OperationSoftWare.ArrOfOperationSoftWare(8).Id
+        Frm.GetSetIdOperationForms2 = OperationSoftWare.ArrOfOperationSoftWare(9).Id
+        Frm.GetSetSV = CType(txtDaryaftEjare.Tag, SaveItem.PublicSanad_DaryaftPardakhtEjareSaveItem)
+        Frm.ShowDialog()
+        If Frm.Tag Is Nothing Then Exit Sub
+        Dim ItemC As ListView.SelectedListViewItemCollection = CType(Frm.Tag, ListView.SelectedListViewItemCollection)
+        If ItemC.Count = 0 Then Exit Sub
+        Dim S As SaveItem.PublicSanad_DaryaftPardakhtEjareSaveItem = ItemC(0).Tag
+        txtDaryaftEjare.Text = S.MoameleType & " " & CStr(S.IdRelationIdSanad) & " - " & CStr(S.PersonKharidarMoein.FN_LN)
+        txtDaryaftEjare.Tag = S
+        UltraMskPrice.Text = CStr(S.Mandeh)
     End Sub
 
     Private Sub BtnCashier_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnCashier.Click
@@ -67,7 +85,7 @@ Public Class FrmNewPardakhtEjare
     End Sub
 
     Public Function AddData() As ResultBack.PublicResultBackProfessional
-        Dim Daryaft As SaveItem.PublicDaryaftEjareSaveItem = txtDaryaftEjare.Tag
+        Dim Daryaft As SaveItem.PublicSanad_DaryaftPardakhtEjareSaveItem = txtDaryaftEjare.Tag
         Dim Desc As String = Trim(txtDesc.Text)
         If Desc = "" Then Desc = "پرداخت اجاره به " & txtMalek.Text
         Return ExecSanad(ConnStr, "InsertPardakhtEjare", UserName, NewSalId, True, _
@@ -76,8 +94,8 @@ Public Class FrmNewPardakhtEjare
             P("@PriceDaryafti", SqlDbType.Decimal, PriceOf(UltraMskPrice)), _
             P("@IdCashier", SqlDbType.Decimal, txtCashier.Tag.Id), _
             P("@IdPersonForoshandeMoein", SqlDbType.Decimal, txtMalek.Tag.Id), _
-            P("@IdPersonKharidarMoein", SqlDbType.Decimal, If(Daryaft Is Nothing, Nothing, Daryaft.Mostajer.Id)), _
-            P("@IdRelationIdSanad", SqlDbType.Decimal, If(Daryaft Is Nothing, Nothing, CObj(Daryaft.Id))), _
+            P("@IdPersonKharidarMoein", SqlDbType.Decimal, Daryaft.PersonKharidarMoein.Id), _
+            P("@IdRelationIdSanad", SqlDbType.Decimal, Daryaft.IdRelationIdSanad), _
             P("@IdOperation", SqlDbType.Decimal, OperationSoftWare.ArrOfOperationSoftWare(9).Id))
     End Function
 
@@ -87,14 +105,17 @@ Public Class FrmNewPardakhtEjare
             Exit Sub
         End If
         If Not ValidDateAndPrice(txtDate, UltraMskPrice, NewSalId, ConnStr) Then Exit Sub
+        If PriceOf(UltraMskPrice) > CDec(txtDaryaftEjare.Tag.Mandeh) Then
+            DialogDescription.Show.ErrorMsgBox("", False, "مبلغ پرداختي بايد كوچكتر يا مساوي مانده اجاره دريافتي باشد.")
+            UltraMskPrice.Focus()
+            Exit Sub
+        End If
         Dim Rs As ResultBack.PublicResultBackProfessional = AddData()
         If Rs.Result And Not Rs.ResultError Then
             DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
             RefreshOwner(Lst, ConnStr)
             txtDaryaftEjare.Text = ""
             txtDaryaftEjare.Tag = Nothing
-            txtMalek.Text = ""
-            txtMalek.Tag = Nothing
             UltraMskPrice.Text = "0"
             txtDesc.Text = ""
         End If

@@ -23,6 +23,9 @@ Partial Class FrmNewPardakhtKarshenas
         Me.LblKarshenas = New System.Windows.Forms.Label
         Me.txtKarshenas = New WinCreatorComponent.BravotroTextBox(Me.components)
         Me.BtnKarshenas = New System.Windows.Forms.Button
+        Me.LblMoameleh = New System.Windows.Forms.Label
+        Me.txtMoameleh = New WinCreatorComponent.BravotroTextBox(Me.components)
+        Me.BtnMoameleh = New System.Windows.Forms.Button
         Me.LblCashier = New System.Windows.Forms.Label
         Me.txtCashier = New WinCreatorComponent.BravotroTextBox(Me.components)
         Me.BtnCashier = New System.Windows.Forms.Button
@@ -61,50 +64,75 @@ Partial Class FrmNewPardakhtKarshenas
         Me.BtnKarshenas.TabIndex = 1
         Me.BtnKarshenas.Text = "..."
         '
+        'LblMoameleh
+        '
+        Me.LblMoameleh.Location = New System.Drawing.Point(262, 43)
+        Me.LblMoameleh.Name = "LblMoameleh"
+        Me.LblMoameleh.Size = New System.Drawing.Size(110, 17)
+        Me.LblMoameleh.Text = "معامله"
+        '
+        'txtMoameleh
+        '
+        Me.txtMoameleh.Location = New System.Drawing.Point(40, 40)
+        Me.txtMoameleh.Name = "txtMoameleh"
+        Me.txtMoameleh.ReadOnly = True
+        Me.txtMoameleh.Size = New System.Drawing.Size(216, 21)
+        Me.txtMoameleh.TabIndex = 2
+        Me.txtMoameleh.TabStop = False
+        '
+        'BtnMoameleh
+        '
+        Me.BtnMoameleh.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.BtnMoameleh.Location = New System.Drawing.Point(14, 39)
+        Me.BtnMoameleh.Name = "BtnMoameleh"
+        Me.BtnMoameleh.Size = New System.Drawing.Size(24, 23)
+        Me.BtnMoameleh.TabIndex = 3
+        Me.BtnMoameleh.Text = "..."
+        '
         'LblCashier
         '
-        Me.LblCashier.Location = New System.Drawing.Point(262, 43)
+        Me.LblCashier.Location = New System.Drawing.Point(262, 71)
         Me.LblCashier.Name = "LblCashier"
         Me.LblCashier.Size = New System.Drawing.Size(110, 17)
         Me.LblCashier.Text = "صندوق"
         '
         'txtCashier
         '
-        Me.txtCashier.Location = New System.Drawing.Point(40, 40)
+        Me.txtCashier.Location = New System.Drawing.Point(40, 68)
         Me.txtCashier.Name = "txtCashier"
         Me.txtCashier.ReadOnly = True
         Me.txtCashier.Size = New System.Drawing.Size(216, 21)
-        Me.txtCashier.TabIndex = 2
+        Me.txtCashier.TabIndex = 4
         Me.txtCashier.TabStop = False
         '
         'BtnCashier
         '
         Me.BtnCashier.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.BtnCashier.Location = New System.Drawing.Point(14, 39)
+        Me.BtnCashier.Location = New System.Drawing.Point(14, 67)
         Me.BtnCashier.Name = "BtnCashier"
         Me.BtnCashier.Size = New System.Drawing.Size(24, 23)
-        Me.BtnCashier.TabIndex = 3
+        Me.BtnCashier.TabIndex = 5
         Me.BtnCashier.Text = "..."
         '
         'LblDate
         '
-        Me.LblDate.Location = New System.Drawing.Point(262, 71)
+        Me.LblDate.Location = New System.Drawing.Point(262, 99)
         Me.LblDate.Name = "LblDate"
         Me.LblDate.Size = New System.Drawing.Size(110, 17)
         Me.LblDate.Text = "تاريخ"
         '
         'txtDate
         '
-        Me.txtDate.Location = New System.Drawing.Point(156, 68)
+        Me.txtDate.Location = New System.Drawing.Point(156, 96)
         Me.txtDate.Mask = "0000/00/00"
         Me.txtDate.Name = "txtDate"
         Me.txtDate.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.txtDate.Size = New System.Drawing.Size(100, 21)
-        Me.txtDate.TabIndex = 4
+        Me.txtDate.TabIndex = 6
         '
         'LblPrice
         '
-        Me.LblPrice.Location = New System.Drawing.Point(262, 99)
+        Me.LblPrice.Location = New System.Drawing.Point(262, 127)
         Me.LblPrice.Name = "LblPrice"
         Me.LblPrice.Size = New System.Drawing.Size(110, 17)
         Me.LblPrice.Text = "مبلغ پرداختي"
@@ -113,43 +141,43 @@ Partial Class FrmNewPardakhtKarshenas
         '
         Me.UltraMskPrice.EditAs = Infragistics.Win.UltraWinMaskedEdit.EditAsType.UseSpecifiedMask
         Me.UltraMskPrice.InputMask = "n,nnn,nnn,nnn,nnn,nnn"
-        Me.UltraMskPrice.Location = New System.Drawing.Point(116, 96)
+        Me.UltraMskPrice.Location = New System.Drawing.Point(116, 124)
         Me.UltraMskPrice.Name = "UltraMskPrice"
         Me.UltraMskPrice.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.UltraMskPrice.Size = New System.Drawing.Size(140, 21)
-        Me.UltraMskPrice.TabIndex = 5
+        Me.UltraMskPrice.TabIndex = 7
         Me.UltraMskPrice.Text = "0"
         '
         'LblDesc
         '
-        Me.LblDesc.Location = New System.Drawing.Point(262, 127)
+        Me.LblDesc.Location = New System.Drawing.Point(262, 155)
         Me.LblDesc.Name = "LblDesc"
         Me.LblDesc.Size = New System.Drawing.Size(110, 17)
         Me.LblDesc.Text = "توضيحات"
         '
         'txtDesc
         '
-        Me.txtDesc.Location = New System.Drawing.Point(14, 124)
+        Me.txtDesc.Location = New System.Drawing.Point(14, 152)
         Me.txtDesc.MaxLength = 200
         Me.txtDesc.Multiline = True
         Me.txtDesc.Name = "txtDesc"
         Me.txtDesc.Size = New System.Drawing.Size(242, 42)
-        Me.txtDesc.TabIndex = 6
+        Me.txtDesc.TabIndex = 8
         '
         'BtnAccept
         '
-        Me.BtnAccept.Location = New System.Drawing.Point(196, 177)
+        Me.BtnAccept.Location = New System.Drawing.Point(196, 205)
         Me.BtnAccept.Name = "BtnAccept"
         Me.BtnAccept.Size = New System.Drawing.Size(80, 25)
-        Me.BtnAccept.TabIndex = 7
+        Me.BtnAccept.TabIndex = 9
         Me.BtnAccept.Text = "ثبت"
         '
         'BtnCancel
         '
-        Me.BtnCancel.Location = New System.Drawing.Point(110, 177)
+        Me.BtnCancel.Location = New System.Drawing.Point(110, 205)
         Me.BtnCancel.Name = "BtnCancel"
         Me.BtnCancel.Size = New System.Drawing.Size(80, 25)
-        Me.BtnCancel.TabIndex = 8
+        Me.BtnCancel.TabIndex = 10
         Me.BtnCancel.Text = "انصراف"
         '
         'FrmNewPardakhtKarshenas
@@ -158,10 +186,13 @@ Partial Class FrmNewPardakhtKarshenas
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.BtnCancel
-        Me.ClientSize = New System.Drawing.Size(386, 213)
+        Me.ClientSize = New System.Drawing.Size(386, 241)
         Me.Controls.Add(Me.LblKarshenas)
         Me.Controls.Add(Me.txtKarshenas)
         Me.Controls.Add(Me.BtnKarshenas)
+        Me.Controls.Add(Me.LblMoameleh)
+        Me.Controls.Add(Me.txtMoameleh)
+        Me.Controls.Add(Me.BtnMoameleh)
         Me.Controls.Add(Me.LblCashier)
         Me.Controls.Add(Me.txtCashier)
         Me.Controls.Add(Me.BtnCashier)
@@ -190,6 +221,9 @@ Partial Class FrmNewPardakhtKarshenas
     Friend WithEvents LblKarshenas As System.Windows.Forms.Label
     Friend WithEvents txtKarshenas As WinCreatorComponent.BravotroTextBox
     Friend WithEvents BtnKarshenas As System.Windows.Forms.Button
+    Friend WithEvents LblMoameleh As System.Windows.Forms.Label
+    Friend WithEvents txtMoameleh As WinCreatorComponent.BravotroTextBox
+    Friend WithEvents BtnMoameleh As System.Windows.Forms.Button
     Friend WithEvents LblCashier As System.Windows.Forms.Label
     Friend WithEvents txtCashier As WinCreatorComponent.BravotroTextBox
     Friend WithEvents BtnCashier As System.Windows.Forms.Button

@@ -220,7 +220,7 @@ Public Class FrmSanad_DaryaftPardakhtEjare
                 lstItm.SubItems.Add(FSItem.Bes)
                 lstItm.SubItems.Add(FSItem.Bed)
                 lstItm.SubItems.Add(FSItem.Mandeh)
-                If Not FSItem.UserEditor Is System.DBNull.Value Then
+                If FSItem.UserEditor IsNot Nothing AndAlso Not FSItem.UserEditor Is System.DBNull.Value Then
                     lstItm.SubItems.Add(FSItem.UserEditor)
                 Else
                     lstItm.SubItems.Add("")

@@ -266,7 +266,7 @@ Public Class FrmSanad_PardakhtKarshenas
                 Item.SubItems.Add(S1.Bes)
                 Item.SubItems.Add(S1.Bed)
                 Item.SubItems.Add(S1.Mandeh)
-                If S1.UserEditor Is System.DBNull.Value Then
+                If S1.UserEditor Is Nothing OrElse S1.UserEditor Is System.DBNull.Value Then
                     Item.SubItems.Add("")
                 Else
                     Item.SubItems.Add(S1.UserEditor)

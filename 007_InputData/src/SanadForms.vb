@@ -76,21 +76,6 @@ Friend Module SanadForms
         End If
     End Sub
 
-    ''' <summary>The rent received (FrmDaryaftEjare) that a payment to the owner settles.</summary>
-    Public Function PickDaryaftEjare(ByVal Txt As Control, ByVal UserName As String, ByVal SalId As String) As SaveItem.PublicDaryaftEjareSaveItem
-        Dim Frm As New FrmDaryaftEjare
-        Frm.ISDoubleClickOrEnter = True
-        Frm.GetSetUserName = UserName
-        Frm.GetSetNewSalId = SalId
-        Frm.GetSetSV = CType(Txt.Tag, SaveItem.PublicDaryaftEjareSaveItem)
-        Dim S As SaveItem.PublicDaryaftEjareSaveItem = Picked(Frm)
-        If S IsNot Nothing Then
-            Txt.Text = CStr(S.Mostajer.FN_LN) & " - " & New ClassDateTime().GetshamsiHistory(S.DateSabt)
-            Txt.Tag = S
-        End If
-        Return S
-    End Function
-
     ''' <summary>The number in a price box (0 when empty).</summary>
     Public Function PriceOf(ByVal Txt As Control) As Decimal
         Dim S As String = Trim(Replace(Txt.Text, ",", ""))

@@ -38,8 +38,10 @@ Public Class AccountingTests
             Raise(Frm, "BtnAccept_Click")
             NoErrors()
             Frm.Close()
-            Dim IdSanad As Decimal = CDec(Scalar("SELECT MAX(IdSanad) FROM tblSanadDetails WHERE IdKol = 101 AND IdPersons = @p", "@p", Tenant.Id))
+            ' The cashier is debited, the owner credited: the agency holds the rent for him.
+            Dim IdSanad As Decimal = CDec(Scalar("SELECT MAX(IdSanad) FROM tblSanadDetails WHERE IdKol = 100 AND IdPersonKharidarMoein = @p", "@p", Tenant.Id))
             Assert.Equal(New List(Of String) From {"100:15000000:0", "101:0:15000000"}, SanadRows(IdSanad))
+            Assert.Equal(Owner.Id, CDec(Scalar("SELECT IdPersons FROM tblSanadDetails WHERE IdSanad = @s AND IdKol = 101", "@s", IdSanad)))
             ' The list was refreshed and shows it.
             Dim Itm As ListViewItem = RowOf(List, IdSanad)
             Assert.NotNull(Itm)
@@ -59,16 +61,28 @@ Public Class AccountingTests
             Dim PList As FrmPardakhtEjare = Open(New FrmPardakhtEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
             Dim Pay As New FrmNewPardakhtEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(PList)}
             Open(Pay)
-            PickById(Pay, "BtnDaryaftEjare_Click", "FrmDaryaftEjare", IdSanad)
-            Assert.Equal(Owner.FN_LN, Find(Pay, "txtMalek").Text)
+            SetPicked(Pay, "txtMalek", Owner.FN_LN, Owner)
+            ' The owner's rent not yet paid on (FrmSanad_DaryaftPardakhtEjare) is picked; its rest is the amount.
+            Dim M As Reflection.MethodInfo = GetType(FrmNewPardakhtEjare).GetMethod("BtnDaryaftEjare_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Picking(Sub() M.Invoke(Pay, New Object() {Pay, EventArgs.Empty}), "FrmSanad_DaryaftPardakhtEjare",
+                    Function(I) CDec(CType(I.Tag, PublicSanad_DaryaftPardakhtEjareSaveItem).IdRelationIdSanad) = IdSanad)
             Assert.Equal("16000000", Find(Pay, "UltraMskPrice").Text)
+            ' More than is left is refused.
+            SetText(Pay, "UltraMskPrice", "17000000")
             PickById(Pay, "BtnCashier_Click", "FrmCashier", Cashier.Id)
+            Raise(Pay, "BtnAccept_Click")
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM tblSanad WHERE IdRelationIdSanad = @s AND Id <> @s", "@s", IdSanad)))
+            SetText(Pay, "UltraMskPrice", "16000000")
             Raise(Pay, "BtnAccept_Click")
             NoErrors()
             Pay.Close()
-            Dim IdPay As Decimal = CDec(Scalar("SELECT MAX(Id) FROM tblSanad WHERE IdRelationIdSanad = @s", "@s", IdSanad))
+            Dim IdPay As Decimal = CDec(Scalar("SELECT MAX(Id) FROM tblSanad WHERE IdRelationIdSanad = @s AND Id <> @s", "@s", IdSanad))
             Assert.Equal(New List(Of String) From {"100:0:16000000", "101:16000000:0"}, SanadRows(IdPay))
             Assert.NotNull(RowOf(PList, IdPay))
+            ' The owners' rent report: received 16,000,000 for him, paid 16,000,000 to him.
+            Dim Rep As DataTable = Table("SELECT SUM(Bestankar) AS Bes, SUM(Bedehkar) AS Bed FROM VIEW_Gozaresh_Ejare WHERE IdPersonForoshandeMoein = @o AND IdPersonKharidarMoein = @t", "@o", Owner.Id, "@t", Tenant.Id)
+            Assert.Equal(16000000D, CDec(Rep.Rows(0)("Bes")))
+            Assert.Equal(16000000D, CDec(Rep.Rows(0)("Bed")))
             ' Paid rent can no longer be deleted from the received list; the payment can.
             Assert.True(New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, IdSanad))
             SelectOnly(Lv(PList), RowOf(PList, IdPay))
@@ -88,20 +102,28 @@ Public Class AccountingTests
 
     <Fact>
     Public Sub PaymentToExpertIsSavedAndDeleted()
-        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+        ' A loan sale gives its expert a share of 100,000 (10% of the 1,000,000 commission).
+        Dim Deal As DataRow = OtherDealTests.SaveDeal(New FrmAddEditSabteForooshVam With {.GetSetUserName = "admin", .GetSetNewSalId = SalId}, "tblVam", New PublicVamSaveItem, "tblSabteVam", "IdVam")
+        Dim Expert As New PublicKarshenasSaveItem With {.Id = Deal("IdKarshenas"), .Name = "كارشناس", .Family = "", .FN_LN = "كارشناس"}
         Dim Cashier As PublicCashierSaveItem = NewCashier()
         Dim List As FrmPardakhtKarshenas = Open(New FrmPardakhtKarshenas With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
         Dim Frm As New FrmNewPardakhtKarshenas With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List)}
         Try
             Open(Frm)
             PickById(Frm, "BtnKarshenas_Click", "FrmKarshenas", Expert.Id)
+            Dim M As Reflection.MethodInfo = GetType(FrmNewPardakhtKarshenas).GetMethod("BtnMoameleh_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Picking(Sub() M.Invoke(Frm, New Object() {Frm, EventArgs.Empty}), "FrmSanad_PardakhtKarshenas",
+                    Function(I) CStr(CType(I.Tag, PublicSanad_PardakhtKarshenasSaveItem).IdSabteVam) = CStr(Deal("Id")))
+            Assert.Equal("100000", Find(Frm, "UltraMskPrice").Text)
             PickById(Frm, "BtnCashier_Click", "FrmCashier", Cashier.Id)
-            SetText(Frm, "UltraMskPrice", "250000")
             Raise(Frm, "BtnAccept_Click")
             NoErrors()
             Frm.Close()
-            Dim IdSanad As Decimal = CDec(Scalar("SELECT MAX(IdSanad) FROM tblSanadDetails WHERE IdKol = 102 AND IdKarshenas = @k", "@k", Expert.Id))
-            Assert.Equal(New List(Of String) From {"100:0:250000", "102:250000:0"}, SanadRows(IdSanad))
+            Dim IdSanad As Decimal = CDec(Scalar("SELECT MAX(d.IdSanad) FROM tblSanadDetails d JOIN tblSanad s ON s.Id = d.IdSanad WHERE s.IdOperation = 10 AND d.IdKol = 102 AND d.IdKarshenas = @k", "@k", Expert.Id))
+            Assert.Equal(New List(Of String) From {"100:0:100000", "102:100000:0"}, SanadRows(IdSanad))
+            ' The share is paid: nothing left of it, and the deal counts as paid to its expert.
+            Assert.Equal(0D, CDec(Scalar("SELECT SUM(Bestankar) - SUM(Bedehkar) FROM tblSanadDetails WHERE IdKol = 102 AND IdKarshenas = @k AND IdSabteVam = @v", "@k", Expert.Id, "@v", Deal("Id"))))
+            Assert.True(New RequireClass.FindItem().FindInSanadForDaryaftKomisiyoun_PardakhtKarshenas_IdSabteVam(ConnStr, Deal("Id")))
             Assert.NotNull(RowOf(List, IdSanad))
             SelectOnly(Lv(List), RowOf(List, IdSanad))
             ClickMenu(List, "ToolStripMenuItem4")
@@ -221,6 +243,7 @@ Public Class AccountingTests
             Open(Pay)
             SetPicked(Pay, "txtKarshenas", "x", NewKarshenas())
             SetPicked(Pay, "txtCashier", "y", NewCashier())
+            SetPicked(Pay, "txtMoameleh", "z", New PublicSanad_PardakhtKarshenasSaveItem With {.Mandeh = 1000000D})
             SetText(Pay, "UltraMskPrice", "1000")
             SetText(Pay, "txtDate", "1405/01/10")
             Dim Count0 As Integer = CInt(Scalar("SELECT COUNT(*) FROM tblSanad"))

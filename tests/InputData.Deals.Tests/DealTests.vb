@@ -57,9 +57,15 @@ Public Class DealTests
             Assert.Equal(New List(Of String) From {"101:1000000:0", "101:2000000:0", "102:0:300000", "102:0:50000", "103:300000:0", "103:50000:0", "105:0:1000000", "105:0:2000000"}, SanadRows(IdSanad))
             Assert.True(Balanced(IdSanad))
             Assert.Equal(2, CInt(Scalar("SELECT IdSaleStatus FROM tblFacilityHome WHERE Id = @l", "@l", Listing.Id)))
-            ' Found in the list after a refresh, then deleted with its voucher; the listing is for sale again.
-            Assert.True(List.RefreshData(ConnStr, ""))
+            ' The list shows the new deal at once; found again after a refresh, then deleted with
+            ' its voucher; the listing is for sale again.
             Dim Itm As ListViewItem = Nothing
+            For Each R As ListViewItem In Lv(List).Items
+                If CDec(CType(R.Tag, PublicSabteMelkSaveItem).Id) = CDec(Deal.Rows(0)("Id")) Then Itm = R
+            Next
+            Assert.NotNull(Itm)
+            Assert.True(List.RefreshData(ConnStr, ""))
+            Itm = Nothing
             For Each R As ListViewItem In Lv(List).Items
                 If CType(R.Tag, PublicSabteMelkSaveItem).Id = CDec(Deal.Rows(0)("Id")) Then Itm = R
             Next
@@ -108,6 +114,12 @@ Public Class DealTests
             Dim IdSanad As Object = Deal.Rows(0)("IdSanad")
             Assert.Equal(New List(Of String) From {"101:700000:0", "101:800000:0", "102:0:100000", "103:100000:0", "105:0:700000", "105:0:800000"}, SanadRows(IdSanad))
             Assert.Equal(1000000000D, CDec(Deal.Rows(0)("PriceSub")))
+            ' The list shows the new exchange at once.
+            Dim Shown As Boolean = False
+            For Each R As ListViewItem In Lv(List).Items
+                If CDec(CType(R.Tag, PublicSabteChangeMelkSaveItem).Id) = CDec(Deal.Rows(0)("Id")) Then Shown = True
+            Next
+            Assert.True(Shown)
 
             ' Edit (FrmAddEditSabteChangeMelk in edit mode, its EditData): the seller's fixed commission changes.
             Assert.True(List.RefreshData(ConnStr, ""))
@@ -116,7 +128,7 @@ Public Class DealTests
                 If CDec(CType(R.Tag, PublicSabteChangeMelkSaveItem).Id) = CDec(Deal.Rows(0)("Id")) Then Itm = R
             Next
             Assert.NotNull(Itm)
-            Dim Edit As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List),
+            Dim Edit As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId,
                                                               .GetSetProperties = Itm.Tag, .GetSetItem = Itm, .GetSetFormMode = FrmAddEditSabteChangeMelk.FormMode.EditMode}
             Open(Edit)
             NoErrors()
@@ -127,6 +139,10 @@ Public Class DealTests
             NoErrors()
             Assert.Equal(New List(Of String) From {"101:800000:0", "101:900000:0", "102:0:100000", "103:100000:0", "105:0:800000", "105:0:900000"}, SanadRows(IdSanad))
             Assert.Equal(900000D, CDec(Scalar("SELECT PriceNerkhSabetForoshande FROM tblSabteChangeMelk WHERE Id = @i", "@i", Deal.Rows(0)("Id"))))
+            ' The list row shows the edit (UpdateDirectItem) and keeps its voucher number.
+            Assert.Equal("900000", Itm.SubItems(23).Text)
+            Assert.Equal(CStr(IdSanad), Itm.SubItems(1).Text)
+            Assert.Equal(900000D, CDec(CType(Itm.Tag, PublicSabteChangeMelkSaveItem).PriceNerkhSabetForoshande))
             Edit.Close()
         Finally
             Frm.Close()
