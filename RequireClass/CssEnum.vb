@@ -17,7 +17,7 @@ Namespace CssEnum
 
     ''' <summary>Index (in OperationSoftWare) of the operation that a property-exchange voucher records.</summary>
     Public Enum Operation
-        Add_New = 0
+        Add_New = 1
     End Enum
 
     Public Class ShareCssEnum

@@ -204,7 +204,7 @@ Public Module OperationSoftWare
 
     ''' <summary>Builds the list of operations (done once when the main window opens).</summary>
     Public Sub FillArrListOfSoftWareOperation()
-        Dim Names() As String = {"ثبت معاوضه ملك", "ثبت فروش ملك", "ثبت فروش وام", "ثبت فروش تلفن", "ثبت فروش سرقفلي",
+        Dim Names() As String = {"ثبت فروش ملك", "ثبت معاوضه ملك", "ثبت فروش وام", "ثبت فروش تلفن", "ثبت فروش سرقفلي",
                                  "ثبت پيش فروش", "ثبت رهن و اجاره", "دريافت كميسيون", "دريافت اجاره",
                                  "پرداخت اجاره", "پرداخت به كارشناس", "ثبت هزينه", "جابجايي وجه صندوق"}
         Operations = New ArrayList
@@ -216,7 +216,7 @@ Public Module OperationSoftWare
         Next
     End Sub
 
-    ''' <summary>The operation at the index (1 sale of property ... 10 payment to an expert).</summary>
+    ''' <summary>The operation at the index (0 sale of property, 1 exchange ... 10 payment to an expert).</summary>
     Public Function ArrOfOperationSoftWare(ByVal Index As Integer) As SaveItem.PublicSoftwareSaveItem
         If Operations Is Nothing Then FillArrListOfSoftWareOperation()
         Return CType(Operations(Index), SaveItem.PublicSoftwareSaveItem)
