@@ -289,4 +289,23 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' ---------------------------------------------------------------- designed report (FrmShowReportByConfig)
+
+    <Fact>
+    Public Sub DesignedReportShowsTheGridRows()
+        Using D As New V
+            Dim Name As String = Nothing
+            EnterExpenses(D, Name)
+            Dim Run = ReportRun.Open(Function() New FrmGozareshHazine, WithDesignedReport:=True)
+            NoMessages(Run)
+            Dim Data As DataTable = Run.DesignedReportTables.FirstOrDefault(Function(T) T.TableName = "tblData")
+            Assert.NotNull(Data)
+            Assert.Equal(Run.Table.Rows.Count, Data.Rows.Count)
+            Dim R = Data.AsEnumerable().Where(Function(X) Convert.ToString(X("Hazine")).Trim() = Name).ToArray()
+            Assert.Single(R)
+            Assert.Equal(4000D, Num(R(0), "Bedehkar"))
+            Assert.Contains(Run.DesignedReportTables, Function(T) T.TableName = "tblDetail")
+        End Using
+    End Sub
+
 End Class
