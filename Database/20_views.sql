@@ -169,6 +169,27 @@ FROM tblKharidVam t
 LEFT JOIN tblPersons p ON p.Id = t.IdPersons
 LEFT JOIN tblSaleStatus ss ON ss.Id = t.IdSaleStatus;
 
+-- The extra experts of a deal (up to five beside its main expert), numbered 1..5 as the deal forms read
+-- them back (RequireClass's RetArrOfSVKarshenasCalcDynamics): the procedures keep them only as their
+-- voucher rows (Kol 103, SanadAddKarshenas), so each one's commission comes back as one fixed amount.
+CREATE OR REPLACE VIEW VIEW_SabteKarshenas AS
+SELECT IdSanad AS IdSanadKarshenas,
+  MAX(IF(N = 1, IdKarshenas, NULL)) AS IdKarshenas1, MAX(IF(N = 1, Price, NULL)) AS PriceNerkhSabetKarshenas1, MAX(IF(N = 1, KarshenasName, NULL)) AS KarshenasName1,
+  MAX(IF(N = 2, IdKarshenas, NULL)) AS IdKarshenas2, MAX(IF(N = 2, Price, NULL)) AS PriceNerkhSabetKarshenas2, MAX(IF(N = 2, KarshenasName, NULL)) AS KarshenasName2,
+  MAX(IF(N = 3, IdKarshenas, NULL)) AS IdKarshenas3, MAX(IF(N = 3, Price, NULL)) AS PriceNerkhSabetKarshenas3, MAX(IF(N = 3, KarshenasName, NULL)) AS KarshenasName3,
+  MAX(IF(N = 4, IdKarshenas, NULL)) AS IdKarshenas4, MAX(IF(N = 4, Price, NULL)) AS PriceNerkhSabetKarshenas4, MAX(IF(N = 4, KarshenasName, NULL)) AS KarshenasName4,
+  MAX(IF(N = 5, IdKarshenas, NULL)) AS IdKarshenas5, MAX(IF(N = 5, Price, NULL)) AS PriceNerkhSabetKarshenas5, MAX(IF(N = 5, KarshenasName, NULL)) AS KarshenasName5
+FROM (SELECT sd.IdSanad, sd.IdKarshenas, sd.Bedehkar AS Price, CONCAT(IFNULL(k.Name,''), ' ', IFNULL(k.Family,'')) AS KarshenasName,
+        ROW_NUMBER() OVER (PARTITION BY sd.IdSanad ORDER BY sd.Id) AS N
+      FROM tblSanadDetails sd
+      JOIN (SELECT IdSanad, IdKarshenas FROM tblSabteMelk UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabteChangeMelk
+            UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabtePhone UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabteVam
+            UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabteSarGhofli UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabtePishForoosh
+            UNION ALL SELECT IdSanad, IdKarshenas FROM tblSabteRahnEjare) m ON m.IdSanad = sd.IdSanad
+      LEFT JOIN tblKarshenas k ON k.Id = sd.IdKarshenas
+      WHERE sd.IdKol = 103 AND sd.IdKarshenas IS NOT NULL AND NOT (sd.IdKarshenas <=> m.IdKarshenas)) x
+GROUP BY IdSanad;
+
 CREATE OR REPLACE VIEW VIEW_SabteMelk AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
   pf.FaxNumber AS FaxForoshande, pf.Mobil AS MobilForoshande, pf.Address AS AddressForoshande, pk.Name AS NameKharidar, pk.Family AS FamilyKharidar, pk.TelNumber1 AS TelNumber1Kharidar, pk.TelNumber2 AS TelNumber2Kharidar,
@@ -177,7 +198,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.Address AS AddressMelk
+  l.Address AS AddressMelk, x.*
 FROM tblSabteMelk d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -187,7 +208,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabtePishForoosh AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
@@ -197,7 +219,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.Address AS AddressMelk
+  l.Address AS AddressMelk, x.*
 FROM tblSabtePishForoosh d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -207,7 +229,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabtePhone AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
@@ -217,7 +240,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.TelNumber
+  l.TelNumber, x.*
 FROM tblSabtePhone d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -227,7 +250,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabteVam AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
@@ -237,7 +261,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.PriceVam
+  l.PriceVam, x.*
 FROM tblSabteVam d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -247,7 +271,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabteSarGhofli AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
@@ -257,7 +282,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.Address
+  l.Address, x.*
 FROM tblSabteSarGhofli d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -267,7 +292,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabteRahnEjare AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
@@ -278,7 +304,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
   l.Address AS AddressMelk, nef.SoratKasr AS SoratKasrForoshande, nef.MakhrajKasr AS MakhrajKasrForoshande,
-  nek.SoratKasr AS SoratKasrKharidar, nek.MakhrajKasr AS MakhrajKasrKharidar
+  nek.SoratKasr AS SoratKasrKharidar, nek.MakhrajKasr AS MakhrajKasrKharidar, x.*
 FROM tblSabteRahnEjare d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -290,7 +316,8 @@ LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
 LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
 LEFT JOIN tblNerkhEjare nef ON nef.Id = d.IdNerkhEjareForoshande
-LEFT JOIN tblNerkhEjare nek ON nek.Id = d.IdNerkhEjareKharidar;
+LEFT JOIN tblNerkhEjare nek ON nek.Id = d.IdNerkhEjareKharidar
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_SabteChangeMelk AS
 SELECT d.*, p1.Name AS NameForoshande1, p1.Family AS FamilyForoshande1, p1.TelNumber1 AS TelNumber1Foroshande1, p1.TelNumber2 AS TelNumber2Foroshande1,
@@ -302,7 +329,7 @@ SELECT d.*, p1.Name AS NameForoshande1, p1.Family AS FamilyForoshande1, p1.TelNu
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
   l1.Address AS AddressMelk1, l2.Address AS AddressMelk2,
   IFNULL(d.PriceSabtForoshande1,0) - IFNULL(d.PriceVamSabtForoshande1,0) AS PriceKhales1,
-  IFNULL(d.PriceSabtForoshande2,0) - IFNULL(d.PriceVamSabtForoshande2,0) AS PriceKhales2
+  IFNULL(d.PriceSabtForoshande2,0) - IFNULL(d.PriceVamSabtForoshande2,0) AS PriceKhales2, x.*
 FROM tblSabteChangeMelk d
 LEFT JOIN tblPersons p1 ON p1.Id = d.IdPersonsForoshande1
 LEFT JOIN tblPersons p2 ON p2.Id = d.IdPersonsForoshande2
@@ -313,7 +340,8 @@ LEFT JOIN tblNerkhKarshenas nka ON nka.Id = d.IdNerkhKarshenas
 LEFT JOIN tblNerkh nf ON nf.Id = d.IdNerkhForoshande
 LEFT JOIN tblNerkhGroup gf ON gf.Id = nf.IdNerkhGroup
 LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
-LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup;
+LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
+LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
 CREATE OR REPLACE VIEW VIEW_Sanad_Moamele AS
 SELECT sd.Id AS IdSanadDetails, sd.IdSanad, s.SanadDate, s.IdOperation, s.IdAmlakOperation, s.IdSal, s.IdRelationIdSanad, s.UserEditor,

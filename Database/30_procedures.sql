@@ -1168,7 +1168,7 @@ CREATE PROCEDURE InsertPishForooshConditions(
 )
 BEGIN
   INSERT INTO tblPishForooshConditions (IdPishForoosh, DateStep, PriceStep, IncreaseStep)
-  VALUES (p_IdPishForoosh, p_DateStep, p_PriceStep, p_IncreaseStep);
+  VALUES (p_IdPishForoosh, p_DateStep, p_PriceStep, IFNULL(p_IncreaseStep, ''));
 END$$
 
 DROP PROCEDURE IF EXISTS InsertSabteChangeMelkConditions$$
@@ -1180,7 +1180,7 @@ CREATE PROCEDURE InsertSabteChangeMelkConditions(
 )
 BEGIN
   INSERT INTO tblSabteChangeMelkConditions (IdSabteChangeMelk, DateStep, PriceStep, Descriptions)
-  VALUES (p_IdSabteChangeMelk, p_DateStep, p_PriceStep, p_Descriptions);
+  VALUES (p_IdSabteChangeMelk, p_DateStep, p_PriceStep, IFNULL(p_Descriptions, ''));
 END$$
 
 DROP PROCEDURE IF EXISTS InsertMantagheForKharid$$

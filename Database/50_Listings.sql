@@ -2,6 +2,7 @@ DELIMITER $$
 
 -- Listings and applicants (007_InputData): the procedures that the entry forms call and 10_tables.sql/30_procedures.sql lack.
 -- The edit forms (FrmEditForosh, FrmEditForoshVam, ...) save a listing through Update<Listing>; the row's UserEditor and IdSaleStatus stay as they are.
+-- A property's facilities are written again on an edit: Delete<Link> removes the old rows first.
 
 DROP PROCEDURE IF EXISTS UpdateFacilityHome$$
 CREATE PROCEDURE UpdateFacilityHome(
@@ -86,6 +87,14 @@ BEGIN
   WHERE Id = p_Id;
 END$$
 
+DROP PROCEDURE IF EXISTS DeleteForoshHome$$
+CREATE PROCEDURE DeleteForoshHome(
+    IN p_IdFacilityHome DECIMAL(18,0)
+)
+BEGIN
+  DELETE FROM tblForoshHome WHERE IdFacilityHome = p_IdFacilityHome;
+END$$
+
 DROP PROCEDURE IF EXISTS UpdatePishForoosh$$
 CREATE PROCEDURE UpdatePishForoosh(
     IN p_Id DECIMAL(18,0),
@@ -163,6 +172,14 @@ BEGIN
     SDate = p_SDate,
     UserName = p_UserName
   WHERE Id = p_Id;
+END$$
+
+DROP PROCEDURE IF EXISTS DeletePishForooshFacility$$
+CREATE PROCEDURE DeletePishForooshFacility(
+    IN p_IdPishForoosh DECIMAL(18,0)
+)
+BEGIN
+  DELETE FROM tblPishForooshFacility WHERE IdPishForoosh = p_IdPishForoosh;
 END$$
 
 DROP PROCEDURE IF EXISTS UpdateRahnEjareFacilityHome$$
@@ -244,6 +261,14 @@ BEGIN
     SDate = p_SDate,
     UserName = p_UserName
   WHERE Id = p_Id;
+END$$
+
+DROP PROCEDURE IF EXISTS DeleteRahnEjareHome$$
+CREATE PROCEDURE DeleteRahnEjareHome(
+    IN p_IdRahnEjareFacilityHome DECIMAL(18,0)
+)
+BEGIN
+  DELETE FROM tblRahnEjareHome WHERE IdRahnEjareFacilityHome = p_IdRahnEjareFacilityHome;
 END$$
 
 DROP PROCEDURE IF EXISTS UpdateVam$$
@@ -394,7 +419,6 @@ BEGIN
     UserName = p_UserName
   WHERE Id = p_Id;
 END$$
-
 
 -- FrmEditKharidSarGhofli's EditDataStatic; FrmEditKharidSarGhofli and FrmEditKharidPhone write an applicant's areas again after removing the old ones.
 DROP PROCEDURE IF EXISTS UpdateKharidSarGhofli$$

@@ -5,7 +5,7 @@ SET NAMES utf8mb4;
 -- Who has the program open (UserOperation.CheckUserState / UserOperation.UserOperation):
 -- FirstIntialaize writes the row at start, CheckActiveUser refreshes LastActive and ends the
 -- session when IsConnected was set to 0, UpdateUserPropertyStateDisConnect sets IsConnected to 0,
--- DeleteOneUserForSelectOtherOperation removes the row (change user).
+-- DeleteOneUserForSelectOtherOperation leaves the row and clears the user's UserEditor / FlagForNerkh claims.
 CREATE TABLE IF NOT EXISTS tblUserState (
   UserName VARCHAR(50) NOT NULL PRIMARY KEY,
   IsConnected TINYINT(1) NOT NULL DEFAULT 0,

@@ -68,14 +68,17 @@ Namespace LoadClass
     ''' <summary>Search-form helpers: the columns of a list and the values of a combo column.</summary>
     Public Class FillClass
 
-        ''' <summary>The PublicDataTypeForColumn items the list's columns carry in their Tag, with each column's caption in Tag3.</summary>
+        ''' <summary>
+        ''' The list's columns that carry a PublicDataTypeForColumn in their Tag (each column's caption
+        ''' also in the item's Tag3): WinSearchCreator.FrmSearchCreator offers them as its fields.
+        ''' </summary>
         Public Function FillArrByLstColumn(ByVal Lst As ListView) As ArrayList
             Dim Arr As New ArrayList
             For Each Col As ColumnHeader In Lst.Columns
                 If TypeOf Col.Tag Is SaveItem.PublicDataTypeForColumn Then
                     Dim Item As SaveItem.PublicDataTypeForColumn = CType(Col.Tag, SaveItem.PublicDataTypeForColumn)
                     If Item.Tag3 Is Nothing OrElse NzStr(Item.Tag3) = "" Then Item.Tag3 = Col.Text
-                    Arr.Add(Item)
+                    Arr.Add(Col)
                 End If
             Next
             Return Arr
@@ -181,7 +184,7 @@ Namespace LoadClass
             End Function
 
             Public Function FillDsNerkhEjare(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet
-                Return Run(ConnStr, "SELECT Id, SoratKasr, MakhrajKasr FROM tblNerkhEjare", StrSearch, "", ShowError)
+                Return Run(ConnStr, "SELECT Id, SoratKasr, MakhrajKasr, CONCAT(SoratKasr, '/', MakhrajKasr) AS Kasr FROM tblNerkhEjare", StrSearch, "", ShowError)
             End Function
 
             Public Function FillDsNerkhKarshenas(ByVal ConnStr As String, ByVal StrSearch As String, ByVal ShowError As Boolean) As DataSet

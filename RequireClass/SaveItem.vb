@@ -2,11 +2,11 @@
 Namespace SaveItem
 
     Public Class FileSaveItem
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property FileType As String
         Public Property FSize As Object
         Public Property MCDate As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property PIC As Object
 
         Public Overrides Function ToString() As String
@@ -16,7 +16,7 @@ Namespace SaveItem
 
     Public Class PublicBankSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -26,7 +26,7 @@ Namespace SaveItem
     Public Class PublicBolvarSaveItem
         Public Property Id As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -34,10 +34,10 @@ Namespace SaveItem
     End Class
 
     Public Class PublicCashierSaveItem
-        Public Property Family As Object
-        Public Property FN_LN As Object
+        Public Property Family As Object = ""
+        Public Property FN_LN As Object = ""
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -60,20 +60,20 @@ Namespace SaveItem
     Public Class PublicDaryaftEjareSaveItem
         Public Property Cashier As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As String = ""
         Public Property Id As Decimal
         Public Property Malek As Object = New PublicPersonsSaveItem
         Public Property Mostajer As Object = New PublicPersonsSaveItem
         Public Property PriceDaryafti As Decimal
-        Public Property TelMalek As Object
-        Public Property TelMostajer As Object
+        Public Property TelMalek As Object = ""
+        Public Property TelMostajer As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicDaryaftKomisiyounSaveItem
         Public Property Cashier As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property IdSabteChangeMelk As Object
         Public Property IdSabteMelk As Object
@@ -86,7 +86,7 @@ Namespace SaveItem
         Public Property MoameleType As String
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceDaryafti As Object
-        Public Property TelPersons As Object
+        Public Property TelPersons As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -116,7 +116,7 @@ Namespace SaveItem
     Public Class PublicFacilityDetailsSaveItem
         Public Property Facility As Object = New PublicFacilitySaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property ViewFacility As Object
 
         Public Overrides Function ToString() As String
@@ -125,8 +125,8 @@ Namespace SaveItem
     End Class
 
     Public Class PublicFacilityHomeStaticSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property AgeMelk As Object
         Public Property Area As Object
         Public Property Balcony As Object
@@ -134,7 +134,7 @@ Namespace SaveItem
         Public Property BedRooms As Object
         Public Property DateForosh As Object
         Public Property Density As Object
-        Public Property Desc As Object
+        Public Property Desc As Object = ""
         Public Property Eslahi As Object
         Public Property Estates As Object
         Public Property HomeStatus As Object = New PublicTwoSaveItem
@@ -147,7 +147,7 @@ Namespace SaveItem
         Public Property MetrMinPrice As Object
         Public Property MetrPrice As Object
         Public Property Nama As Object = New PublicNamaSaveItem
-        Public Property NameMantaghe As Object
+        Public Property NameMantaghe As Object = ""
         Public Property OfStates As Object
         Public Property OfUnits As Object
         Public Property Okaziyon As Object
@@ -159,8 +159,8 @@ Namespace SaveItem
         Public Property Sanad As Object
         Public Property Service As Object
         Public Property Street As Object = New PublicStreetSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property Units As Object
         Public Property UserEditor As Object
         Public Property Vam As Object
@@ -171,7 +171,7 @@ Namespace SaveItem
 
     Public Class PublicFacilitySaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property TypeFacility As Object
 
         Public Overrides Function ToString() As String
@@ -186,7 +186,7 @@ Namespace SaveItem
 
     Public Class PublicHazineSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -197,7 +197,7 @@ Namespace SaveItem
         Public Property CashierD As Object = New PublicCashierSaveItem
         Public Property CashierP As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property PriceDaryafti As Object
         Public Property UserEditor As Object
@@ -205,7 +205,7 @@ Namespace SaveItem
 
     Public Class PublicJahatSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -214,7 +214,7 @@ Namespace SaveItem
 
     Public Class PublicKarbariSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -222,16 +222,16 @@ Namespace SaveItem
     End Class
 
     Public Class PublicKarshenasSaveItem
-        Public Property Address As String
-        Public Property Description As String
-        Public Property Family As Object
-        Public Property FaxNumber As String
-        Public Property FN_LN As Object
+        Public Property Address As String = ""
+        Public Property Description As String = ""
+        Public Property Family As Object = ""
+        Public Property FaxNumber As String = ""
+        Public Property FN_LN As Object = ""
         Public Property Id As Object
-        Public Property Mobil As String
-        Public Property Name As Object
-        Public Property TelNumber1 As String
-        Public Property TelNumber2 As String
+        Public Property Mobil As String = ""
+        Public Property Name As Object = ""
+        Public Property TelNumber1 As String = ""
+        Public Property TelNumber2 As String = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -241,7 +241,7 @@ Namespace SaveItem
     Public Class PublicKharidFacilityHomeStaticSaveItem
         Public Property BedRooms As Object
         Public Property DateKharid As Object
-        Public Property Desc As Object
+        Public Property Desc As Object = ""
         Public Property Id As Object
         Public Property InfrastructureMax As Object
         Public Property InfrastructureMin As Object
@@ -251,7 +251,7 @@ Namespace SaveItem
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Object
         Public Property PriceMin As Object
-        Public Property Tel As Object
+        Public Property Tel As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -262,14 +262,14 @@ Namespace SaveItem
 
     Public Class PublicKharidPhoneSaveItem
         Public Property DateOperation As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Object
         Public Property PriceMin As Object
         Public Property SaleStatus As Object = New PublicTwoSaveItem
-        Public Property Tel As Object
+        Public Property Tel As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -277,20 +277,20 @@ Namespace SaveItem
         Public Property AreaMax As Object
         Public Property AreaMin As Object
         Public Property DateOperation As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Object
         Public Property PriceMin As Object
         Public Property SarGhofliStatus As Object = New PublicTwoSaveItem
-        Public Property Tel As Object
+        Public Property Tel As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicKharidVamSaveItem
         Public Property DateOperation As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Object
@@ -298,13 +298,13 @@ Namespace SaveItem
         Public Property PriceVamMax As Object
         Public Property PriceVamMin As Object
         Public Property SaleStatus As Object = New PublicTwoSaveItem
-        Public Property Tel As Object
+        Public Property Tel As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicMantagheSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property Shahr As Object = New PublicShahrSaveItem
 
         Public Overrides Function ToString() As String
@@ -314,7 +314,7 @@ Namespace SaveItem
 
     Public Class PublicMelkTypeSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -323,7 +323,7 @@ Namespace SaveItem
 
     Public Class PublicNamaSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -332,7 +332,7 @@ Namespace SaveItem
 
     Public Class PublicNerkhEjareSaveItem
         Public Property Id As Object
-        Public Property Kasr As Object
+        Public Property Kasr As Object = ""
         Public Property MakhrajKasr As String
         Public Property SoratKasr As String
     End Class
@@ -340,7 +340,7 @@ Namespace SaveItem
     Public Class PublicNerkhGroupSaveItem
         Public Property ActiveDeActive As Object
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -349,7 +349,7 @@ Namespace SaveItem
 
     Public Class PublicNerkhKarshenasSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -358,7 +358,7 @@ Namespace SaveItem
 
     Public Class PublicNerkhSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property NerkhGroup As Object = New PublicNerkhGroupSaveItem
         Public Property PriceAz As Object
         Public Property PriceNerkh As Object
@@ -372,7 +372,7 @@ Namespace SaveItem
 
     Public Class PublicOstanSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -382,20 +382,20 @@ Namespace SaveItem
     Public Class PublicPardakhtEjareSaveItem
         Public Property Cashier As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As String = ""
         Public Property Id As Decimal
         Public Property Malek As Object = New PublicPersonsSaveItem
         Public Property Mostajer As Object = New PublicPersonsSaveItem
         Public Property PriceDaryafti As Decimal
-        Public Property TelMalek As Object
-        Public Property TelMostajer As Object
+        Public Property TelMalek As Object = ""
+        Public Property TelMostajer As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicPardakhtKarshenasSaveItem
         Public Property Cashier As Object = New PublicCashierSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property IdSabteChangeMelk As Object
         Public Property IdSabteMelk As Object
@@ -411,16 +411,16 @@ Namespace SaveItem
     End Class
 
     Public Class PublicPersonsSaveItem
-        Public Property Address As Object
-        Public Property Description As Object
-        Public Property Family As Object
-        Public Property FaxNumber As Object
-        Public Property FN_LN As Object
+        Public Property Address As Object = ""
+        Public Property Description As Object = ""
+        Public Property Family As Object = ""
+        Public Property FaxNumber As Object = ""
+        Public Property FN_LN As Object = ""
         Public Property Id As Object
-        Public Property Mobil As Object
-        Public Property Name As Object
-        Public Property TelNumber1 As Object
-        Public Property TelNumber2 As Object
+        Public Property Mobil As Object = ""
+        Public Property Name As Object = ""
+        Public Property TelNumber1 As Object = ""
+        Public Property TelNumber2 As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -428,20 +428,20 @@ Namespace SaveItem
     End Class
 
     Public Class PublicPhoneSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property DateOperation As Object
-        Public Property Description As String
+        Public Property Description As String = ""
         Public Property Id As Object
-        Public Property NameMantaghe As Object
+        Public Property NameMantaghe As Object = ""
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Decimal
         Public Property PriceMin As Decimal
         Public Property PriceVam As Object
         Public Property SaleStatus As Object = New PublicTwoSaveItem
         Public Property Street As Object = New PublicStreetSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -451,8 +451,8 @@ Namespace SaveItem
     End Class
 
     Public Class PublicPishForooshStaticSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property AgeMelk As Object
         Public Property Area As Object
         Public Property Balcony As Object
@@ -461,7 +461,7 @@ Namespace SaveItem
         Public Property DateForosh As Object
         Public Property DateTahvil As Object
         Public Property Density As Object
-        Public Property Desc As Object
+        Public Property Desc As Object = ""
         Public Property Eslahi As Object
         Public Property Estates As Object
         Public Property HomeStatus As Object = New PublicTwoSaveItem
@@ -473,7 +473,7 @@ Namespace SaveItem
         Public Property MelkType As Object = New PublicMelkTypeSaveItem
         Public Property MetrPrice As Object
         Public Property Nama As Object = New PublicNamaSaveItem
-        Public Property NameMantaghe As Object
+        Public Property NameMantaghe As Object = ""
         Public Property OfStates As Object
         Public Property OfUnits As Object
         Public Property Persons As Object = New PublicPersonsSaveItem
@@ -483,8 +483,8 @@ Namespace SaveItem
         Public Property Sanad As Object
         Public Property Service As Object
         Public Property Street As Object = New PublicStreetSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property Units As Object
         Public Property UserEditor As Object
         Public Property Vam As Object
@@ -494,8 +494,8 @@ Namespace SaveItem
     End Class
 
     Public Class PublicRahnEjareFacilityHomeStaticSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property AgeMelk As Object
         Public Property Area As Object
         Public Property Balcony As Object
@@ -503,7 +503,7 @@ Namespace SaveItem
         Public Property BedRooms As Object
         Public Property DateForosh As Object
         Public Property Density As Object
-        Public Property Desc As Object
+        Public Property Desc As Object = ""
         Public Property Eslahi As Object
         Public Property Estates As Object
         Public Property HomeStatus As Object = New PublicTwoSaveItem
@@ -514,7 +514,7 @@ Namespace SaveItem
         Public Property Length As Object
         Public Property MelkType As Object = New PublicMelkTypeSaveItem
         Public Property Nama As Object = New PublicNamaSaveItem
-        Public Property NameMantaghe As Object
+        Public Property NameMantaghe As Object = ""
         Public Property OfStates As Object
         Public Property OfUnits As Object
         Public Property Okaziyon As Object
@@ -528,8 +528,8 @@ Namespace SaveItem
         Public Property Sanad As Object
         Public Property Service As Object
         Public Property Street As Object = New PublicStreetSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property Units As Object
         Public Property UserEditor As Object
         Public Property Width As Object
@@ -540,7 +540,7 @@ Namespace SaveItem
     Public Class PublicRahnEjareForOrderFacilityHomeStaticSaveItem
         Public Property BedRooms As Object
         Public Property DateRahnEjare As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property Infrastructure As Object
         Public Property Mantaghe As Object = New PublicMantagheSaveItem
@@ -551,7 +551,7 @@ Namespace SaveItem
         Public Property PriceRahnMax As Object
         Public Property PriceRahnMin As Object
         Public Property RahnEjareForOrderStatus As Object = New PublicTwoSaveItem
-        Public Property Tel As Object
+        Public Property Tel As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -567,7 +567,7 @@ Namespace SaveItem
 
     Public Class PublicReportFilesSaveItem
         Public Property DefaultIndex As Decimal
-        Public Property Desc As String
+        Public Property Desc As String = ""
         Public Property Id As Decimal
         Public Property IdS As String
         Public Property IdSoftware As Decimal
@@ -590,17 +590,17 @@ Namespace SaveItem
 
     Public Class PublicSabteChangeMelkConditionsSaveItem
         Public Property DateStep As Object
-        Public Property Descriptions As Object
+        Public Property Descriptions As Object = ""
         Public Property PriceStep As Object
     End Class
 
     Public Class PublicSabteChangeMelkSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As String = ""
         Public Property Foroshande1 As Object = New PublicFacilityHomeStaticSaveItem
         Public Property Foroshande2 As Object = New PublicFacilityHomeStaticSaveItem
         Public Property Id As Object
-        Public Property IdRahgiri As String
+        Public Property IdRahgiri As String = ""
         Public Property IdSanad As Object
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property NerkhForoshande As Object = New PublicNerkhSaveItem
@@ -619,18 +619,18 @@ Namespace SaveItem
         Public Property PriceSub As Object
         Public Property PriceVamSabtForoshande1 As Object
         Public Property PriceVamSabtForoshande2 As Object
-        Public Property ShomareSabt As String
-        Public Property TelForoshande1 As Object
-        Public Property TelForoshande2 As Object
+        Public Property ShomareSabt As String = ""
+        Public Property TelForoshande1 As Object = ""
+        Public Property TelForoshande2 As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabteMelkSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Foroshande As Object = New PublicFacilityHomeStaticSaveItem
         Public Property Id As Object
-        Public Property IdRahgiri As Object
+        Public Property IdRahgiri As Object = ""
         Public Property IdSanad As Object
         Public Property Karshenas As Object = New PublicKarshenasSaveItem
         Public Property Kharidar As Object = New PublicPersonsSaveItem
@@ -645,15 +645,15 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
         Public Property PriceVamSabt As Object
-        Public Property ShomareSabt As Object
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As Object = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabtePhoneSaveItem
         Public Property DateSabt As Object
-        Public Property Description As String
+        Public Property Description As String = ""
         Public Property Foroshande As Object = New PublicPhoneSaveItem
         Public Property Id As Decimal
         Public Property IdSanad As Decimal
@@ -669,15 +669,15 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKarshenas As Object
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
-        Public Property ShomareSabt As String
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As String = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabtePishForooshSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Foroshande As Object = New PublicPishForooshStaticSaveItem
         Public Property Id As Object
         Public Property IdSanad As Decimal
@@ -694,15 +694,15 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
         Public Property PriceVamSabt As Object
-        Public Property ShomareSabt As Object
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As Object = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabteRahnEjareSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Foroshande As Object = New PublicRahnEjareFacilityHomeStaticSaveItem
         Public Property Id As Object
         Public Property IdSanad As Object
@@ -723,15 +723,15 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabtEjare As Object
         Public Property PriceSabtRahn As Object
-        Public Property ShomareSabt As Object
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As Object = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabteSarGhofliSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Foroshande As Object = New PublicSarGhofliSaveItem
         Public Property Id As Object
         Public Property IdSanad As Object
@@ -747,15 +747,15 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKarshenas As Object
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
-        Public Property ShomareSabt As Object
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As Object = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
     Public Class PublicSabteVamSaveItem
         Public Property DateSabt As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Foroshande As Object = New PublicVamSaveItem
         Public Property Id As Object
         Public Property IdSanad As Object
@@ -771,9 +771,9 @@ Namespace SaveItem
         Public Property PriceNerkhSabetKarshenas As Object
         Public Property PriceNerkhSabetKharidar As Object
         Public Property PriceSabt As Object
-        Public Property ShomareSabt As Object
-        Public Property TelForoshande As Object
-        Public Property TelKharidar As Object
+        Public Property ShomareSabt As Object = ""
+        Public Property TelForoshande As Object = ""
+        Public Property TelKharidar As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -833,21 +833,21 @@ Namespace SaveItem
     End Class
 
     Public Class PublicSarGhofliSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property Area As Object
         Public Property DateOperation As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
-        Public Property NameMantaghe As Object
+        Public Property NameMantaghe As Object = ""
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceMax As Object
         Public Property PriceMin As Object
         Public Property PriceVam As Object
         Public Property SarGhofliStatus As Object = New PublicTwoSaveItem
         Public Property Street As Object = New PublicStreetSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property UserEditor As Object
     End Class
 
@@ -862,7 +862,7 @@ Namespace SaveItem
 
     Public Class PublicShahrSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
         Public Property Ostan As Object = New PublicOstanSaveItem
 
         Public Overrides Function ToString() As String
@@ -873,7 +873,7 @@ Namespace SaveItem
     Public Class PublicShobeSaveItem
         Public Property Bank As Object = New PublicBankSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -892,7 +892,7 @@ Namespace SaveItem
     Public Class PublicStreetSaveItem
         Public Property Bolvar As Object = New PublicBolvarSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -901,7 +901,7 @@ Namespace SaveItem
 
     Public Class PublicTwoSaveItem
         Public Property Id As Object
-        Public Property Name As Object
+        Public Property Name As Object = ""
 
         Public Overrides Function ToString() As String
             Return NzStr(Name)
@@ -909,13 +909,13 @@ Namespace SaveItem
     End Class
 
     Public Class PublicVamSaveItem
-        Public Property Address As Object
-        Public Property AddressMelk As Object
+        Public Property Address As Object = ""
+        Public Property AddressMelk As Object = ""
         Public Property DateOperation As Object
-        Public Property Description As Object
+        Public Property Description As Object = ""
         Public Property Id As Object
         Public Property KolMahGhest As Object
-        Public Property NameTypeVam As Object
+        Public Property NameTypeVam As Object = ""
         Public Property Persons As Object = New PublicPersonsSaveItem
         Public Property PriceGhest As Object
         Public Property PriceMax As Object
@@ -923,8 +923,8 @@ Namespace SaveItem
         Public Property PriceVam As Object
         Public Property SaleStatus As Object = New PublicTwoSaveItem
         Public Property Shobe As Object = New PublicShobeSaveItem
-        Public Property Tel As Object
-        Public Property TelNumber As Object
+        Public Property Tel As Object = ""
+        Public Property TelNumber As Object = ""
         Public Property TypeVam As Object
         Public Property UserEditor As Object
     End Class

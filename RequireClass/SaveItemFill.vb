@@ -6,7 +6,7 @@ Namespace SaveItem
         Public Shared Function FillSV(ByVal Row As DataRow, ByVal Item As PublicKarshenasSaveItem) As PublicKarshenasSaveItem
             If Item Is Nothing Then Item = New PublicKarshenasSaveItem
             FillFromRow(Item, Row)
-            If Item.FN_LN Is Nothing OrElse Item.FN_LN Is DBNull.Value Then Item.FN_LN = (NzStr(Item.Name) & " " & NzStr(Item.Family)).Trim
+            If NzStr(Item.FN_LN) = "" Then Item.FN_LN = (NzStr(Item.Name) & " " & NzStr(Item.Family)).Trim
             Return Item
         End Function
     End Class

@@ -19,11 +19,20 @@ Namespace UserOperation
             Return R
         End Function
 
-        ''' <summary>Removes the user's state row, so the program can be started by another user (change user).</summary>
+        ''' <summary>
+        ''' Takes the user off every row and one-editor-at-a-time operation the user holds open
+        ''' (UserEditor, the commission-rate flag), so other users can select them. The user's
+        ''' connection state in tblUserState is left as it is.
+        ''' </summary>
         Public Shared Function DeleteOneUserForSelectOtherOperation(ByVal UserName As String, ByVal ConnStr As String) As ResultBack.PublicResultBackProfessional
             Dim R As New ResultBack.PublicResultBackProfessional
             Try
-                Execute(ConnStr, "DELETE FROM tblUserState WHERE UserName = @UserName", P("@UserName", NzStr(UserName)))
+                For Each T As String In {"tblDateGhati", "tblNerkhGroup", "tblFacilityHome", "tblPishForoosh", "tblRahnEjareFacilityHome", "tblKharidFacilityHome",
+                                         "tblRahnEjareForOrderFacilityHome", "tblPhone", "tblSarGhofli", "tblVam", "tblKharidPhone", "tblKharidSarGhofli", "tblKharidVam",
+                                         "tblSabteMelk", "tblSabteChangeMelk", "tblSabtePhone", "tblSabteVam", "tblSabteSarGhofli", "tblSabtePishForoosh", "tblSabteRahnEjare", "tblSanad"}
+                    Execute(ConnStr, "UPDATE " & T & " SET UserEditor = NULL WHERE UserEditor = @UserName", P("@UserName", NzStr(UserName)))
+                Next
+                Execute(ConnStr, "UPDATE tblSetting SET FlagForNerkh = 0, UserEditorForNerkh = NULL WHERE UserEditorForNerkh = @UserName", P("@UserName", NzStr(UserName)))
                 R.Result = True
                 R.ResultError = False
             Catch ex As Exception

@@ -37,7 +37,7 @@ Partial Public Class FrmMain
             Else
                 ' Top-level items without a drop-down have no OwnerItem and get no button;
                 ' disabled items and "-" entries are left out too.
-                If (mymnuItem.Text <> "-") And mymnuItem.Enabled = True And (Not (mymnuItem.OwnerItem Is Nothing)) Then
+                If mymnuItem.Text IsNot Nothing AndAlso (mymnuItem.Text <> "-") And mymnuItem.Enabled = True And (Not (mymnuItem.OwnerItem Is Nothing)) Then
                     objBarItm = New UltraExplorerBarItem
                     objBarItm.Text = mymnuItem.Text.Trim()
                     ' The menu item's Name is stored here; a click looks the item up again by this
@@ -364,6 +364,7 @@ Partial Public Class FrmMain
                     Me.Close()
                     End
                 Else
+                    ConnStr = fcd.Tag
                     TimerCheckActiveUser.Enabled = True
                     TimerConnect.Enabled = True
                 End If

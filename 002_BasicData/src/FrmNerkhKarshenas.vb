@@ -116,7 +116,7 @@ Public Class FrmNerkhKarshenas
                 Dim Row As DataRow = ds.Tables(1).Rows(I)
                 Dim Svo As New SaveItem.PublicNerkhKarshenasSaveItem
                 Svo.Id = Row.Item("Id")
-                Svo.Name = CDec(Row.Item("Name"))
+                Svo.Name = CDbl(Row.Item("Name"))
                 Dim Lvi As New ListViewItem
                 Lvi.Text = String.Format("{0:D" & CStr(CStr(ds.Tables(1).Rows.Count).Length) & "}", I + 1)
                 Lvi.SubItems.Add(CStr(Svo.Name))

@@ -6,6 +6,7 @@ Public Class FrmSearchCreatorGridEx
     Private WithEvents TxtValue As New TextBox With {.Dock = DockStyle.Top}
     Private WithEvents BtnFilter As New Button With {.Text = "اعمال فیلتر", .Dock = DockStyle.Bottom}
     Private Table As DataTable
+    Private View As DataView
 
     Public Sub New()
         Me.Text = "فیلتر گزارش"
@@ -16,11 +17,14 @@ Public Class FrmSearchCreatorGridEx
         Me.Controls.Add(BtnFilter)
     End Sub
 
-    ' The grid is the report's grid; its bound table's view is filtered.
+    ' The grid is the report's grid (DataSource a DataSet with DataMember, a DataTable or a DataView); the view it shows is filtered.
     Public Overloads Function ShowDialog(ByVal Grid As Object, ByVal Owner As IWin32Window) As DialogResult
         Dim Source As Object = Grid.DataSource
-        If TypeOf Source Is DataView Then Table = CType(Source, DataView).Table Else Table = TryCast(Source, DataTable)
-        If Table Is Nothing Then Return DialogResult.Cancel
+        If TypeOf Source Is DataSet Then Source = If(CStr(Grid.DataMember) = "", Source.Tables(0), Source.Tables(CStr(Grid.DataMember)))
+        If TypeOf Source Is DataTable Then Source = CType(Source, DataTable).DefaultView
+        View = TryCast(Source, DataView)
+        If View Is Nothing Then Return DialogResult.Cancel
+        Table = View.Table
         CmbColumn.Items.Clear()
         For Each Col As DataColumn In Table.Columns
             CmbColumn.Items.Add(Col.ColumnName)
@@ -32,9 +36,9 @@ Public Class FrmSearchCreatorGridEx
     Private Sub BtnFilter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnFilter.Click
         Dim Value As String = Replace(Trim(TxtValue.Text), "'", "''")
         If Value = "" Then
-            Table.DefaultView.RowFilter = ""
+            View.RowFilter = ""
         Else
-            Table.DefaultView.RowFilter = "Convert([" & CmbColumn.Text & "], 'System.String') Like '%" & Value & "%'"
+            View.RowFilter = "Convert([" & CmbColumn.Text & "], 'System.String') Like '%" & Value & "%'"
         End If
         Me.DialogResult = DialogResult.OK
     End Sub

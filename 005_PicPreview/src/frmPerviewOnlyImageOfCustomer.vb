@@ -135,7 +135,7 @@ Public Class frmPerviewOnlyImageOfCustomer
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         Try
             If CheckValidation() Then
-                Dim FilePath As String = Application.StartupPath & "\Temp\ViewFile.POU"
+                Dim FilePath As String = Path.Combine(Application.StartupPath, "Temp", "ViewFile.POU")
                 ' The name is fixed, so each view overwrites the previous temp file. A missing
                 ' Temp folder throws and is reported below.
                 Dim fs As New FileStream(FilePath, FileMode.Create)

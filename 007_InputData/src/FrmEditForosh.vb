@@ -61,6 +61,7 @@ Public Class FrmEditForosh
         FillCombo(CmbJahat, ConnStr, "tblJahat")
         FillCombo(CmbNama, ConnStr, "tblNama")
         FillCombo(CmbHomeStatus, ConnStr, "tblHomeStatus")
+        FillFacilities(LstFacility, ConnStr)
         LoadData()
         UpdateUserEditor(ConnStr, "UpdateUserEditorForFacilityHome", GetSetProperties.Id, GetSetUserName)
     End Sub
@@ -107,6 +108,7 @@ Public Class FrmEditForosh
         txtMetrMinPrice.Text = NzText(Row("MetrMinPrice"))
         txtPriceMin.Text = NzText(Row("PriceMin"))
         txtDescription.Text = NzText(Row("Description"))
+        CheckFacilities(LstFacility, ConnStr, "tblForoshHome", "IdFacilityHome", GetSetProperties.Id)
     End Sub
 
     Private Sub BtnPersons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersons.Click
@@ -121,7 +123,7 @@ Public Class FrmEditForosh
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -158,7 +160,7 @@ Public Class FrmEditForosh
             CmbHomeStatus.Focus()
             Return False
         End If
-        If ValidDate(txtDateForosh) = False Then Return False
+        If ValidDate(txtDateForosh, ConnStr, GetSetNewSalId) = False Then Return False
         Return True
     End Function
 
@@ -168,7 +170,9 @@ Public Class FrmEditForosh
         Dim Rb As RequireClass.ResultBack.PublicResultBackProfessional = EditDataStatic()
         If Rb.Result = True And Rb.ResultError = False Then
             GetSetProperties.Persons = txtPersons.Tag
+            SaveFacilities(ConnStr, "DeleteForoshHome", "InsertForoshHome", "@IdFacilityHome", GetSetProperties.Id, LstFacility)
             UpdateListItem(ConnStr, "ViewAllFacility_FacilityHome_WithDetail", GetSetItem)
+            UpdateFacilityCells(GetSetItem, Function(IdFacility) New RequireClass.FindItem().FindFacilityDetailsForOneHome(ConnStr, IdFacility, GetSetProperties.Id))
             DialogDescription.Show.InfoMsgBox("ويرايش اطلاعات با موفقيت صورت گرفت.")
             Me.Close()
         End If

@@ -90,7 +90,7 @@ Public Class FrmEditForoshVam
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -107,7 +107,7 @@ Public Class FrmEditForoshVam
             CmbTypeVam.Focus()
             Return False
         End If
-        If ValidDate(txtDateOperation) = False Then Return False
+        If ValidDate(txtDateOperation, ConnStr, GetSetNewSalId) = False Then Return False
         Return True
     End Function
 

@@ -156,6 +156,12 @@ Partial Public Class FrmEditKharidSarGhofli
             Sv.DateOperation = New ClassDateTime().miladi(Trim(txtDate.Text))
             Sv.Description = Trim(txtDesc.Text)
             InputData.ListingEntry.UpdateListItem(ConnStr, "VIEW_KharidSarGhofli", Item)
+            ' Both area columns of FrmKharidSarGhofli name "Area", which the view lacks: they are
+            ' set from the form (columns "7" and "7_1").
+            Dim IMin As Integer = Item.ListView.Columns.IndexOfKey("7")
+            Dim IMax As Integer = Item.ListView.Columns.IndexOfKey("7_1")
+            If IMin > 0 AndAlso IMin < Item.SubItems.Count Then Item.SubItems(IMin).Text = Sv.AreaMin
+            If IMax > 0 AndAlso IMax < Item.SubItems.Count Then Item.SubItems(IMax).Text = Sv.AreaMax
         Catch ex As Exception
         End Try
     End Sub

@@ -89,6 +89,8 @@ Partial Class FrmEditPishForoosh
         Me.txtPrice = New System.Windows.Forms.TextBox
         Me.Label32 = New System.Windows.Forms.Label
         Me.txtDescription = New System.Windows.Forms.TextBox
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.LstFacility = New System.Windows.Forms.ListView
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
@@ -166,10 +168,12 @@ Partial Class FrmEditPishForoosh
         Me.TableLayoutPanel1.Controls.Add(Me.txtPrice, 1, 30)
         Me.TableLayoutPanel1.Controls.Add(Me.Label32, 0, 31)
         Me.TableLayoutPanel1.Controls.Add(Me.txtDescription, 1, 31)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label33, 0, 32)
+        Me.TableLayoutPanel1.Controls.Add(Me.LstFacility, 1, 32)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
-        Me.TableLayoutPanel1.RowCount = 33
+        Me.TableLayoutPanel1.RowCount = 34
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
@@ -202,6 +206,7 @@ Partial Class FrmEditPishForoosh
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 120.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle)
         Me.TableLayoutPanel1.TabIndex = 0
         '
@@ -639,6 +644,19 @@ Partial Class FrmEditPishForoosh
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.TabIndex = 32
         '
+        'Label33
+        '
+        Me.Label33.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.Label33.AutoSize = True
+        Me.Label33.Name = "Label33"
+        Me.Label33.Text = "امكانات"
+        '
+        'LstFacility
+        '
+        Me.LstFacility.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LstFacility.Name = "LstFacility"
+        Me.LstFacility.TabIndex = 33
+        '
         'Panel1
         '
         Me.Panel1.Controls.Add(Me.BtnAccept)
@@ -759,4 +777,6 @@ Partial Class FrmEditPishForoosh
     Friend WithEvents txtPrice As System.Windows.Forms.TextBox
     Friend WithEvents Label32 As System.Windows.Forms.Label
     Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents LstFacility As System.Windows.Forms.ListView
 End Class

@@ -61,6 +61,7 @@ Public Class FrmEditPishForoosh
         FillCombo(CmbJahat, ConnStr, "tblJahat")
         FillCombo(CmbNama, ConnStr, "tblNama")
         FillCombo(CmbHomeStatus, ConnStr, "tblHomeStatus")
+        FillFacilities(LstFacility, ConnStr)
         LoadData()
         UpdateUserEditor(ConnStr, "UpdateUserEditorForPishForoosh", GetSetProperties.Id, GetSetUserName)
     End Sub
@@ -105,6 +106,7 @@ Public Class FrmEditPishForoosh
         txtMetrPrice.Text = NzText(Row("MetrPrice"))
         txtPrice.Text = NzText(Row("Price"))
         txtDescription.Text = NzText(Row("Description"))
+        CheckFacilities(LstFacility, ConnStr, "tblPishForooshFacility", "IdPishForoosh", GetSetProperties.Id)
     End Sub
 
     Private Sub BtnPersons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersons.Click
@@ -119,7 +121,7 @@ Public Class FrmEditPishForoosh
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -156,7 +158,7 @@ Public Class FrmEditPishForoosh
             CmbHomeStatus.Focus()
             Return False
         End If
-        If ValidDate(txtDateForosh) = False Then Return False
+        If ValidDate(txtDateForosh, ConnStr, GetSetNewSalId) = False Then Return False
         If ValidDate(txtDateTahvil) = False Then Return False
         Return True
     End Function
@@ -167,7 +169,9 @@ Public Class FrmEditPishForoosh
         Dim Rb As RequireClass.ResultBack.PublicResultBackProfessional = EditDataStatic()
         If Rb.Result = True And Rb.ResultError = False Then
             GetSetProperties.Persons = txtPersons.Tag
+            SaveFacilities(ConnStr, "DeletePishForooshFacility", "InsertPishForooshFacility", "@IdPishForoosh", GetSetProperties.Id, LstFacility)
             UpdateListItem(ConnStr, "VIEWAllFacility_FacilityHome_PishForosh_WithDetail", GetSetItem)
+            UpdateFacilityCells(GetSetItem, Function(IdFacility) New RequireClass.FindItem().FindFacilityDetailsForPishForoosh(ConnStr, IdFacility, GetSetProperties.Id))
             DialogDescription.Show.InfoMsgBox("ويرايش اطلاعات با موفقيت صورت گرفت.")
             Me.Close()
         End If

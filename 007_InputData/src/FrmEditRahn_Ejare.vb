@@ -61,6 +61,7 @@ Public Class FrmEditRahn_Ejare
         FillCombo(CmbJahat, ConnStr, "tblJahat")
         FillCombo(CmbNama, ConnStr, "tblNama")
         FillCombo(CmbHomeStatus, ConnStr, "tblHomeStatus")
+        FillFacilities(LstFacility, ConnStr)
         LoadData()
         UpdateUserEditor(ConnStr, "UpdateUserEditorForRahnEjare", GetSetProperties.Id, GetSetUserName)
     End Sub
@@ -106,6 +107,7 @@ Public Class FrmEditRahn_Ejare
         txtPriceEjare.Text = NzText(Row("PriceEjare"))
         txtPriceMinEjare.Text = NzText(Row("PriceMinEjare"))
         txtDescription.Text = NzText(Row("Description"))
+        CheckFacilities(LstFacility, ConnStr, "tblRahnEjareHome", "IdRahnEjareFacilityHome", GetSetProperties.Id)
     End Sub
 
     Private Sub BtnPersons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersons.Click
@@ -120,7 +122,7 @@ Public Class FrmEditRahn_Ejare
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -157,7 +159,7 @@ Public Class FrmEditRahn_Ejare
             CmbHomeStatus.Focus()
             Return False
         End If
-        If ValidDate(txtDateForosh) = False Then Return False
+        If ValidDate(txtDateForosh, ConnStr, GetSetNewSalId) = False Then Return False
         Return True
     End Function
 
@@ -167,7 +169,9 @@ Public Class FrmEditRahn_Ejare
         Dim Rb As RequireClass.ResultBack.PublicResultBackProfessional = EditDataStatic()
         If Rb.Result = True And Rb.ResultError = False Then
             GetSetProperties.Persons = txtPersons.Tag
-            UpdateListItem(ConnStr, "ViewAllFacility_FacilityHome_RahnEjare_WithDetail", GetSetItem)
+            SaveFacilities(ConnStr, "DeleteRahnEjareHome", "InsertRahnEjareHome", "@IdRahnEjareFacilityHome", GetSetProperties.Id, LstFacility)
+            UpdateListItem(ConnStr, "ViewAllFacility_FacilityHome_RahnEjare_WithDetail", GetSetItem, "MetrPrice", "PriceEjare", "Price", "PriceMinEjare", "MetrMinPrice", "PriceRahn", "PriceMin", "PriceMinRahn")
+            UpdateFacilityCells(GetSetItem, Function(IdFacility) New RequireClass.FindItem().FindFacilityDetailsForRahnEjare(ConnStr, IdFacility, GetSetProperties.Id))
             DialogDescription.Show.InfoMsgBox("ويرايش اطلاعات با موفقيت صورت گرفت.")
             Me.Close()
         End If

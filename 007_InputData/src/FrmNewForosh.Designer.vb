@@ -93,6 +93,8 @@ Partial Class FrmNewForosh
         Me.txtPriceMin = New System.Windows.Forms.TextBox
         Me.Label34 = New System.Windows.Forms.Label
         Me.txtDescription = New System.Windows.Forms.TextBox
+        Me.Label35 = New System.Windows.Forms.Label
+        Me.LstFacility = New System.Windows.Forms.ListView
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
@@ -174,10 +176,12 @@ Partial Class FrmNewForosh
         Me.TableLayoutPanel1.Controls.Add(Me.txtPriceMin, 1, 32)
         Me.TableLayoutPanel1.Controls.Add(Me.Label34, 0, 33)
         Me.TableLayoutPanel1.Controls.Add(Me.txtDescription, 1, 33)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label35, 0, 34)
+        Me.TableLayoutPanel1.Controls.Add(Me.LstFacility, 1, 34)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
-        Me.TableLayoutPanel1.RowCount = 35
+        Me.TableLayoutPanel1.RowCount = 36
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
@@ -212,6 +216,7 @@ Partial Class FrmNewForosh
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 120.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle)
         Me.TableLayoutPanel1.TabIndex = 0
         '
@@ -674,6 +679,19 @@ Partial Class FrmNewForosh
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.TabIndex = 34
         '
+        'Label35
+        '
+        Me.Label35.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.Label35.AutoSize = True
+        Me.Label35.Name = "Label35"
+        Me.Label35.Text = "امكانات"
+        '
+        'LstFacility
+        '
+        Me.LstFacility.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LstFacility.Name = "LstFacility"
+        Me.LstFacility.TabIndex = 35
+        '
         'Panel1
         '
         Me.Panel1.Controls.Add(Me.BtnAccept)
@@ -798,4 +816,6 @@ Partial Class FrmNewForosh
     Friend WithEvents txtPriceMin As System.Windows.Forms.TextBox
     Friend WithEvents Label34 As System.Windows.Forms.Label
     Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents LstFacility As System.Windows.Forms.ListView
 End Class

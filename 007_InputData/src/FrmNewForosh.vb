@@ -42,6 +42,7 @@ Public Class FrmNewForosh
         FillCombo(CmbJahat, ConnStr, "tblJahat")
         FillCombo(CmbNama, ConnStr, "tblNama")
         FillCombo(CmbHomeStatus, ConnStr, "tblHomeStatus")
+        FillFacilities(LstFacility, ConnStr)
         ClearData()
     End Sub
 
@@ -80,6 +81,9 @@ Public Class FrmNewForosh
         txtMetrMinPrice.Text = "0"
         txtPriceMin.Text = "0"
         txtDescription.Text = ""
+        For Each It As ListViewItem In LstFacility.Items
+            It.Checked = False
+        Next
     End Sub
 
     Private Sub BtnPersons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersons.Click
@@ -94,7 +98,7 @@ Public Class FrmNewForosh
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -131,7 +135,7 @@ Public Class FrmNewForosh
             CmbHomeStatus.Focus()
             Return False
         End If
-        If ValidDate(txtDateForosh) = False Then Return False
+        If ValidDate(txtDateForosh, ConnStr, GetSetNewSalId) = False Then Return False
         Return True
     End Function
 
@@ -140,6 +144,7 @@ Public Class FrmNewForosh
         If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ثبت نماييد؟", False) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim Rb As RequireClass.ResultBack.PublicResultBackProfessional = AddDataStatic()
         If Rb.Result = True And Rb.ResultError = False Then
+            SaveFacilities(ConnStr, "", "InsertForoshHome", "@IdFacilityHome", Rb.Obj, LstFacility)
             DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
             RefreshList()
             ClearData()

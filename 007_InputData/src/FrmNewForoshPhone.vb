@@ -62,7 +62,7 @@ Public Class FrmNewForoshPhone
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -74,7 +74,7 @@ Public Class FrmNewForoshPhone
             BtnStreet.Focus()
             Return False
         End If
-        If ValidDate(txtDateOperation) = False Then Return False
+        If ValidDate(txtDateOperation, ConnStr, GetSetNewSalId) = False Then Return False
         Return True
     End Function
 

@@ -42,6 +42,7 @@ Public Class FrmNewPishForoosh
         FillCombo(CmbJahat, ConnStr, "tblJahat")
         FillCombo(CmbNama, ConnStr, "tblNama")
         FillCombo(CmbHomeStatus, ConnStr, "tblHomeStatus")
+        FillFacilities(LstFacility, ConnStr)
         ClearData()
     End Sub
 
@@ -78,6 +79,9 @@ Public Class FrmNewPishForoosh
         txtMetrPrice.Text = "0"
         txtPrice.Text = "0"
         txtDescription.Text = ""
+        For Each It As ListViewItem In LstFacility.Items
+            It.Checked = False
+        Next
     End Sub
 
     Private Sub BtnPersons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPersons.Click
@@ -92,7 +96,7 @@ Public Class FrmNewPishForoosh
         Me.Close()
     End Sub
 
-    ''' <summary>The owner, the street and the lookups must be chosen and the dates be valid.</summary>
+    ''' <summary>What a save needs: the pickers' and lookups' choices, and valid dates.</summary>
     Private Function ValidationData() As Boolean
         If txtPersons.Tag Is Nothing Then
             DialogDescription.Show.InfoMsgBox("مالك را انتخاب نماييد.")
@@ -129,7 +133,7 @@ Public Class FrmNewPishForoosh
             CmbHomeStatus.Focus()
             Return False
         End If
-        If ValidDate(txtDateForosh) = False Then Return False
+        If ValidDate(txtDateForosh, ConnStr, GetSetNewSalId) = False Then Return False
         If ValidDate(txtDateTahvil) = False Then Return False
         Return True
     End Function
@@ -139,6 +143,7 @@ Public Class FrmNewPishForoosh
         If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ثبت نماييد؟", False) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim Rb As RequireClass.ResultBack.PublicResultBackProfessional = AddDataStatic()
         If Rb.Result = True And Rb.ResultError = False Then
+            SaveFacilities(ConnStr, "", "InsertPishForooshFacility", "@IdPishForoosh", Rb.Obj, LstFacility)
             DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
             RefreshList()
             ClearData()

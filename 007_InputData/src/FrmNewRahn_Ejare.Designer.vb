@@ -91,6 +91,8 @@ Partial Class FrmNewRahn_Ejare
         Me.txtPriceMinEjare = New System.Windows.Forms.TextBox
         Me.Label33 = New System.Windows.Forms.Label
         Me.txtDescription = New System.Windows.Forms.TextBox
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.LstFacility = New System.Windows.Forms.ListView
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
@@ -170,10 +172,12 @@ Partial Class FrmNewRahn_Ejare
         Me.TableLayoutPanel1.Controls.Add(Me.txtPriceMinEjare, 1, 31)
         Me.TableLayoutPanel1.Controls.Add(Me.Label33, 0, 32)
         Me.TableLayoutPanel1.Controls.Add(Me.txtDescription, 1, 32)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label34, 0, 33)
+        Me.TableLayoutPanel1.Controls.Add(Me.LstFacility, 1, 33)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
-        Me.TableLayoutPanel1.RowCount = 34
+        Me.TableLayoutPanel1.RowCount = 35
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
@@ -207,6 +211,7 @@ Partial Class FrmNewRahn_Ejare
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 120.0!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle)
         Me.TableLayoutPanel1.TabIndex = 0
         '
@@ -656,6 +661,19 @@ Partial Class FrmNewRahn_Ejare
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.TabIndex = 33
         '
+        'Label34
+        '
+        Me.Label34.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.Label34.AutoSize = True
+        Me.Label34.Name = "Label34"
+        Me.Label34.Text = "امكانات"
+        '
+        'LstFacility
+        '
+        Me.LstFacility.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LstFacility.Name = "LstFacility"
+        Me.LstFacility.TabIndex = 34
+        '
         'Panel1
         '
         Me.Panel1.Controls.Add(Me.BtnAccept)
@@ -778,4 +796,6 @@ Partial Class FrmNewRahn_Ejare
     Friend WithEvents txtPriceMinEjare As System.Windows.Forms.TextBox
     Friend WithEvents Label33 As System.Windows.Forms.Label
     Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents LstFacility As System.Windows.Forms.ListView
 End Class

@@ -202,7 +202,7 @@ Partial Public Class FrmNewRahn_EjareOrder
             Dim myTop As Integer = 50
             Dim myLeft As Integer = 30
             For i As Integer = 0 To ds.Tables(1).Rows.Count - 1
-                Dim Lst As New ListView
+                Dim Lst As New WinCreatorComponent.ListView
                 Dim Lbl As New Label
                 Dim TagLable As New RequireClass.ListItem
                 Dim Facility As New RequireClass.SaveItem.PublicFacilitySaveItem

@@ -26,7 +26,7 @@ Partial Public Class FrmSearchForosh
             Dim Mfirst As Boolean = False
 
             For i = 0 To ds.Tables(1).Rows.Count - 1 Step 1
-                Dim Lst As New ListView
+                Dim Lst As New WinCreatorComponent.ListView
                 Dim lbl As New Label
                 Dim Item As New RequireClass.ListItem
                 Dim savePic As New RequireClass.SaveItem.PublicFacilitySaveItem

@@ -139,7 +139,7 @@ Partial Class FrmSearchKharid
             Dim i As Integer
             For i = 0 To CInt(ds.Tables(1).Rows.Count - 1)
 
-                Dim lst As New ListView
+                Dim lst As New WinCreatorComponent.ListView
                 Dim lbl As New Label
                 Dim TagLable As New RequireClass.ListItem
                 Dim SaveTage As New RequireClass.SaveItem.PublicFacilitySaveItem
@@ -215,7 +215,7 @@ Partial Class FrmSearchKharid
             Dim i As Integer
             For i = 0 To CInt(ds.Tables(1).Rows.Count - 1)
 
-                Dim lst As New ListView
+                Dim lst As New WinCreatorComponent.ListView
                 Dim lbl As New Label
                 Dim TagLable As New RequireClass.ListItem
                 Dim SaveTage As New RequireClass.SaveItem.PublicFacilitySaveItem

@@ -232,7 +232,7 @@ Partial Public Class FrmEditRahn_EjareOrder
             Dim LstW As Integer = 80
             Dim Selected As Boolean = False
             For i As Integer = 0 To ds.Tables(1).Rows.Count - 1
-                Dim Lst As New ListView
+                Dim Lst As New WinCreatorComponent.ListView
                 Dim LabNam As New Windows.Forms.Label
                 Dim ListI As New ListItem
                 Dim ItemL As New PublicFacilitySaveItem

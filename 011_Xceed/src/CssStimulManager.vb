@@ -7,7 +7,7 @@ Imports System.IO
 ''' <summary>
 ''' Shows a grid's data as a report (CssStimulManager_DaefaultQuery's ConvertLVToWinGrideEXAndShowRpt
 ''' and ConvertWinGrideEXAndShowRpt): the report file Str_ReportDefaultName in Str_RptPathDef is
-''' loaded, or created there on first use; the grid's table (tblData) and the header data
+''' loaded when it exists (a new report otherwise); the grid's table (tblData) and the header data
 ''' (DataDetail: company, report date, Desc1, Desc2) are registered and the report is shown.
 ''' On success Obj holds the StiReport.
 ''' </summary>
@@ -82,12 +82,6 @@ Public Class CssStimulManager
                 End If
             End If
             mReport.Dictionary.Synchronize()
-            If Not File.Exists(FileName) Then
-                Try
-                    mReport.Save(FileName)
-                Catch ex As Exception
-                End Try
-            End If
 
             If TypeOf ParentForm Is System.Windows.Forms.IWin32Window Then
                 mReport.Show(CType(ParentForm, System.Windows.Forms.IWin32Window))

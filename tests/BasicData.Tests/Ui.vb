@@ -1,10 +1,10 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-' The forms are shown (under Xvfb) and driven through their own controls and handlers. Every box of
-' DialogDescription.Show (frmMessageBox, modal) that appears meanwhile is answered OK / yes by a timer
-' that ticks inside the box's own modal loop; the boxes' texts are kept so a test can see what the
-' program said.
+' The forms are shown (under Xvfb) and driven through their own menus, buttons and handlers, as a
+' user would. A timer ticks inside every modal loop that opens meanwhile: it answers each box of
+' DialogDescription.Show (frmMessageBox) with Answer (OK is yes) and keeps its text in Messages,
+' and hands each form named by a Handler to it once, when the form shows.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module Ui
@@ -15,7 +15,7 @@ Public Module Ui
     End Property
 
     Public Function Scalar(ByVal Sql As String, ByVal ParamArray NameValue() As Object) As Object
-        Using Cn As New SqlConnection(ConnStr)
+        Using Cn As New SqlConnection(ConnStr & ";Pooling=false")
             Cn.Open()
             Using Cmd As New SqlCommand(Sql, Cn)
                 For I As Integer = 0 To NameValue.Length - 1 Step 2
@@ -41,12 +41,20 @@ Public Module Ui
         Return Found(0)
     End Function
 
-    Public Function Lv(ByVal Frm As Form) As ListView
-        Return CType(Find(Frm, "LVData"), ListView)
+    Public Function Lv(ByVal Frm As Form, Optional ByVal Name As String = "LVData") As ListView
+        Return CType(Find(Frm, Name), ListView)
     End Function
 
     Public Sub SetText(ByVal Frm As Form, ByVal Name As String, ByVal Text As String)
         Find(Frm, Name).Text = Text
+    End Sub
+
+    ''' <summary>Types Text into a box and presses Enter there (some quick searches search on Enter).</summary>
+    Public Sub Enter(ByVal Frm As Form, ByVal Name As String, ByVal Text As String)
+        Dim Box As Control = Find(Frm, Name)
+        Box.Text = Text
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, New Object() {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Shows a form (its Load runs) and lets it settle.</summary>
@@ -58,40 +66,111 @@ Public Module Ui
 
     ''' <summary>The texts of the boxes answered during the last Answering call, with their caption.</summary>
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The answer Answering gives each message box (OK is yes).</summary>
+    Public Answer As DialogResult = DialogResult.OK
 
-    ''' <summary>Runs Action; each message box it opens is answered with Answer.</summary>
-    Public Sub Answering(ByVal Action As Action, Optional ByVal Answer As DialogResult = DialogResult.OK)
+    ''' <summary>What to do with a form of a type when it shows (once): fill it and press its buttons.</summary>
+    Public Class Handler
+        Public TypeName As String
+        Public Act As Action(Of Form)
+        Public Done As Boolean
+    End Class
+    Public Function OnForm(ByVal TypeName As String, ByVal Act As Action(Of Form)) As Handler
+        Return New Handler With {.TypeName = TypeName, .Act = Act}
+    End Function
+
+    ''' <summary>
+    ''' Runs Action with the timer going. A handled form still open after its handler ran is closed; a
+    ''' form still open after 30 s is cancelled and the test fails.
+    ''' </summary>
+    Public Sub Answering(ByVal Action As Action, ByVal ParamArray Handlers() As Handler)
         Messages.Clear()
+        Dim Failure As Exception = Nothing
+        Dim Started As Date = Now
         Using Tm As New Timer()
             Tm.Interval = 50
             AddHandler Tm.Tick, Sub()
+                                    Dim Forms As New List(Of Form)
                                     For Each F As Form In Application.OpenForms
-                                        If F.GetType().Name = "frmMessageBox" AndAlso F.Visible AndAlso F.Modal Then
+                                        If F.Visible Then Forms.Add(F)
+                                    Next
+                                    For Each F As Form In Forms
+                                        If F.GetType().Name = "frmMessageBox" AndAlso F.Modal Then
                                             Dim Lbl() As Control = F.Controls.Find("lblMessage", True)
                                             Messages.Add(F.Text & ": " & If(Lbl.Length > 0, Lbl(0).Text, ""))
                                             F.DialogResult = Answer
-                                            Exit For
+                                            Exit Sub
                                         End If
+                                    Next
+                                    If (Now - Started).TotalSeconds > 30 Then
+                                        Failure = New TimeoutException("a form stayed open: " & String.Join(", ", Forms.Select(Function(F) F.GetType().Name)))
+                                        For Each F As Form In Forms
+                                            If F.Modal Then F.DialogResult = DialogResult.Cancel
+                                        Next
+                                        Exit Sub
+                                    End If
+                                    For Each F As Form In Forms
+                                        For Each H As Handler In Handlers
+                                            If Not H.Done AndAlso F.GetType().Name = H.TypeName Then
+                                                H.Done = True
+                                                ' Run from the message queue, not inside the tick: a timer does
+                                                ' not tick again while its Tick runs, and the handler's own
+                                                ' boxes need the ticks.
+                                                Dim Target As Form = F
+                                                Dim Act As Action(Of Form) = H.Act
+                                                F.BeginInvoke(New MethodInvoker(Sub()
+                                                                                    Try
+                                                                                        Act(Target)
+                                                                                    Catch ex As Exception
+                                                                                        Failure = ex
+                                                                                    End Try
+                                                                                    If Target.Visible Then Target.Close()
+                                                                                End Sub))
+                                                Exit Sub
+                                            End If
+                                        Next
                                     Next
                                 End Sub
             Tm.Start()
-            Action()
-            Tm.Stop()
+            Try
+                Action()
+            Finally
+                Tm.Stop()
+            End Try
         End Using
+        If Failure IsNot Nothing Then Throw New Exception("while a form was driven: " & Failure.ToString(), Failure)
+        For Each H As Handler In Handlers
+            Assert.True(H.Done, H.TypeName & " did not open")
+        Next
     End Sub
 
-    ''' <summary>Clicks a button of the form, answering the boxes it opens.</summary>
-    Public Sub ClickAnswering(ByVal Frm As Form, ByVal ButtonName As String, Optional ByVal Answer As DialogResult = DialogResult.OK)
-        Answering(Sub() CType(Find(Frm, ButtonName), Button).PerformClick(), Answer)
+    ''' <summary>Presses a button (the boxes it opens are answered by the running Answering).</summary>
+    Public Sub Press(ByVal Frm As Form, ByVal ButtonName As String)
+        CType(Find(Frm, ButtonName), Button).PerformClick()
+    End Sub
+
+    Public Sub ClickAnswering(ByVal Frm As Form, ByVal ButtonName As String, ByVal ParamArray Handlers() As Handler)
+        Answering(Sub() Press(Frm, ButtonName), Handlers)
     End Sub
 
     ''' <summary>Clicks an item of the list's context menu (ToolStripMenuItem2 new, 3 edit, 4 delete ...).</summary>
-    Public Sub ClickMenu(ByVal Frm As Form, ByVal ItemName As String, Optional ByVal Answer As DialogResult = DialogResult.OK)
-        Dim Menu As ContextMenuStrip = Lv(Frm).ContextMenuStrip
-        Dim Item As ToolStripItem = Menu.Items(ItemName)
-        Assert.NotNull(Item)
-        Answering(Sub() Item.PerformClick(), Answer)
+    Public Sub ClickMenu(ByVal Frm As Form, ByVal ItemName As String, ByVal ParamArray Handlers() As Handler)
+        ClickMenuOf(Lv(Frm), ItemName, Handlers)
     End Sub
+    Public Sub ClickMenuOf(ByVal Owner As Control, ByVal ItemName As String, ByVal ParamArray Handlers() As Handler)
+        Dim Item As ToolStripItem = FindItem(Owner.ContextMenuStrip.Items, ItemName)
+        Assert.True(Item IsNot Nothing, Owner.Name & "'s menu has no item " & ItemName)
+        Answering(Sub() Item.PerformClick(), Handlers)
+    End Sub
+
+    Private Function FindItem(ByVal Items As ToolStripItemCollection, ByVal Name As String) As ToolStripItem
+        For Each Item As ToolStripItem In Items
+            If Item.Name = Name Then Return Item
+            Dim Drop As ToolStripDropDownItem = TryCast(Item, ToolStripDropDownItem)
+            If Drop IsNot Nothing AndAlso FindItem(Drop.DropDownItems, Name) IsNot Nothing Then Return FindItem(Drop.DropDownItems, Name)
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>The list's row whose column Col shows Text, or Nothing.</summary>
     Public Function Row(ByVal List As ListView, ByVal Col As Integer, ByVal Text As String) As ListViewItem

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ' More of what the tests share: rows found by any cell, pickers' choices set as the pickers set them,
-' the generic search dialog's filter and the one-editor mark.
+' the lists' quick search, the owner filter and the one-editor mark.
 Public Module Helpers
     ''' <summary>The list's row that shows Text in any column, or Nothing.</summary>
     Public Function RowWith(ByVal List As ListView, ByVal Text As String) As ListViewItem
@@ -19,32 +19,29 @@ Public Module Helpers
     End Sub
 
     ''' <summary>
-    ''' The filter WinSearchCreator.FrmSearchCreator builds for "Column = Value" over the list's
-    ''' columns, as the list's search item hands it the columns.
+    ''' The list's quick search: its menu item 9 opens WinSearchCreator.FrmQuickSearchByName, where the
+    ''' column captioned Column is picked and Value typed; the typing refreshes the list. Gives the
+    ''' filter the box made.
     ''' </summary>
-    Public Function SearchCreatorFilter(ByVal List As ListView, ByVal Column As String, ByVal Value As String) As String
-        Dim Frm As New WinSearchCreator.FrmSearchCreator
-        Frm.GetSetListColumn_PublicDataTypeForColumn = (New RequireClass.LoadClass.FillClass).FillArrByLstColumn(List)
-        Open(Frm)
+    Public Function QuickSearch(ByVal List As Form, ByVal Column As String, ByVal Value As String) As String
+        ClickMenu(List, "ToolStripMenuItem9")
+        NoErrors()
+        Dim Q As WinSearchCreator.FrmQuickSearchByName = Nothing
+        For Each F As Form In Application.OpenForms
+            If TypeOf F Is WinSearchCreator.FrmQuickSearchByName Then Q = F
+        Next
+        Assert.NotNull(Q)
         Try
-            Dim Box As GroupBox = Nothing
-            For Each C As Control In AllControls(Frm)
-                If TypeOf C Is GroupBox AndAlso TypeOf C.Tag Is RequireClass.ListItem Then Box = C : Exit For
+            CType(Find(Q, "CmbColumn"), ComboBox).SelectedItem = Column
+            Answering(Sub() SetText(Q, "TxtSearch", Value))
+            NoErrors()
+            Assert.NotEqual(0, Lv(List).Items.Count)
+            For Each Itm As ListViewItem In Lv(List).Items
+                Assert.Same(Itm, RowWith(Lv(List), Value))
             Next
-            Assert.NotNull(Box)
-            Dim Field As ComboBox = Box.Tag.Tag2
-            For Each It As Object In Field.Items
-                If It.Tag.ColumnName = Column Then Field.SelectedItem = It
-            Next
-            Assert.NotNull(Field.SelectedItem)
-            Dim Compare As ComboBox = Box.Tag.Tag4
-            For Each It As Object In Compare.Items
-                If CStr(It.Tag) = "=" Then Compare.SelectedItem = It
-            Next
-            Box.Tag.Tag6.Text = Value
-            Return Frm.CreateSearch()
+            Return Q.CreateFilter(Value)
         Finally
-            Frm.Close()
+            Q.Close()
         End Try
     End Function
 
@@ -55,6 +52,14 @@ Public Module Helpers
             All.AddRange(AllControls(C))
         Next
         Return All
+    End Function
+
+    ''' <summary>
+    ''' The filter that keeps a list to this test's owner: the database is shared with the other
+    ''' parts' tests, whose rows need not carry everything a list shows.
+    ''' </summary>
+    Public Function Mine(ByVal B As Seed) As String
+        Return "IdPersons = " & B.Person.Id
     End Function
 
     ''' <summary>Who has the row open (its UserEditor), "" when no one.</summary>

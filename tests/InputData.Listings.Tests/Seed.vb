@@ -7,6 +7,9 @@ Imports RequireClass.SaveItem
 Public Class Seed
     Public Person As New PublicPersonsSaveItem
     Public Street As New PublicStreetSaveItem
+    ''' <summary>A facility with a list of details (one test facility shared by all runs) and its detail.</summary>
+    Public Const Facility As String = "پاركينگ آزمون"
+    Public Const FacilityDetail As String = "مسقف"
 
     Public Sub New()
         Dim Family As String = UniqueName("آزمون")
@@ -39,6 +42,10 @@ Public Class Seed
         For Each T As String In New String() {"tblMelkType", "tblTypeKarbari", "tblJahat", "tblNama"}
             If CInt(Scalar("SELECT COUNT(*) FROM " & T)) = 0 Then Add(T, "آزمون")
         Next
+        If CInt(Scalar("SELECT COUNT(*) FROM tblFacility WHERE Name = @n", "@n", Facility)) = 0 Then
+            Scalar("INSERT INTO tblFacility (Name, TypeFacility) VALUES (@n, 2)", "@n", Facility)
+            Add("tblFacilityDetails", FacilityDetail, "IdFacility", Scalar("SELECT MAX(Id) FROM tblFacility WHERE Name = @n", "@n", Facility))
+        End If
         If CInt(Scalar("SELECT COUNT(*) FROM tblShobe")) = 0 Then
             Add("tblShobe", "مركزي", "IdBank", Add("tblBank", "ملي"))
         End If

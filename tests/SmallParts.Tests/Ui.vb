@@ -51,10 +51,11 @@ Public Module Ui
     Public ReadOnly Messages As New List(Of String)
 
     ''' <summary>Runs Action (which shows a modal form); on each tick the open boxes are answered and Act does the user's part.
-    ''' After 30 seconds every open form but the test's is closed.</summary>
+    ''' A failure in Act, or 30 seconds, closes the open forms and fails.</summary>
     Public Sub Driving(ByVal Action As Action, ByVal Act As Action)
         Messages.Clear()
         Dim Started As Date = Now
+        Dim Failure As Exception = Nothing
         Using Tm As New Timer()
             Tm.Interval = 100
             AddHandler Tm.Tick, Sub()
@@ -65,18 +66,22 @@ Public Module Ui
                                             Exit Sub
                                         End If
                                     Next
-                                    If (Now - Started).TotalSeconds > 30 Then
-                                        For Each F As Form In New ArrayList(Application.OpenForms)
-                                            F.Close()
-                                        Next
-                                    Else
+                                    Try
+                                        If (Now - Started).TotalSeconds > 30 Then Throw New TimeoutException("The forms were left open.")
                                         Act()
-                                    End If
+                                    Catch ex As Exception
+                                        Failure = ex
+                                        Tm.Stop()
+                                        For Each F As Form In New ArrayList(Application.OpenForms)
+                                            If F.Modal Then F.DialogResult = DialogResult.Cancel Else F.Close()
+                                        Next
+                                    End Try
                                 End Sub
             Tm.Start()
             Action()
             Tm.Stop()
         End Using
+        If Failure IsNot Nothing Then Throw New Exception("While the form ran: " & Failure.Message, Failure)
     End Sub
 
     Public Sub NoErrors()

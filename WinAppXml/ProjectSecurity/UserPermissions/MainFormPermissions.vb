@@ -105,7 +105,8 @@ Namespace ProjectSecurity.UserPermissions.Business
         ''' <summary>
         ''' Hides (and disables) every menu item of the main form, and every button of ToolStrip, that
         ''' the user may not use. A button belongs to the menu item whose name it carries after its
-        ''' "T" (TMenuItem011 is MenuItem011). A menu left with no visible item is hidden too.
+        ''' "T" (TMenuItem011 is MenuItem011). A menu left with no visible item is hidden too, and so are the
+        ''' items (and their buttons) of a hidden menu.
         ''' </summary>
         Public Sub ApplyUserPermissions(ByVal ToolStrip As ToolStrip)
             Try
@@ -114,16 +115,22 @@ Namespace ProjectSecurity.UserPermissions.Business
                 DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام خواندن دسترسي هاي كاربر.")
                 Exit Sub
             End Try
-            If mMainForm IsNot Nothing Then
-                For Each Strip As MenuStrip In FindMenuStrips(mMainForm)
-                    ApplyToItems(Strip.Items)
-                Next
-            End If
+            Dim Strips As New List(Of MenuStrip)
+            If mMainForm IsNot Nothing Then Strips = FindMenuStrips(mMainForm)
+            For Each Strip As MenuStrip In Strips
+                ApplyToItems(Strip.Items)
+            Next
             If ToolStrip IsNot Nothing Then
                 For Each Itm As ToolStripItem In ToolStrip.Items
                     Dim Name As String = Itm.Name
                     If Name.StartsWith("T", StringComparison.Ordinal) AndAlso Name.Length > 1 Then Name = Name.Substring(1)
-                    If Not (IsAllowed(Name) AndAlso IsAllowed(Itm.Name)) Then
+                    ' The button also goes when its menu item was shut (with the menu above it).
+                    Dim MenuShut As Boolean = False
+                    For Each Strip As MenuStrip In Strips
+                        Dim Found As ToolStripItem = FindItem(Strip.Items, Name)
+                        If Found IsNot Nothing AndAlso Not Found.Available AndAlso Not Found.Enabled Then MenuShut = True
+                    Next
+                    If MenuShut OrElse Not (IsAllowed(Name) AndAlso IsAllowed(Itm.Name)) Then
                         Itm.Visible = False
                         Itm.Enabled = False
                     End If
@@ -131,24 +138,41 @@ Namespace ProjectSecurity.UserPermissions.Business
             End If
         End Sub
 
+        ''' <summary>The item named Name among Items and their sub-items; Nothing when there is none.</summary>
+        Private Shared Function FindItem(ByVal Items As ToolStripItemCollection, ByVal Name As String) As ToolStripItem
+            For Each Itm As ToolStripItem In Items
+                If Itm.Name = Name Then Return Itm
+                Dim MenuItm As ToolStripMenuItem = TryCast(Itm, ToolStripMenuItem)
+                If MenuItm IsNot Nothing Then
+                    Dim Found As ToolStripItem = FindItem(MenuItm.DropDownItems, Name)
+                    If Found IsNot Nothing Then Return Found
+                End If
+            Next
+            Return Nothing
+        End Function
+
         Private Function IsAllowed(ByVal MenuName As String) As Boolean
             Dim P As MenuPermission = Nothing
             If mPermissions IsNot Nothing AndAlso mPermissions.TryGetValue(MenuName, P) Then Return P.CanShow
             Return True
         End Function
 
-        ''' <summary>Applies the permissions to Items; returns True when any of them stays available.</summary>
-        Private Function ApplyToItems(ByVal Items As ToolStripItemCollection) As Boolean
+        ''' <summary>
+        ''' Applies the permissions to Items; returns True when any of them stays available. The items
+        ''' of a menu the user may not use are shut too (ParentAllowed False), so none of them stays
+        ''' reachable by its shortcut.
+        ''' </summary>
+        Private Function ApplyToItems(ByVal Items As ToolStripItemCollection, Optional ByVal ParentAllowed As Boolean = True) As Boolean
             Dim AnyLeft As Boolean = False
             For Each Itm As ToolStripItem In Items
-                Dim Allowed As Boolean = IsAllowed(Itm.Name)
+                Dim Allowed As Boolean = ParentAllowed AndAlso IsAllowed(Itm.Name)
                 Dim MenuItm As ToolStripMenuItem = TryCast(Itm, ToolStripMenuItem)
-                If Allowed AndAlso MenuItm IsNot Nothing AndAlso MenuItm.DropDownItems.Count > 0 Then
+                If MenuItm IsNot Nothing AndAlso MenuItm.DropDownItems.Count > 0 Then
                     Dim HasMenuChildren As Boolean = False
                     For Each Child As ToolStripItem In MenuItm.DropDownItems
                         If TypeOf Child Is ToolStripMenuItem Then HasMenuChildren = True
                     Next
-                    If ApplyToItems(MenuItm.DropDownItems) = False AndAlso HasMenuChildren Then Allowed = False
+                    If ApplyToItems(MenuItm.DropDownItems, Allowed) = False AndAlso HasMenuChildren Then Allowed = False
                 End If
                 If Not Allowed Then
                     Itm.Visible = False
