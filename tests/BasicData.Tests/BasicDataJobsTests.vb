@@ -334,4 +334,23 @@ Public Class BasicDataJobsTests
         Dim Id As Object = Picked(0).Tag.Id
         Assert.Equal(CStr(Scalar("SELECT Name FROM tblMoein WHERE Id = @id", "@id", Id)), Picked(0).Tag.Name)
     End Sub
+    ' A delete the user declines deletes nothing; the list is reloaded and still shows the row.
+    <Fact>
+    Public Sub DeclinedDeleteKeepsTheRow()
+        Dim Name As String = UniqueName("بانك")
+        Dim IdBank As Long = AddRow("tblBank", "Name", Name)
+        Dim List As FrmBank = Open(New FrmBank With {.GetSetUserName = "admin"})
+        Try
+            SelectOnly(Lv(List), Row(Lv(List), 1, Name))
+            Answer = DialogResult.No
+            ClickMenu(List, "ToolStripMenuItem4")
+            Assert.Single(Messages)
+            Assert.Equal(1, Count("tblBank", "Id", IdBank))
+            Assert.NotNull(Row(Lv(List), 1, Name))
+        Finally
+            Answer = DialogResult.OK
+            List.Close()
+            DeleteRow("tblBank", IdBank)
+        End Try
+    End Sub
 End Class

@@ -41,6 +41,12 @@ Public Class Job
     Public Sub Run(ByVal Value As String, ByVal Value2 As String)
         Try
             Open(List)
+            ' The list holds the table's rows (reloaded when another user changed the table meanwhile).
+            Dim Tries As Integer = 0
+            Do Until CInt(Scalar("SELECT COUNT(*) FROM " & Table)) = ListView.Items.Count OrElse Tries = 3
+                Tries += 1
+                Reload(List)
+            Loop
             Assert.Equal(CInt(Scalar("SELECT COUNT(*) FROM " & Table)), ListView.Items.Count)
 
             Dim NewHandlers As New List(Of Handler)(Pickers())

@@ -149,10 +149,6 @@ Public Module Ui
         CType(Find(Frm, ButtonName), Button).PerformClick()
     End Sub
 
-    Public Sub ClickAnswering(ByVal Frm As Form, ByVal ButtonName As String, ByVal ParamArray Handlers() As Handler)
-        Answering(Sub() Press(Frm, ButtonName), Handlers)
-    End Sub
-
     ''' <summary>Clicks an item of the list's context menu (ToolStripMenuItem2 new, 3 edit, 4 delete ...).</summary>
     Public Sub ClickMenu(ByVal Frm As Form, ByVal ItemName As String, ByVal ParamArray Handlers() As Handler)
         ClickMenuOf(Lv(Frm), ItemName, Handlers)

@@ -22,7 +22,9 @@ Public Class ForoshTests
             Function()
                 Assert.Equal(1, FacilityRows("tblFacilityHome", "tblForoshHome", "IdFacilityHome", Desc))
                 Assert.NotNull(RowWith(Lv(List), Seed.FacilityDetail))
-                Return SearchByPerson(New FrmSearchForosh, B)
+                Dim Filter As String = SearchByPerson(New FrmSearchForosh, B, True)
+                Assert.Contains("IdFacility", Filter)
+                Return Filter
             End Function,
             Function(Itm) New FrmEditForosh With {.GetSetUserName = "admin", .GetSetRadif = Itm.Text, .GetSetProperties = Itm.Tag, .GetSetItem = Itm},
             "txtPrice", "6000000000", "Price",

@@ -87,11 +87,20 @@ Public Module Job
     End Sub
 
     ''' <summary>The filter a search form hands back in Tag after its accept button.</summary>
-    Public Function SearchByPerson(ByVal Frm As Form, ByVal B As Seed) As String
+    Public Function SearchByPerson(ByVal Frm As Form, ByVal B As Seed, Optional ByVal WithFacility As Boolean = False) As String
         Open(Frm)
         Dim F As Object = Frm
         F.ArrayOfPersons.Add(B.Person)
         SetTag(Frm, "txtPersons", B.Person)
+        If WithFacility Then
+            Dim Ticked As Boolean = False
+            For Each Lst As ListView In F.ArryOfListView
+                For Each It As ListViewItem In Lst.Items
+                    If It.Text = Seed.FacilityDetail AndAlso Lst.Tag.Tag.Name = Seed.Facility Then It.Checked = True : Ticked = True
+                Next
+            Next
+            Assert.True(Ticked, "the search form offers no list for the test facility")
+        End If
         ClickAnswering(Frm, "BtnAccept")
         NoErrors()
         If Not Frm.IsDisposed Then Frm.Close()

@@ -28,13 +28,14 @@ Public Class PicPreviewTests
         Dim Viewer As String = Path.Combine(Path.GetTempPath(), UniqueName("viewer") & ".sh")
         File.WriteAllText(Viewer, "#!/bin/sh" & vbLf)
         Dim Frm As New frmListProgram With {.GetSetUserName = User}
+        ' Mono's file dialog starts in the folder it last showed: it is sent to the program's folder.
+        CType(GetType(frmListProgram).GetProperty("OpenFileDialog1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm), OpenFileDialog).InitialDirectory = Path.GetDirectoryName(Viewer)
         Dim StepNo As Integer = 0
         Dim Added As Integer = -1
         Try
             Driving(Sub() Frm.ShowDialog(), Sub()
                                                 For Each F As Form In Application.OpenForms
                                                     If F IsNot Frm AndAlso F.Visible AndAlso F.Modal Then
-                                                        Console.WriteLine("DBG " & F.GetType().FullName & " [" & F.Text & "] " & StepNo)
                                                         FileNameBox(F).Text = Viewer
                                                         F.BeginInvoke(New MethodInvoker(AddressOf Inside(Of Button)(F, "Open").PerformClick))
                                                         Exit Sub
