@@ -22,74 +22,88 @@ Namespace CssEnum
 
     Public Class ShareCssEnum
 
-        ''' <summary>Kind of data a list column or search field holds; several names stand for one kind.</summary>
+        ''' <summary>
+        ''' Kind of data a list column or search field holds; several names stand for one kind. The
+        ''' values are those FrmSearchCreator switches on: 0 none, 1 date (kept as a Miladi DateTime,
+        ''' shown and typed as Shamsi, searched through ClassDateTime.miladi), 2 yes/no, 3 whole number
+        ''' (ids, counts, amounts in rials), 4 text, 5 date kept as Shamsi text (searched as typed; no
+        ''' column of the program is one), 6 number with two decimals, 10 small number with two
+        ''' decimals; the report grid's own kinds (Time, Satus, ByteArray) lie outside them.
+        ''' </summary>
         Public Enum DataType
-            [String]
-            AdadType
-            BigInt
-            BinaryString
-            Bint
-            [CDate]
-            [CDecimal]
-            [CStr]
-            [Currency] = Money
-            DBBigInt = 9
-            DBDateTime
-            DBVarChar
-            DTDecimal
-            DTString
-            DataTypeNumeric = Money
-            DataTypeString = [String]
-            [Date] = 16
-            DateS
-            DateShamsi
-            [DateTime]
-            DateType
-            [Decimal]
-            DigitType
-            [Int] = [Integer]
-            [Integer] = 24
-            [Long]
-            MiladiDate
-            Money
-            NVarChar
-            [Number]
-            NumberC
-            NumberGreaterThanZero
-            [Numeric] = Money
-            NumericType = 33
-            NvarcharType
-            PersianDate
-            ShamsiDate
-            ShamsiType
-            [Str]
-            StrType
-            StringType
-            TarikhShamsi
-            Tedad = [Integer]
-            [Text] = [String]
-            TextBox = [String]
-            VarChar = 45
-            decimalType
-            sh_Date
-            sh_Decimal
-            sh_Nvarchar
-            tChar
-            tDate
-            tNumeric
-            tarikh
-            tpInteger = [Integer]
-            tpString = [String]
-            [Boolean] = 56
-            twoDecimalNumber
-            fourDecimalNumber
-            decimalNumber
-            [Nothing]
-            NULL
-            Satus
-            Time
-            RealNumber
-            ByteArray
+            [Nothing] = 0
+            NULL = 0
+
+            [Date] = 1
+            [CDate] = 1
+            DateS = 1
+            DateShamsi = 1
+            [DateTime] = 1
+            DateType = 1
+            DBDateTime = 1
+            MiladiDate = 1
+            PersianDate = 1
+            ShamsiDate = 1
+            ShamsiType = 1
+            sh_Date = 1
+            tarikh = 1
+            TarikhShamsi = 1
+            tDate = 1
+
+            [Boolean] = 2
+
+            [Integer] = 3
+            [Int] = 3
+            [Long] = 3
+            BigInt = 3
+            DBBigInt = 3
+            [Decimal] = 3
+            [CDecimal] = 3
+            DTDecimal = 3
+            decimalType = 3
+            decimalNumber = 3
+            sh_Decimal = 3
+            DigitType = 3
+            AdadType = 3
+            Tedad = 3
+            tpInteger = 3
+            [Number] = 3
+            NumberC = 3
+            NumberGreaterThanZero = 3
+            [Numeric] = 3
+            NumericType = 3
+            tNumeric = 3
+            DataTypeNumeric = 3
+            Money = 3
+            [Currency] = 3
+
+            [String] = 4
+            [Str] = 4
+            StrType = 4
+            StringType = 4
+            [CStr] = 4
+            [Text] = 4
+            TextBox = 4
+            tpString = 4
+            DataTypeString = 4
+            DTString = 4
+            VarChar = 4
+            DBVarChar = 4
+            NVarChar = 4
+            NvarcharType = 4
+            sh_Nvarchar = 4
+            tChar = 4
+            BinaryString = 4
+            Bint = 4
+
+            twoDecimalNumber = 6
+            RealNumber = 6
+
+            Time = 7
+            Satus = 8
+            ByteArray = 9
+
+            fourDecimalNumber = 10
         End Enum
 
         ''' <summary>Index (in OperationSoftWare) of the operation that a pre-sale voucher records.</summary>

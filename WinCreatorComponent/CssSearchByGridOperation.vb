@@ -48,7 +48,7 @@ Public Class CssSearchByGridOperation
                 Dim Kind As ColumnKind
                 If Tag IsNot Nothing AndAlso Not String.IsNullOrEmpty(Tag.ColumnName) Then
                     Name = Tag.ColumnName
-                    Kind = If(IsNumberType(Tag.DataType.ToString()), ColumnKind.Number, ColumnKind.Text)
+                    Kind = If(IsNumberType(Tag.DataType), ColumnKind.Number, ColumnKind.Text)
                 ElseIf Not KeyUsed Then
                     Name = mKeyClmName
                     Kind = ColumnKind.Key
@@ -143,7 +143,7 @@ Public Class CssSearchByGridOperation
                 End If
                 Dim IsNumber As Boolean
                 If Tag IsNot Nothing Then
-                    IsNumber = IsNumberType(Tag.DataType.ToString())
+                    IsNumber = IsNumberType(Tag.DataType)
                 Else
                     IsNumber = GQT.Type Is GetType(Decimal) OrElse GQT.Type Is GetType(Long) OrElse GQT.Type Is GetType(Integer) OrElse GQT.Type Is GetType(Double)
                 End If
@@ -171,12 +171,8 @@ Public Class CssSearchByGridOperation
     End Enum
 
     ''' <summary>True for the PublicDataTypeForColumn kinds that hold numbers (money, integer, number ...).</summary>
-    Private Shared Function IsNumberType(ByVal KindName As String) As Boolean
-        Dim K As String = KindName.ToLowerInvariant()
-        For Each Part As String In New String() {"int", "long", "money", "currency", "num", "decimal", "real", "digit", "adad", "tedad"}
-            If K.Contains(Part) Then Return True
-        Next
-        Return False
+    Private Shared Function IsNumberType(ByVal Kind As RequireClass.CssEnum.ShareCssEnum.DataType) As Boolean
+        Return Kind = RequireClass.CssEnum.ShareCssEnum.DataType.Integer Or Kind = RequireClass.CssEnum.ShareCssEnum.DataType.RealNumber Or Kind = RequireClass.CssEnum.ShareCssEnum.DataType.fourDecimalNumber
     End Function
 
 End Class

@@ -153,9 +153,8 @@ Public Class FrmQuickSearchByName
         Return Filter
     End Function
 
-    Private Shared Function IsText(ByVal DataType As Object) As Boolean
-        Dim Name As String = LCase(CStr(DataType.ToString))
-        Return Name.Contains("str") Or Name.Contains("char") Or Name.Contains("text") Or Name.Contains("date") Or Name.Contains("tarikh")
+    Private Shared Function IsText(ByVal DataType As CssEnum.ShareCssEnum.DataType) As Boolean
+        Return DataType = CssEnum.ShareCssEnum.DataType.String Or DataType = CssEnum.ShareCssEnum.DataType.ShamsiDate
     End Function
 
     ' Refreshes the parent list: a RefreshData with one filter gets the list's own filter joined with And;

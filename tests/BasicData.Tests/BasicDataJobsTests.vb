@@ -334,6 +334,7 @@ Public Class BasicDataJobsTests
         Dim Id As Object = Picked(0).Tag.Id
         Assert.Equal(CStr(Scalar("SELECT Name FROM tblMoein WHERE Id = @id", "@id", Id)), Picked(0).Tag.Name)
     End Sub
+
     ' A delete the user declines deletes nothing; the list is reloaded and still shows the row.
     <Fact>
     Public Sub DeclinedDeleteKeepsTheRow()

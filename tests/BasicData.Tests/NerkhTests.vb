@@ -109,4 +109,41 @@ Public Class NerkhTests
             SetFlag(False, DBNull.Value)
         End Try
     End Sub
+
+    ' Brackets are removed from the top down: deleting a lower bracket is refused with a message.
+    <Fact>
+    Public Sub OnlyTheHighestBracketIsDeleted()
+        Dim IdGroup As Object = Scalar("INSERT INTO tblNerkhGroup (Name, ActiveDeActive, UserName) VALUES (@n, 1, 'admin'); SELECT SCOPE_IDENTITY()", "@n", UniqueName("گروه"))
+        Dim Frm As FrmNerkh1 = Open(New FrmNerkh1 With {.GetSetUserName = "admin"})
+        Try
+            Tree(Frm).SelectedNode = GroupNode(Frm, IdGroup)
+            Dim List As ListView = Lv(Frm, "LVNerkh")
+            ClickMenuOf(List, "LVNew", OnForm("FrmNewNerkh", Sub(F)
+                                                                 SetText(F, "UltraMskPriceTa", "1000000")
+                                                                 SetText(F, "txtname", "2")
+                                                                 Press(F, "BtnAccept")
+                                                                 SetText(F, "UltraMskPriceTa", "5000000")
+                                                                 SetText(F, "txtname", "1")
+                                                                 Press(F, "BtnAccept")
+                                                             End Sub))
+            NoErrors()
+            Assert.Equal(2, Count("tblNerkh", "IdNerkhGroup", IdGroup))
+            Assert.Equal(2, List.Items.Count)
+
+            SelectOnly(List, List.Items(0))
+            ClickMenuOf(List, "LVDelete")
+            Assert.Contains(Messages, Function(M) M.StartsWith(DialogDescription.Resources.CaptionError))
+            Assert.Equal(2, Count("tblNerkh", "IdNerkhGroup", IdGroup))
+
+            SelectOnly(List, List.Items(1))
+            ClickMenuOf(List, "LVDelete")
+            NoErrors()
+            Assert.Equal(1, Count("tblNerkh", "IdNerkhGroup", IdGroup))
+            Assert.Equal(1, List.Items.Count)
+        Finally
+            Frm.Close()
+            Scalar("DELETE FROM tblNerkh WHERE IdNerkhGroup = @g", "@g", IdGroup)
+            Scalar("DELETE FROM tblNerkhGroup WHERE Id = @g", "@g", IdGroup)
+        End Try
+    End Sub
 End Class
