@@ -25,11 +25,13 @@ Public Class PicPreviewTests
     <Fact>
     Public Sub ProgramListAddsAndDeletesTheUsersProgram()
         Dim User As String = UniqueName("pic")
-        Dim Viewer As String = Path.Combine(Path.GetTempPath(), UniqueName("viewer") & ".sh")
+        Dim Dir As String = Path.Combine(Path.GetTempPath(), UniqueName("viewer"))
+        Directory.CreateDirectory(Dir)
+        Dim Viewer As String = Path.Combine(Dir, "viewer.sh")
         File.WriteAllText(Viewer, "#!/bin/sh" & vbLf)
         Dim Frm As New frmListProgram With {.GetSetUserName = User}
-        ' Mono's file dialog starts in the folder it last showed: it is sent to the program's folder.
-        CType(GetType(frmListProgram).GetProperty("OpenFileDialog1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm), OpenFileDialog).InitialDirectory = Path.GetDirectoryName(Viewer)
+        ' Mono's file dialog starts in the folder it last showed (its thumbnails of pictures there can hang it): it is sent to the program's own folder.
+        CType(GetType(frmListProgram).GetProperty("OpenFileDialog1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm), OpenFileDialog).InitialDirectory = Dir
         Dim StepNo As Integer = 0
         Dim Added As Integer = -1
         Try
@@ -58,9 +60,10 @@ Public Class PicPreviewTests
             Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM tblPathSoftware WHERE UserName = @u", "@u", User)))
         Finally
             Scalar("DELETE FROM tblPathSoftware WHERE UserName = @u", "@u", User)
-            File.Delete(Viewer)
+            Directory.Delete(Dir, True)
         End Try
     End Sub
+
     ' A customer's file (its bytes from the listing's file list) is opened with the program the user set for it in tblPathSoftware.
     <Fact>
     Public Sub CustomersPictureOpensWithTheUsersProgram()

@@ -53,4 +53,35 @@ Public Class QuickSearchTests
             Scalar("DELETE FROM tblBank WHERE Name IN (@a, @b)", "@a", A, "@b", B)
         End Try
     End Sub
+
+    ' The advanced search of a list (FrmSearchCreator on the list's tagged columns, as the 007 lists open it): its filter narrows the list.
+    <Fact>
+    Public Sub SearchCreatorFilterNarrowsTheBankList()
+        Dim A As String = UniqueName("بانك ج"), B As String = UniqueName("بانك د")
+        Scalar("INSERT INTO tblBank (Name) VALUES (@a), (@b)", "@a", A, "@b", B)
+        Dim Bank As New BasicData.FrmBank With {.GetSetUserName = "admin"}
+        Try
+            Bank.Show()
+            Application.DoEvents()
+            Dim List As ListView = CType(Find(Bank, "LVData"), ListView)
+            Dim Search As New FrmSearchCreator With {.GetSetListColumn_PublicDataTypeForColumn = New LoadClass.FillClass().FillArrByLstColumn(List)}
+            Dim Typed As Boolean = False
+            Driving(Sub() Search.ShowDialog(), Sub()
+                                                   If Typed OrElse Not Search.Visible Then Exit Sub
+                                                   Typed = True
+                                                   Dim Condition As Object = Find(Search, "Panel1").Controls.OfType(Of GroupBox)().First().Tag
+                                                   Dim Compare As ComboBox = Condition.Tag4
+                                                   Compare.SelectedIndex = Compare.Items.Cast(Of Object)().ToList().FindIndex(Function(I) I.Tag = "%_%")
+                                                   Condition.Tag6.Text = A.Substring(A.Length - 8)
+                                                   ClickLater(Search, "BtnSearch")
+                                               End Sub)
+            NoErrors()
+            Assert.True(Bank.RefreshData(ConnStr, CStr(Search.Tag)))
+            Assert.Equal(1, List.Items.Count)
+            Assert.Equal(A, List.Items(0).SubItems(1).Text)
+        Finally
+            Bank.Close()
+            Scalar("DELETE FROM tblBank WHERE Name IN (@a, @b)", "@a", A, "@b", B)
+        End Try
+    End Sub
 End Class
