@@ -114,9 +114,10 @@ LEFT JOIN tblRahnEjareForOrderHome kh ON kh.IdRahnEjareForOrderFacilityHome = k.
 LEFT JOIN tblMantagheForRahnEjareForOrder mk ON mk.IdRahnEjareForOrderFacilityHome = k.Id
 LEFT JOIN tblMelkTypeForRahnEjareForOrder mtk ON mtk.IdRahnEjareForOrderFacilityHome = k.Id;
 
+-- SarGhofliStatus (VIEW_Phone, VIEW_KharidPhone): the phone lists' search name for their sale-status column.
 CREATE OR REPLACE VIEW VIEW_Phone AS
 SELECT t.*, p.Name AS NPersons, p.Family AS FPersons, p.TelNumber1 AS Tel1Persons, p.TelNumber2 AS Tel2Persons,
-  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SaleStatus, st.Name AS Street, st.IdBolvar, bo.Name AS Bolvar, bo.IdMantaghe, ma.Name AS Mantaghe, ma.IdShahr, sh.Name AS Shahr, sh.IdOstan, os.Name AS Ostan
+  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SaleStatus, ss.Name AS SarGhofliStatus, st.Name AS Street, st.IdBolvar, bo.Name AS Bolvar, bo.IdMantaghe, ma.Name AS Mantaghe, ma.IdShahr, sh.Name AS Shahr, sh.IdOstan, os.Name AS Ostan
 FROM tblPhone t
 LEFT JOIN tblPersons p ON p.Id = t.IdPersons
 LEFT JOIN tblSaleStatus ss ON ss.Id = t.IdSaleStatus
@@ -150,14 +151,15 @@ LEFT JOIN tblTypeVam tv ON tv.Id = t.TypeVam;
 
 CREATE OR REPLACE VIEW VIEW_KharidPhone AS
 SELECT t.*, p.Name AS NPersons, p.Family AS FPersons, p.TelNumber1 AS Tel1Persons, p.TelNumber2 AS Tel2Persons,
-  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SaleStatus
+  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SaleStatus, ss.Name AS SarGhofliStatus
 FROM tblKharidPhone t
 LEFT JOIN tblPersons p ON p.Id = t.IdPersons
 LEFT JOIN tblSaleStatus ss ON ss.Id = t.IdSaleStatus;
 
+-- Area: the search name of both area columns of the goodwill-request list; a request's area is the least it asks for.
 CREATE OR REPLACE VIEW VIEW_KharidSarGhofli AS
 SELECT t.*, p.Name AS NPersons, p.Family AS FPersons, p.TelNumber1 AS Tel1Persons, p.TelNumber2 AS Tel2Persons,
-  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SarGhofliStatus
+  p.FaxNumber AS FaxPersons, p.Mobil AS MobilPersons, p.Address AS AddressPersons, ss.Name AS SarGhofliStatus, t.AreaMin AS Area
 FROM tblKharidSarGhofli t
 LEFT JOIN tblPersons p ON p.Id = t.IdPersons
 LEFT JOIN tblSaleStatus ss ON ss.Id = t.IdSaleStatus;
@@ -253,6 +255,7 @@ LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
 LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
 LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
+-- IdFacilityHome: the deal's listing, the list's "sale request code" column.
 CREATE OR REPLACE VIEW VIEW_SabteVam AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
   pf.FaxNumber AS FaxForoshande, pf.Mobil AS MobilForoshande, pf.Address AS AddressForoshande, pk.Name AS NameKharidar, pk.Family AS FamilyKharidar, pk.TelNumber1 AS TelNumber1Kharidar, pk.TelNumber2 AS TelNumber2Kharidar,
@@ -261,7 +264,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.PriceVam, x.*
+  l.PriceVam, d.IdVam AS IdFacilityHome, x.*
 FROM tblSabteVam d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -274,6 +277,7 @@ LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
 LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
 LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
+-- IdFacilityHome: the deal's listing ("sale request code"); AddressMelk: that listing's address.
 CREATE OR REPLACE VIEW VIEW_SabteSarGhofli AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
   pf.FaxNumber AS FaxForoshande, pf.Mobil AS MobilForoshande, pf.Address AS AddressForoshande, pk.Name AS NameKharidar, pk.Family AS FamilyKharidar, pk.TelNumber1 AS TelNumber1Kharidar, pk.TelNumber2 AS TelNumber2Kharidar,
@@ -282,7 +286,7 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.Name AS NerkhForoshande, nf.PriceAz AS PriceAzNerkhForoshande, nf.PriceTa AS PriceTaNerkhForoshande, nf.PriceTajamo AS PriceTajamoForoshande,
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
-  l.Address, x.*
+  l.Address, l.Address AS AddressMelk, d.IdSarGhofli AS IdFacilityHome, x.*
 FROM tblSabteSarGhofli d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -295,6 +299,8 @@ LEFT JOIN tblNerkh nk ON nk.Id = d.IdNerkhKharidar
 LEFT JOIN tblNerkhGroup gk ON gk.Id = nk.IdNerkhGroup
 LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
+-- Kasr: the owner's rent commission rate as the list shows it (SoratKasr/MakhrajKasr); the list's owner and
+-- tenant rate columns both search on it.
 CREATE OR REPLACE VIEW VIEW_SabteRahnEjare AS
 SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumber1 AS TelNumber1Foroshande, pf.TelNumber2 AS TelNumber2Foroshande,
   pf.FaxNumber AS FaxForoshande, pf.Mobil AS MobilForoshande, pf.Address AS AddressForoshande, pk.Name AS NameKharidar, pk.Family AS FamilyKharidar, pk.TelNumber1 AS TelNumber1Kharidar, pk.TelNumber2 AS TelNumber2Kharidar,
@@ -304,7 +310,8 @@ SELECT d.*, pf.Name AS NameForoshande, pf.Family AS FamilyForoshande, pf.TelNumb
   nf.PriceNerkh AS PriceNerkhPelekaniForoshande, nf.IdNerkhGroup AS IdNerkhGroupForoshande, gf.Name AS NameNerkhGroupForoshande, nk.Name AS NerkhKharidar, nk.PriceAz AS PriceAzNerkhKharidar, nk.PriceTa AS PriceTaNerkhKharidar, nk.PriceTajamo AS PriceTajamoKharidar,
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
   l.Address AS AddressMelk, nef.SoratKasr AS SoratKasrForoshande, nef.MakhrajKasr AS MakhrajKasrForoshande,
-  nek.SoratKasr AS SoratKasrKharidar, nek.MakhrajKasr AS MakhrajKasrKharidar, x.*
+  nek.SoratKasr AS SoratKasrKharidar, nek.MakhrajKasr AS MakhrajKasrKharidar,
+  CONCAT(nef.SoratKasr, '/', nef.MakhrajKasr) AS Kasr, x.*
 FROM tblSabteRahnEjare d
 LEFT JOIN tblPersons pf ON pf.Id = d.IdPersonsForoshande
 LEFT JOIN tblPersons pk ON pk.Id = d.IdPersonsKharidar
@@ -319,6 +326,7 @@ LEFT JOIN tblNerkhEjare nef ON nef.Id = d.IdNerkhEjareForoshande
 LEFT JOIN tblNerkhEjare nek ON nek.Id = d.IdNerkhEjareKharidar
 LEFT JOIN VIEW_SabteKarshenas x ON x.IdSanadKarshenas = d.IdSanad;
 
+-- PriceSabteForoshande2: the list's search name for the second party's price (PriceSabtForoshande2).
 CREATE OR REPLACE VIEW VIEW_SabteChangeMelk AS
 SELECT d.*, p1.Name AS NameForoshande1, p1.Family AS FamilyForoshande1, p1.TelNumber1 AS TelNumber1Foroshande1, p1.TelNumber2 AS TelNumber2Foroshande1,
   p1.FaxNumber AS FaxForoshande1, p1.Mobil AS MobilForoshande1, p1.Address AS AddressForoshande1, p2.Name AS NameForoshande2, p2.Family AS FamilyForoshande2, p2.TelNumber1 AS TelNumber1Foroshande2, p2.TelNumber2 AS TelNumber2Foroshande2,
@@ -329,7 +337,8 @@ SELECT d.*, p1.Name AS NameForoshande1, p1.Family AS FamilyForoshande1, p1.TelNu
   nk.PriceNerkh AS PriceNerkhPelekaniKharidar, nk.IdNerkhGroup AS IdNerkhGroupKharidar, gk.Name AS NameNerkhGroupKharidar,
   l1.Address AS AddressMelk1, l2.Address AS AddressMelk2,
   IFNULL(d.PriceSabtForoshande1,0) - IFNULL(d.PriceVamSabtForoshande1,0) AS PriceKhales1,
-  IFNULL(d.PriceSabtForoshande2,0) - IFNULL(d.PriceVamSabtForoshande2,0) AS PriceKhales2, x.*
+  IFNULL(d.PriceSabtForoshande2,0) - IFNULL(d.PriceVamSabtForoshande2,0) AS PriceKhales2,
+  d.PriceSabtForoshande2 AS PriceSabteForoshande2, x.*
 FROM tblSabteChangeMelk d
 LEFT JOIN tblPersons p1 ON p1.Id = d.IdPersonsForoshande1
 LEFT JOIN tblPersons p2 ON p2.Id = d.IdPersonsForoshande2
