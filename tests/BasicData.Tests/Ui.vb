@@ -4,10 +4,9 @@ Imports Xunit
 ' The forms are shown (under Xvfb) and driven through their own menus, buttons and handlers, as a
 ' user would. A timer ticks inside every modal loop that opens meanwhile: it answers each box of
 ' DialogDescription.Show (frmMessageBox) with Answer (OK is yes) and keeps its text in Messages,
-' and hands each form named by a Handler to it once, when the form shows.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
-Public Module Ui
+' and hands each form named by a Handler to it once, when the form shows. Find, SetText, Lv, Row,
+' SelectOnly and Open are in ../Shared/Forms.vb, Messages, AnswerBox and NoErrors in ../Shared/Ui.vb.
+Public Module BasicDataUi
     Public ReadOnly Property ConnStr As String
         Get
             Return New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
@@ -35,20 +34,6 @@ Public Module Ui
         Return Prefix & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
-    Public Function Find(ByVal Frm As Control, ByVal Name As String) As Control
-        Dim Found() As Control = Frm.Controls.Find(Name, True)
-        Assert.True(Found.Length > 0, Frm.Name & " has no control " & Name)
-        Return Found(0)
-    End Function
-
-    Public Function Lv(ByVal Frm As Form, Optional ByVal Name As String = "LVData") As ListView
-        Return CType(Find(Frm, Name), ListView)
-    End Function
-
-    Public Sub SetText(ByVal Frm As Form, ByVal Name As String, ByVal Text As String)
-        Find(Frm, Name).Text = Text
-    End Sub
-
     ''' <summary>Types Text into a box and presses Enter there (some quick searches search on Enter).</summary>
     Public Sub Enter(ByVal Frm As Form, ByVal Name As String, ByVal Text As String)
         Dim Box As Control = Find(Frm, Name)
@@ -57,15 +42,6 @@ Public Module Ui
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Shows a form (its Load runs) and lets it settle.</summary>
-    Public Function Open(Of T As Form)(ByVal Frm As T) As T
-        Frm.Show()
-        Application.DoEvents()
-        Return Frm
-    End Function
-
-    ''' <summary>The texts of the boxes answered during the last Answering call, with their caption.</summary>
-    Public ReadOnly Messages As New List(Of String)
     ''' <summary>The answer Answering gives each message box (OK is yes).</summary>
     Public Answer As DialogResult = DialogResult.OK
 
@@ -94,14 +70,7 @@ Public Module Ui
                                     For Each F As Form In Application.OpenForms
                                         If F.Visible Then Forms.Add(F)
                                     Next
-                                    For Each F As Form In Forms
-                                        If F.GetType().Name = "frmMessageBox" AndAlso F.Modal Then
-                                            Dim Lbl() As Control = F.Controls.Find("lblMessage", True)
-                                            Messages.Add(F.Text & ": " & If(Lbl.Length > 0, Lbl(0).Text, ""))
-                                            F.DialogResult = Answer
-                                            Exit Sub
-                                        End If
-                                    Next
+                                    If AnswerBox(Answer) Then Exit Sub
                                     If (Now - Started).TotalSeconds > 30 Then
                                         Failure = New TimeoutException("a form stayed open: " & String.Join(", ", Forms.Select(Function(F) F.GetType().Name)))
                                         For Each F As Form In Forms
@@ -167,26 +136,4 @@ Public Module Ui
         Next
         Return Nothing
     End Function
-
-    ''' <summary>The list's row whose column Col shows Text, or Nothing.</summary>
-    Public Function Row(ByVal List As ListView, ByVal Col As Integer, ByVal Text As String) As ListViewItem
-        For Each Itm As ListViewItem In List.Items
-            If Itm.SubItems.Count > Col AndAlso Itm.SubItems(Col).Text = Text Then Return Itm
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>Selects exactly this row.</summary>
-    Public Sub SelectOnly(ByVal List As ListView, ByVal Itm As ListViewItem)
-        For Each Other As ListViewItem In List.Items
-            Other.Selected = False
-        Next
-        Itm.Selected = True
-    End Sub
-
-    Public Sub NoErrors()
-        For Each M As String In Messages
-            Assert.False(M.StartsWith(DialogDescription.Resources.CaptionError), M)
-        Next
-    End Sub
 End Module

@@ -2,32 +2,10 @@ Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Xunit
 
-' The forms are shown (under Xvfb) and driven through their own controls and handlers. Every box of
-' DialogDescription.Show (frmMessageBox, modal) that appears meanwhile is answered OK / yes by a timer
-' that ticks inside the box's own modal loop; the boxes' texts are kept so a test can see what the
-' program said. The rows a test needs (persons, listings, experts, cashiers ...) are written with SQL.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
-Public Module Ui
-    Public ReadOnly Property ConnStr As String
-        Get
-            Return New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
-        End Get
-    End Property
-
+' What only these tests use; the message boxes are answered by ../Shared/Ui.vb. The rows a test needs
+' (persons, listings, experts, cashiers ...) are written with SQL.
+Public Module DealsUi
     Public Const SalId As String = "1405"
-
-    Public Function Scalar(ByVal Sql As String, ByVal ParamArray NameValue() As Object) As Object
-        Using Cn As New SqlConnection(ConnStr)
-            Cn.Open()
-            Using Cmd As New SqlCommand(Sql, Cn)
-                For I As Integer = 0 To NameValue.Length - 1 Step 2
-                    Cmd.Parameters.AddWithValue(CStr(NameValue(I)), If(NameValue(I + 1), DBNull.Value))
-                Next
-                Return Cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
 
     Public Function Table(ByVal Sql As String, ByVal ParamArray NameValue() As Object) As DataTable
         Using Cn As New SqlConnection(ConnStr)
@@ -142,30 +120,6 @@ Public Module Ui
         Return Frm
     End Function
 
-    ''' <summary>The texts of the boxes answered during the last Answering call, with their caption.</summary>
-    Public ReadOnly Messages As New List(Of String)
-
-    ''' <summary>Runs Action; each message box it opens is answered with Answer.</summary>
-    Public Sub Answering(ByVal Action As Action, Optional ByVal Answer As DialogResult = DialogResult.OK)
-        Messages.Clear()
-        Using Tm As New Timer()
-            Tm.Interval = 50
-            AddHandler Tm.Tick, Sub()
-                                    For Each F As Form In Application.OpenForms
-                                        If F.GetType().Name = "frmMessageBox" AndAlso F.Visible AndAlso F.Modal Then
-                                            Dim Lbl() As Control = F.Controls.Find("lblMessage", True)
-                                            Messages.Add(F.Text & ": " & If(Lbl.Length > 0, Lbl(0).Text, ""))
-                                            F.DialogResult = Answer
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-            Tm.Start()
-            Action()
-            Tm.Stop()
-        End Using
-    End Sub
-
     ''' <summary>
     ''' Runs Action (which opens the picker list form FormName as a dialog): in the picker the row
     ''' that Match accepts is chosen as its "select" item does (the form's Tag = the selected rows,
@@ -227,26 +181,12 @@ Public Module Ui
         Return R
     End Function
 
-    ''' <summary>Clicks an item of the list's context menu (ToolStripMenuItem2 new, 3 edit, 4 delete ...).</summary>
-    Public Sub ClickMenu(ByVal Frm As Form, ByVal ItemName As String, Optional ByVal Answer As DialogResult = DialogResult.OK)
-        Dim Menu As ContextMenuStrip = Lv(Frm).ContextMenuStrip
-        Dim Item As ToolStripItem = Menu.Items(ItemName)
-        Assert.NotNull(Item)
-        Answering(Sub() Item.PerformClick(), Answer)
-    End Sub
-
     ''' <summary>Selects exactly this row.</summary>
     Public Sub SelectOnly(ByVal List As ListView, ByVal Itm As ListViewItem)
         For Each Other As ListViewItem In List.Items
             Other.Selected = False
         Next
         Itm.Selected = True
-    End Sub
-
-    Public Sub NoErrors()
-        For Each M As String In Messages
-            Assert.False(M.StartsWith(DialogDescription.Resources.CaptionError), M)
-        Next
     End Sub
 
     ''' <summary>The voucher's rows as "Kol:Bedehkar:Bestankar" sorted, for comparing.</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Xunit
 
@@ -6,32 +5,10 @@ Imports Xunit
 ' Every modal window that opens meanwhile is answered by a timer that ticks inside its modal loop:
 ' DialogDescription's message boxes (frmMessageBox) with OK, others by the test's own answer. The
 ' session tests log in as their own user (qftest), so the administrator's state is left alone.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
-Public Module Ui
+' Messages, AnswerBox, Find, ConnStr and Scalar are in ../Shared.
+Public Module QuateFenUi
     Public Const TestUser As String = "qftest"
     Public Const SalId As String = "1405"
-
-    Public ReadOnly Property ConnStr As String
-        Get
-            Return New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
-        End Get
-    End Property
-
-    Public Function Scalar(ByVal Sql As String, ByVal ParamArray NameValue() As Object) As Object
-        Using Cn As New SqlConnection(ConnStr)
-            Cn.Open()
-            Using Cmd As New SqlCommand(Sql, Cn)
-                For I As Integer = 0 To NameValue.Length - 1 Step 2
-                    Cmd.Parameters.AddWithValue(CStr(NameValue(I)), If(NameValue(I + 1), DBNull.Value))
-                Next
-                Return Cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    ''' <summary>The texts of the message boxes answered during the last Answering call.</summary>
-    Public ReadOnly Messages As New List(Of String)
 
     ''' <summary>
     ''' Runs Action; each message box it opens is answered OK, each other modal window is given to
@@ -45,9 +22,7 @@ Public Module Ui
                                     For Each F As Form In Application.OpenForms
                                         If Not (F.Visible AndAlso F.Modal) Then Continue For
                                         If F.GetType().Name = "frmMessageBox" Then
-                                            Dim Lbl() As Control = F.Controls.Find("lblMessage", True)
-                                            Messages.Add(F.Text & ": " & If(Lbl.Length > 0, Lbl(0).Text, ""))
-                                            F.DialogResult = DialogResult.OK
+                                            AnswerBox(DialogResult.OK)
                                         ElseIf Answer IsNot Nothing Then
                                             Answer(F)
                                         Else
@@ -69,12 +44,6 @@ Public Module Ui
             Threading.Thread.Sleep(20)
         End While
     End Sub
-
-    Public Function Find(ByVal Frm As Control, ByVal Name As String) As Control
-        Dim Found() As Control = Frm.Controls.Find(Name, True)
-        Assert.True(Found.Length > 0, Frm.Name & " has no control " & Name)
-        Return Found(0)
-    End Function
 
     ''' <summary>Clicks the window's button (as the user would).</summary>
     Public Sub Click(ByVal Frm As Form, ByVal Name As String)
