@@ -523,6 +523,11 @@ Public Class FrmKharid
             LVData.Columns.Clear()
             LVData.Columns.Add("0", "رديف", 60)
             LVData.Columns("0").Tag = Nothing
+            LVData.Columns.Add("34", "تاريخ عمليات", 80)
+            Dim _actionKharid As New RequireClass.SaveItem.PublicDataTypeForColumn
+            _actionKharid.ColumnName = "DateKharid"
+            _actionKharid.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.DateTime
+            LVData.Columns("34").Tag = _actionKharid
             LVData.Columns.Add("1", "نام خريدار", 150)
             Dim _buyFirstName As New RequireClass.SaveItem.PublicDataTypeForColumn
             _buyFirstName.ColumnName = "NPersons"
@@ -565,11 +570,6 @@ Public Class FrmKharid
             _desc.ColumnName = "Description"
             _desc.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.String
             LVData.Columns("33").Tag = _desc
-            LVData.Columns.Add("34", "تاريخ عمليات", 80)
-            Dim _actionKharid As New RequireClass.SaveItem.PublicDataTypeForColumn
-            _actionKharid.ColumnName = "DateKharid"
-            _actionKharid.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.DateTime
-            LVData.Columns("34").Tag = _actionKharid
             LVData.Columns.Add("35", "تلفن1 خريدار", 120)
             Dim _tel1 As New RequireClass.SaveItem.PublicDataTypeForColumn
             _tel1.ColumnName = "Tel1Persons"

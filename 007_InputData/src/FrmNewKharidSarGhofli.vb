@@ -255,6 +255,7 @@ Public Class FrmNewKharidSarGhofli
             ' The row number is zero-padded to its own digit count, so no leading zeros appear.
             ' With 9 items the next is 10, formatted with "{0:D2}" to "10".
             LstVItem.Text = String.Format("{0:D" + CStr(CStr(Lst.Items.Count + 1).Length) + "}", Lst.Items.Count + 1)
+            LstVItem.SubItems.Add(New ClassDateTime().GetshamsiHistory(Sv.DateOperation))
             LstVItem.SubItems.Add(Sv.Persons.Name)
             LstVItem.SubItems.Add(Sv.Persons.Family)
             LstVItem.SubItems.Add(Sv.Mantaghe)
@@ -263,7 +264,6 @@ Public Class FrmNewKharidSarGhofli
             LstVItem.SubItems.Add(Sv.AreaMin)
             LstVItem.SubItems.Add(Sv.AreaMax)
             LstVItem.SubItems.Add(Sv.Description)
-            LstVItem.SubItems.Add(New ClassDateTime().GetshamsiHistory(Sv.DateOperation))
             LstVItem.SubItems.Add(Sv.Persons.TelNumber1)
             LstVItem.SubItems.Add(Sv.Persons.TelNumber2)
             LstVItem.SubItems.Add(Sv.Persons.Mobil)

@@ -202,6 +202,7 @@ Public Class FrmNewKharidVam
             ' The row number is padded to its own digit count. With 42 rows the new number is 43,
             ' the format is {0:D2}, and the text is "43".
             LvItem.Text = String.Format("{0:D" & CType(CType(Lst.Items.Count + 1, String).Length, String) & "}", Lst.Items.Count + 1)
+            LvItem.SubItems.Add(New RequireClass.ClassDateTime().GetshamsiHistory(Sv.DateOperation))
             LvItem.SubItems.Add(Sv.Persons.Name)
             LvItem.SubItems.Add(Sv.Persons.Family)
             LvItem.SubItems.Add(Sv.PriceMin)
@@ -209,7 +210,6 @@ Public Class FrmNewKharidVam
             LvItem.SubItems.Add(Sv.PriceVamMin)
             LvItem.SubItems.Add(Sv.PriceVamMax)
             LvItem.SubItems.Add(Sv.Description)
-            LvItem.SubItems.Add(New RequireClass.ClassDateTime().GetshamsiHistory(Sv.DateOperation))
             LvItem.SubItems.Add(Sv.Persons.TelNumber1)
             LvItem.SubItems.Add(Sv.Persons.TelNumber2)
             LvItem.SubItems.Add(Sv.Persons.Mobil)
