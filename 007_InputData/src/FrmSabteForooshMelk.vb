@@ -647,12 +647,6 @@ Public Class FrmSabteForooshMelk
             Col7.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.Date
             LVData.Columns("7").Tag = Col7
 
-            LVData.Columns.Add("8", "شماره قرارداد", 100)
-            Dim Col8 As New RequireClass.SaveItem.PublicDataTypeForColumn
-            Col8.ColumnName = "ShomareSabt"
-            Col8.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.Decimal
-            LVData.Columns("8").Tag = Col8
-
             LVData.Columns.Add("1", "كد تقاضاي فروش", 100)
             Dim ID_IdFacilityHome As New RequireClass.SaveItem.PublicDataTypeForColumn
             ID_IdFacilityHome.ColumnName = "IdFacilityHome"
@@ -688,6 +682,12 @@ Public Class FrmSabteForooshMelk
             Col6.ColumnName = "FamilyKharidar"
             Col6.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.Str
             LVData.Columns("6").Tag = Col6
+
+            LVData.Columns.Add("8", "شماره قرارداد", 100)
+            Dim Col8 As New RequireClass.SaveItem.PublicDataTypeForColumn
+            Col8.ColumnName = "ShomareSabt"
+            Col8.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.Decimal
+            LVData.Columns("8").Tag = Col8
 
             LVData.Columns.Add("9", "كد رهگيري", 100)
             Dim Col9 As New RequireClass.SaveItem.PublicDataTypeForColumn
