@@ -242,7 +242,7 @@ Public Class FrmGozareshMandePersonsRiz
         StrNumberColumn = CInt(StrNumberColumn) + 1
         Lst.Columns.Add(StrNumberColumn, "تاريخ سند", 100)
         PublicDataType = New SaveItem.PublicDataTypeForColumn
-        PublicDataType.ColumnName = "SanadDate"
+        PublicDataType.ColumnName = "SanadDate2"
         PublicDataType.Tag3 = Lst.Columns(StrNumberColumn).Text
         PublicDataType.DataType = DormeliaEnum.ShareDormeliaEnum.DataType.ctString
         Lst.Columns.Item(StrNumberColumn).Tag = PublicDataType
