@@ -69,6 +69,7 @@ Partial Public Class FrmMain
                     ' method.
                     Cursor = Cursors.Default
                     InfoMsgBox("فرم نرخ كميسيون توسط كاربر" & Result.Obj.UserEditorForNerkh & "فعال مي باشد.")
+                    Nerkh1.Dispose()
                     Exit Sub
                 End If
             End If
