@@ -9,8 +9,9 @@ Imports WinAppXml.ProjectSecurity
 ''' </summary>
 Public Class CompanyStore
 
+    ''' <summary>The settings file's own database, also while the session works in another agency's.</summary>
     Public Shared Function MainConnStr() As String
-        Return New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
+        Return New ConfigConnection().GetSettings().AppSettings(WinAppXml.AppSettings.ConnectionStringKey).Value
     End Function
 
     ''' <summary>The database of agency Id.</summary>

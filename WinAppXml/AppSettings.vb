@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' The &lt;appSettings&gt; section of the settings file: the connection string and any other
 ''' key the program stores there (Item).
@@ -22,12 +24,16 @@ Public Class AppSettings
             End Get
         End Property
 
+        ''' <summary>Of the session's connection string: the file's, which a new value goes to with the file's database.</summary>
+        Friend FileItem As SettingItem
+
         Public Property Value() As String
             Get
                 Return mValue
             End Get
             Set(ByVal value As String)
                 mValue = If(value, "")
+                If FileItem IsNot Nothing Then FileItem.Value = WithDatabase(mValue, New SqlConnectionStringBuilder(FileItem.Value).InitialCatalog)
             End Set
         End Property
 
@@ -45,11 +51,25 @@ Public Class AppSettings
         Next
     End Sub
 
+    ''' <summary>The database of the agency the user logged in to (the log-in sets it; "" until then).</summary>
+    Public Shared SessionDatabase As String = ""
+
+    ''' <summary>
+    ''' The connection string; once the log-in has set SessionDatabase it names that database, while
+    ''' the settings file keeps its own (Item(ConnectionStringKey)), also when a new one is given here.
+    ''' </summary>
     Public ReadOnly Property ConnectionString() As SettingItem
         Get
-            Return Item(ConnectionStringKey)
+            If SessionDatabase = "" Then Return Item(ConnectionStringKey)
+            Return New SettingItem(ConnectionStringKey, WithDatabase(Item(ConnectionStringKey).Value, SessionDatabase)) With {.FileItem = Item(ConnectionStringKey)}
         End Get
     End Property
+
+    Private Shared Function WithDatabase(ByVal ConnStr As String, ByVal Database As String) As String
+        Dim B As New SqlConnectionStringBuilder(ConnStr)
+        B.InitialCatalog = Database
+        Return B.ConnectionString
+    End Function
 
     ''' <summary>The setting named Key; an absent one is created empty (and saved if given a value).</summary>
     Default Public ReadOnly Property Item(ByVal Key As String) As SettingItem

@@ -36,7 +36,8 @@ Public Class frmLogin
 
     Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Tag = Nothing
-        ConnStr = New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
+        ' The agencies and users are those of the settings file's own database.
+        ConnStr = New ConfigConnection().GetSettings().AppSettings(WinAppXml.AppSettings.ConnectionStringKey).Value
         If Not OnlyPassword Then
             LoadCompanies()
             LoadSal()
@@ -141,7 +142,10 @@ Public Class frmLogin
             Session.IdSal = CType(cmbSal.SelectedItem, SaveItem.PublicSalSaveItem).Id
             Session.IdCompany = CType(cmbCompany.SelectedItem, ListItem).Tag
             DesignClass.GetSetIdCoPro = Session.IdCompany
-            DesignClass.ConnStrLogin = ConnStr
+            ' The session works in the agency's own database (the settings file keeps its own).
+            DesignClass.GetSetDBNameWithCompany = CreateCompanyDB.CompanyStore.DatabaseName(CDec(Session.IdCompany))
+            WinAppXml.AppSettings.SessionDatabase = DesignClass.GetSetDBNameWithCompany
+            DesignClass.ConnStrLogin = New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
         End If
         Tag = Session
         DialogResult = DialogResult.OK
