@@ -412,7 +412,7 @@ JOIN tblSanad s ON s.Id = sd.IdSanad
 JOIN tblSanadDetails c ON c.IdSanad = sd.IdSanad AND c.IdKol = 100
 LEFT JOIN tblCashier ca ON ca.Id = c.IdCashier
 LEFT JOIN tblPersons p ON p.Id = sd.IdPersons
-WHERE sd.IdKol = 101 AND sd.Bestankar <> 0;
+WHERE sd.IdKol = 101 AND sd.Bestankar <> 0 AND s.IdOperation = 7; -- the commission's own operation (ArrOfOperationSoftWare(7))
 
 CREATE OR REPLACE VIEW VIEW_PardakhtKarshenas AS
 SELECT sd.IdSanad AS Id, s.SanadDate, s.IdOperation, s.IdSal, s.UserEditor, sd.IdCashier,

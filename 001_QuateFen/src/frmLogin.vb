@@ -36,9 +36,10 @@ Public Class frmLogin
 
     Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Tag = Nothing
-        ' The agencies and users are those of the settings file's own database.
-        ConnStr = New ConfigConnection().GetSettings().AppSettings(WinAppXml.AppSettings.ConnectionStringKey).Value
+        ConnStr = New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
         If Not OnlyPassword Then
+            ' The agencies are listed in the settings file's own database.
+            ConnStr = CreateCompanyDB.CompanyStore.MainConnStr()
             LoadCompanies()
             LoadSal()
         End If
@@ -68,6 +69,12 @@ Public Class frmLogin
         Catch ex As Exception
             ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگزاري آژانس ها.")
         End Try
+    End Sub
+
+    ''' <summary>The users and working years are those of the chosen agency's own database.</summary>
+    Private Sub cmbCompany_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbCompany.SelectedIndexChanged
+        ConnStr = CreateCompanyDB.CompanyStore.ConnStrFor(CreateCompanyDB.CompanyStore.MainConnStr(), CreateCompanyDB.CompanyStore.DatabaseName(CDec(CType(cmbCompany.SelectedItem, ListItem).Tag)))
+        LoadSal()
     End Sub
 
     ''' <summary>The working years; the active one (tblSal.IsActive) is chosen.</summary>
@@ -145,7 +152,7 @@ Public Class frmLogin
             ' The session works in the agency's own database (the settings file keeps its own).
             DesignClass.GetSetDBNameWithCompany = CreateCompanyDB.CompanyStore.DatabaseName(CDec(Session.IdCompany))
             WinAppXml.AppSettings.SessionDatabase = DesignClass.GetSetDBNameWithCompany
-            DesignClass.ConnStrLogin = New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
+            DesignClass.ConnStrLogin = ConnStr
         End If
         Tag = Session
         DialogResult = DialogResult.OK

@@ -130,8 +130,6 @@ Public Class FrmDaryaftKomisiyoun
             If ResultBack.Result = True And ResultBack.ResultError = False Then
                 SalSaveitem = ResultBack.Obj
                 SecondTalashiLimitCriteria = " SanadDate >= '" & New ClassDateTime().miladi(SalSaveitem.StartDay) & "' And SanadDate <='" & New ClassDateTime().miladi(SalSaveitem.EndDay) & "'"
-                ' Only the commission's own vouchers: the rent received has the same rows.
-                SecondTalashiLimitCriteria &= " And IdOperation= '" & RequireClass.OperationSoftWare.ArrOfOperationSoftWare(7).Id & "' "
                 If StrSe = "" Then
                     ComScript.CommandText = "Select * from VIEW_DaryaftKomisiyoun Where (" & SecondTalashiLimitCriteria & ") "
                 Else
