@@ -304,7 +304,7 @@ Public Class FindItem
                 N.NerkhGroup.Id = Row("IdNerkhGroup")
                 If Row.Table.Columns.Contains("NerkhGroup") Then N.NerkhGroup.Name = NzStr(Row("NerkhGroup"))
                 If Row.Table.Columns.Contains("ActiveDeActive") AndAlso Row("ActiveDeActive") IsNot DBNull.Value Then N.NerkhGroup.ActiveDeActive = CBool(Row("ActiveDeActive"))
-                N.Name = N.NerkhGroup.Name
+                N.Name = NzStr(Row("Name"))
                 N.PriceAz = NzDecimal(Row, "PriceAz")
                 N.PriceTa = NzDecimal(Row, "PriceTa")
                 N.PriceNerkh = NzDecimal(Row, "PriceNerkh")
