@@ -132,12 +132,13 @@ Partial Public Class FrmAddEditSabteChangeMelk
         Return Result
     End Function
 
-    ''' <summary>Empties the entry boxes and sets the amounts to 0; the Tags stay as they are.</summary>
+    ''' <summary>Empties the entry boxes and their Tags and sets the amounts to 0, as on a freshly opened form.</summary>
     Private Sub ClearData()
         For Each C As Control In New Control() {txtIdForosh1, txtForoshande1, txtForoshandeMobil1, txtForoshandeFax1, TxtForoshandePhone1, TxtAddressForoshande1, txtAddressMelk1, _
                                                 txtIdForosh2, txtForoshande2, txtForoshandeMobil2, txtForoshandeFax2, TxtForoshandePhone2, TxtAddressForoshande2, txtAddressMelk2, _
                                                 TxtIdRahgiri, TxtShomare, txtDesc, TxtDescAll, txtKarshenas, txtNerkhForoshande, txtNerkhKharidar, txtNerkhKarshenas}
             C.Text = ""
+            C.Tag = Nothing
         Next
         For Each C As Control In New Control() {UltraMskPriceKol1, UltraMskPriceVam1, UltraMskPriceKol2, UltraMskPriceVam2, UltraMskPriceSub1, UltraMskPriceSub2, _
                                                 UltraMskPriceNerkhForoshande, UltraMskSabetForooshande, UltraMskPriceKolForoshande, _
