@@ -1956,7 +1956,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
@@ -2180,7 +2181,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
@@ -2404,7 +2406,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
@@ -2628,7 +2631,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
@@ -2855,7 +2859,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
@@ -3094,7 +3099,8 @@ BEGIN
     MDate = p_MDate,
     SDate = p_SDate,
     UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation,
+    UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName

@@ -92,7 +92,7 @@ BEGIN
     IdNerkhKharidar = p_IdNerkhKharidar, PriceNerkhKharidar = p_PriceNerkhKharidar, PriceNerkhSabetKharidar = p_PriceNerkhSabetKharidar,
     IdNerkhKarshenas = p_IdNerkhKarshenas, PriceNerkhKarshenas = p_PriceNerkhKarshenas, PriceNerkhSabetKarshenas = p_PriceNerkhSabetKarshenas,
     Description = p_Description, IdSal = p_IdSal, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName,
-    IdAmlakOperation = p_IdAmlakOperation
+    IdAmlakOperation = p_IdAmlakOperation, UserEditor = NULL
   WHERE Id = p_Id;
   UPDATE tblSanad SET SanadDate = p_DateSabt, IdOperation = p_IdOperation, IdAmlakOperation = p_IdAmlakOperation, IdSal = p_IdSal,
     Description = p_Description, MDate = p_MDate, SDate = p_SDate, UserName = p_UserName
