@@ -1,0 +1,151 @@
+Imports Xunit
+Imports InputData
+Imports RequireClass.SaveItem
+
+' Issue 21: the commission by rate is worked out from the band's own rate (tblNerkh.Name), not
+' from its group's name; the exchange form takes a second exchange after a save; saving an edited
+' deal ends its edit mark (UserEditor), so another user can edit it next.
+Public Class DealFaultTests
+
+    Private Shared Function KeyArgs() As KeyEventArgs
+        Return New KeyEventArgs(Keys.D0)
+    End Function
+
+    <Fact>
+    Public Sub SellerAndBuyerCommissionByRateComeFromTheBandsRate()
+        ' A group whose name is not a number, with two bands as FrmNewNerkh stores them: 1% up to
+        ' 1,000,000,000 and 2% above it.
+        Dim IdGroup As Decimal = Insert("INSERT INTO tblNerkhGroup (Name, ActiveDeActive) VALUES (@n, 1)", "@n", UniqueName("G"))
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 0, 1000000000, 1, 10000000, 10000000)", "@g", IdGroup)
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 1000000000, 100000000000, 2, 1980000000, 1990000000)", "@g", IdGroup)
+        Dim Listing As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Buyer As PublicPersonsSaveItem = NewPerson("خريدار")
+        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+        Dim Frm As New FrmAddEditSabteForooshMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId,
+                                                          .GetSetAmlakOperation = RequireClass.CssEnum.ShareCssEnum.AmlakOperation.Forush}
+        Try
+            Open(Frm)
+            SetPicked(Frm, "txtIdForosh", CStr(Listing.Id), Listing)
+            SetPicked(Frm, "txtKharidar", Buyer.FN_LN, Buyer)
+            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+            SetText(Frm, "TxtShomare", UniqueName("ق"))
+            SetText(Frm, "UltraMskPriceKol", "500000000")
+            Check(Frm, "CheckForoshandeNerkh", True)
+            Check(Frm, "CheckKharidarNerkh", True)
+            ' Each rate button opens the rate list (FrmNerkh1); the group is double-clicked in its tree.
+            For Each Button As String In {"BtnNerkhForoshande_Click", "BtnNerkhKharidar_Click"}
+                Dim Picked As Boolean = False
+                Ticking(Sub() CallMember(Frm, Button, Frm, EventArgs.Empty),
+                        Sub()
+                            If AnswerBox(DialogResult.OK) Then Exit Sub
+                            For Each F As Form In Application.OpenForms
+                                If Not Picked AndAlso TypeOf F Is BasicData.FrmNerkh1 AndAlso F.Visible AndAlso F.Modal Then
+                                    Dim Tv As TreeView = CType(F.Controls.Find("TVNerkh", True)(0), TreeView)
+                                    For Each Node As TreeNode In Tv.Nodes(0).Nodes
+                                        If CDec(Node.Tag.Id) = IdGroup Then Tv.SelectedNode = Node
+                                    Next
+                                    Picked = True
+                                    F.GetType().GetMethod("TVNerkh_MouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F, New Object() {Tv, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
+                                    Exit For
+                                End If
+                            Next
+                        End Sub)
+                Assert.True(Picked)
+            Next
+            ' The form's formula: the band holding the price adds (price - PriceAz) x its rate / 100.
+            Assert.Equal(5000000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
+            Assert.Equal(5000000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
+
+            Raise(Frm, "BtnAccept_Click")
+            NoErrors()
+            Dim Deal As DataTable = Table("SELECT IdSanad, PriceNerkhForoshande, PriceNerkhKharidar FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)
+            Assert.Equal(1, Deal.Rows.Count)
+            Assert.Equal(5000000D, CDec(Deal.Rows(0)("PriceNerkhForoshande")))
+            Assert.Equal(5000000D, CDec(Deal.Rows(0)("PriceNerkhKharidar")))
+            Assert.Equal(New List(Of String) From {"101:5000000:0", "101:5000000:0", "105:0:5000000", "105:0:5000000"}, SanadRows(Deal.Rows(0)("IdSanad")))
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExchangeFormTakesASecondExchangeAfterASave()
+        Dim Rate As PublicNerkhKarshenasSaveItem = NewNerkhKarshenas(10)
+        Dim List As FrmSabteChangeMelk = Open(New FrmSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Frm As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List)}
+        Try
+            Open(Frm)
+            ' Seller fixed, expert by rate (10% of the commissions), twice on the same form.
+            For Each Fixed As Decimal In {700000D, 900000D}
+                Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
+                Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
+                Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+                SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
+                SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
+                SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+                SetText(Frm, "TxtShomare", UniqueName("م"))
+                SetText(Frm, "UltraMskPriceKol1", "3000000000")
+                SetText(Frm, "UltraMskPriceKol2", "2000000000")
+                CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+                Check(Frm, "CheckKarshenasNerkh", True)
+                SetPicked(Frm, "txtNerkhKarshenas", "10", Rate)
+                Check(Frm, "CheckForoshandeSabet", True)
+                SetText(Frm, "UltraMskSabetForooshande", CStr(Fixed))
+                Raise(Frm, "UltraMskSabetForooshande_KeyUp", KeyArgs())
+                Raise(Frm, "BtnAccept_Click")
+                NoErrors()
+                Dim IdSanad As Object = Scalar("SELECT IdSanad FROM tblSabteChangeMelk WHERE IdFacilityHome1 = @l", "@l", Listing1.Id)
+                Dim Share As String = (Fixed / 10).ToString("0")
+                Assert.Equal(New List(Of String) From {"101:" & Fixed & ":0", "102:0:" & Share, "103:" & Share & ":0", "105:0:" & Fixed}, SanadRows(IdSanad))
+            Next
+        Finally
+            Frm.Close()
+            List.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DealEditedByOneUserCanThenBeEditedByAnother()
+        Dim Deal As DataRow = OtherDealTests.SaveDeal(New FrmAddEditSabteForooshRahnEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId},
+                                                      "tblRahnEjareFacilityHome", New PublicRahnEjareFacilityHomeStaticSaveItem, "tblSabteRahnEjare", "IdRahnEjareFacilityHome")
+        ' admin edits the deal and saves it.
+        Dim List As FrmSabteForooshRahnEjare = Open(New FrmSabteForooshRahnEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Itm As ListViewItem = Nothing
+        For Each R As ListViewItem In Lv(List).Items
+            If CDec(R.Tag.Id) = CDec(Deal("Id")) Then Itm = R
+        Next
+        Assert.NotNull(Itm)
+        Dim Edit As New FrmAddEditSabteForooshRahnEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetProperties = Itm.Tag,
+                                                                .GetSetItem = Itm, .GetSetFormMode = FrmAddEditSabteForooshRahnEjare.FormMode.EditMode}
+        Try
+            Open(Edit)
+            Assert.Equal("admin", CStr(Scalar("SELECT UserEditor FROM tblSabteRahnEjare WHERE Id = @i", "@i", Deal("Id"))))
+            Raise(Edit, "BtnAccept_Click")
+            NoErrors()
+            List.Close()
+            ' Another user opens it for edit from the list: the edit form opens, no "being edited" refusal.
+            List = Open(New FrmSabteForooshRahnEjare With {.GetSetUserName = "user2", .GetSetNewSalId = SalId})
+            For Each R As ListViewItem In Lv(List).Items
+                If CDec(R.Tag.Id) = CDec(Deal("Id")) Then SelectOnly(Lv(List), R)
+            Next
+            Dim Opened As Boolean = False
+            Ticking(Sub() Lv(List).ContextMenuStrip.Items("ToolStripMenuItem3").PerformClick(),
+                    Sub()
+                        If AnswerBox(DialogResult.OK) Then Exit Sub
+                        For Each F As Form In Application.OpenForms
+                            If TypeOf F Is FrmAddEditSabteForooshRahnEjare AndAlso F.Visible AndAlso F.Modal Then
+                                Opened = True
+                                F.Close()
+                                Exit For
+                            End If
+                        Next
+                    End Sub)
+            Assert.Empty(Messages)
+            Assert.True(Opened)
+        Finally
+            Edit.Close()
+            List.Close()
+        End Try
+    End Sub
+
+End Class
