@@ -140,7 +140,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
             C.Text = ""
             C.Tag = Nothing
         Next
-        For Each C As Control In New Control() {UltraMskPriceKol1, UltraMskPriceVam1, UltraMskPriceKol2, UltraMskPriceVam2, UltraMskPriceSub1, UltraMskPriceSub2, _
+        For Each C As Control In New Control() {UltraMskPriceKol1, UltraMskPriceVam1, UltraMskPriceKol2, UltraMskPriceVam2, UltraMskPrice1, UltraMskPrice2, UltraMskPriceSub1, UltraMskPriceSub2, _
                                                 UltraMskPriceNerkhForoshande, UltraMskSabetForooshande, UltraMskPriceKolForoshande, _
                                                 UltraMskPriceNerkhKharidar, UltraMskSabetKharidar, UltraMskPriceKolKharidar, _
                                                 UltraMskPriceNerkhKarshenas, UltraMskSabetKarshenas, UltraMskPriceKolKarshenas}
