@@ -45,6 +45,16 @@ Namespace Infragistics.Win.UltraWinTabControl
     ''' <summary>The page that one UltraTab shows.</summary>
     Public Class UltraTabPageControl
         Inherits TabPage
+
+        ''' <summary>
+        ''' While the designer sets up its tab control (which still has its default size), the page keeps
+        ''' the designer's bounds, which its controls are placed against.
+        ''' </summary>
+        Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+            Dim Owner As UltraTabControl = TryCast(Parent, UltraTabControl)
+            If Owner IsNot Nothing AndAlso Owner.Initializing Then Return
+            MyBase.SetBoundsCore(x, y, width, height, specified)
+        End Sub
     End Class
 
     ''' <summary>The page whose controls the tab control shows on every tab.</summary>
@@ -330,19 +340,16 @@ Namespace Infragistics.Win.UltraWinTabControl
             End Set
         End Property
 
-        ''' <summary>Where the tabs stand: above the pages, or at their right side.</summary>
+        ''' <summary>
+        ''' Where the tabs stand. They stay above the pages: the designer placed every page below a row of
+        ''' tabs at the tab control's full width, and the page's controls fill that width.
+        ''' </summary>
         Public Property TabOrientation() As TabOrientation
             Get
                 Return mTabOrientation
             End Get
             Set(ByVal value As TabOrientation)
                 mTabOrientation = value
-                Select Case value
-                    Case UltraWinTabs.TabOrientation.RightTop, UltraWinTabs.TabOrientation.VerticalRight
-                        Alignment = TabAlignment.Right
-                    Case Else
-                        Alignment = TabAlignment.Top
-                End Select
             End Set
         End Property
 
@@ -353,6 +360,12 @@ Namespace Infragistics.Win.UltraWinTabControl
             Set(ByVal value As Color)
                 mImageTransparentColor = value
             End Set
+        End Property
+
+        Friend ReadOnly Property Initializing() As Boolean
+            Get
+                Return mInitializing
+            End Get
         End Property
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
