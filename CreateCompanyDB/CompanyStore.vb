@@ -22,9 +22,7 @@ Public Class CompanyStore
 
     ''' <summary>ConnStr pointed at another database of the same server.</summary>
     Public Shared Function ConnStrFor(ByVal ConnStr As String, ByVal Database As String) As String
-        Dim B As New SqlConnectionStringBuilder(ConnStr)
-        B.InitialCatalog = Database
-        Return B.ConnectionString
+        Return WinAppXml.AppSettings.WithDatabase(ConnStr, Database)
     End Function
 
     ''' <summary>Id, CName of every agency, by Id.</summary>

@@ -65,7 +65,8 @@ Public Class AppSettings
         End Get
     End Property
 
-    Private Shared Function WithDatabase(ByVal ConnStr As String, ByVal Database As String) As String
+    ''' <summary>ConnStr pointed at another database of the same server.</summary>
+    Public Shared Function WithDatabase(ByVal ConnStr As String, ByVal Database As String) As String
         Dim B As New SqlConnectionStringBuilder(ConnStr)
         B.InitialCatalog = Database
         Return B.ConnectionString
