@@ -8,10 +8,6 @@ Imports RequireClass.SaveItem
 ' together; extra experts (UcKarshenasCalc) follow the same rule and no expert may stand twice.
 Public Class CommissionTests
 
-    Private Shared Function KeyArgs() As KeyEventArgs
-        Return New KeyEventArgs(Keys.D0)
-    End Function
-
     Private Shared Function Band(ByVal Az As Decimal, ByVal Ta As Decimal, ByVal Percent As Decimal) As PublicNerkhSaveItem
         Dim N As New PublicNerkhSaveItem
         N.Id = 1

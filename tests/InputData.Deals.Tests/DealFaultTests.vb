@@ -7,10 +7,6 @@ Imports RequireClass.SaveItem
 ' deal ends its edit mark (UserEditor), so another user can edit it next.
 Public Class DealFaultTests
 
-    Private Shared Function KeyArgs() As KeyEventArgs
-        Return New KeyEventArgs(Keys.D0)
-    End Function
-
     <Fact>
     Public Sub SellerAndBuyerCommissionByRateComeFromTheBandsRate()
         ' A group whose name is not a number, with two bands as FrmNewNerkh stores them: 1% up to

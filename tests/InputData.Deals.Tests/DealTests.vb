@@ -8,10 +8,6 @@ Imports RequireClass.SaveItem
 ' finds it and deletes it with its voucher.
 Public Class DealTests
 
-    Private Shared Function KeyArgs() As KeyEventArgs
-        Return New KeyEventArgs(Keys.D0)
-    End Function
-
     <Fact>
     Public Sub PropertySaleIsSavedWithItsVoucherAndDeleted()
         Dim Listing As PublicFacilityHomeStaticSaveItem = NewListing()

@@ -27,13 +27,4 @@ Public Class ListColumnTests
             Scalar("DELETE FROM tblSabteMelk WHERE Id = @i", "@i", Id)
         End Try
     End Sub
-
-    ''' <summary>The row's text under the column headed Heading.</summary>
-    Private Function Cell(ByVal Itm As ListViewItem, ByVal Heading As String) As String
-        For Each Col As ColumnHeader In Itm.ListView.Columns
-            If Col.Text = Heading Then Return Itm.SubItems(Col.Index).Text
-        Next
-        Assert.True(False, "no column " & Heading)
-        Return Nothing
-    End Function
 End Class

@@ -165,6 +165,11 @@ Public Module DealsUi
                 Function(Itm) Itm.Tag IsNot Nothing AndAlso CDec(CallByName(Itm.Tag, "Id", CallType.Get)) = CDec(Id))
     End Sub
 
+    ''' <summary>The key a KeyUp handler of an amount box is given (a digit typed).</summary>
+    Public Function KeyArgs() As KeyEventArgs
+        Return New KeyEventArgs(Keys.D0)
+    End Function
+
     ''' <summary>Runs a handler of the form (also a Private one, as its control's event would) answering the boxes it opens.</summary>
     Public Sub Raise(ByVal Frm As Object, ByVal Handler As String, Optional ByVal Args As EventArgs = Nothing)
         Dim M As MethodInfo = Frm.GetType().GetMethod(Handler, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)

@@ -79,13 +79,4 @@ Public Class ListColumnTests
         Assert.Equal(Day, Cell(Itm, "تاريخ عمليات"))
         Assert.Equal(B.Person.Name, Cell(Itm, NameHeading))
     End Sub
-
-    ''' <summary>The row's text under the column headed Heading.</summary>
-    Private Function Cell(ByVal Itm As ListViewItem, ByVal Heading As String) As String
-        For Each Col As ColumnHeader In Itm.ListView.Columns
-            If Col.Text = Heading Then Return Itm.SubItems(Col.Index).Text
-        Next
-        Assert.True(False, "no column " & Heading)
-        Return Nothing
-    End Function
 End Class

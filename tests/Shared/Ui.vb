@@ -24,6 +24,15 @@ Public Module Ui
         Return False
     End Function
 
+    ''' <summary>The row's text under the column headed Heading.</summary>
+    Public Function Cell(ByVal Itm As ListViewItem, ByVal Heading As String) As String
+        For Each Col As ColumnHeader In Itm.ListView.Columns
+            If Col.Text = Heading Then Return Itm.SubItems(Col.Index).Text
+        Next
+        Assert.True(False, "no column " & Heading)
+        Return Nothing
+    End Function
+
     Public Sub NoErrors()
         For Each M As String In Messages
             Assert.False(M.StartsWith(DialogDescription.Resources.CaptionError), M)
