@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Stands in for SQL Server: starts a private MariaDB and the TDS stand-in (Program.cs) in front of it.
 #   stubs/SqlServer/start.sh           start both (each left alone if already running)
-#   stubs/SqlServer/start.sh --load    also drop and recreate database Amlak from Database/*.sql (name order)
+#   stubs/SqlServer/start.sh --load    also drop the agencies' databases and recreate database Amlak from Database/*.sql (name order)
 #   stubs/SqlServer/start.sh --stop    stop both
 # Settings: SQLSTANDIN_PORT (1433), MARIADB_PORT (3307), AMLAK_DATA (stubs/SqlServer/.data), SQLSTANDIN_LOG=1.
 set -euo pipefail
@@ -65,6 +65,8 @@ sql -e "CREATE USER IF NOT EXISTS 'sa'@'127.0.0.1' IDENTIFIED BY 'sa'; CREATE US
         GRANT ALL PRIVILEGES ON *.* TO 'sa'@'127.0.0.1' WITH GRANT OPTION; GRANT ALL PRIVILEGES ON *.* TO 'sa'@'localhost' WITH GRANT OPTION;"
 
 if [ "$LOAD" = 1 ]; then
+  # A fresh install: the other agencies' databases (Amlak<N>, listed in Amlak's tblCoPro) go too.
+  for db in $(sql -N -e "SHOW DATABASES" | grep -E '^amlak[0-9]+$' || true); do sql -e "DROP DATABASE \`$db\`"; done
   sql -e "DROP DATABASE IF EXISTS Amlak; CREATE DATABASE Amlak;"
   shopt -s nullglob
   for f in "$ROOT"/Database/*.sql; do
