@@ -236,6 +236,8 @@ Public Class FrmNewNerkh
             Else
                 newItem.PriceTajamo = PriceTozinDar * Convert.ToDecimal(txtname.Text) / 100 + LvItem.PriceTajamo
             End If
+            ' The band just saved is the previous band for the next one entered in this dialog.
+            LvItem = newItem
             newItem1.Tag = newItem
             ' The padding width equals the number's own digit count, so no leading zeros are ever
             ' added. For example, 10 is formatted as "10".

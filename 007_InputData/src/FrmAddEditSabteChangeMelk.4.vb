@@ -247,7 +247,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
         End If
 
         If CheckKarshenasSabet.Checked = True Then
-            If Not IsNumeric(Trim(UltraMskSabetKarshenas.Text)) Or Trim(UltraMskSabetKarshenas.Text) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetKarshenas.Text)) OrElse Trim(UltraMskSabetKarshenas.Text) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي كارشناس را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetKarshenas.Focus()
                 Return Re
@@ -282,11 +282,11 @@ Partial Public Class FrmAddEditSabteChangeMelk
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا كد تقاضاي فروش را به طور كامل وارد كنيد.")
             txtIdForosh2.Focus()
             Result = False
-        ElseIf Not IsNumeric(Trim(UltraMskPriceKol1.Text)) Or Trim(UltraMskPriceKol1.Text) = 0 Then
+        ElseIf Not IsNumeric(Trim(UltraMskPriceKol1.Text)) OrElse Trim(UltraMskPriceKol1.Text) = 0 Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ فروش را به طور صحيح انتخاب كنيد.")
             UltraMskPriceKol1.Focus()
             Result = False
-        ElseIf Not IsNumeric(Trim(UltraMskPriceKol2.Text)) Or Trim(UltraMskPriceKol2.Text) = 0 Then
+        ElseIf Not IsNumeric(Trim(UltraMskPriceKol2.Text)) OrElse Trim(UltraMskPriceKol2.Text) = 0 Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ فروش را به طور صحيح انتخاب كنيد.")
             UltraMskPriceKol2.Focus()
             Result = False
@@ -323,7 +323,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
         End If
 
         If CheckForoshandeSabet.Checked = True Then
-            If Not IsNumeric(Trim(UltraMskSabetForooshande.Text)) Or Trim(UltraMskSabetForooshande.Text) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetForooshande.Text)) OrElse Trim(UltraMskSabetForooshande.Text) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي فروشنده را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetForooshande.Focus()
                 Result = False
@@ -340,7 +340,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
             End If
         End If
         If CheckKharidarSabet.Checked = True Then
-            If Not IsNumeric(Trim(UltraMskSabetKharidar.Text)) Or Trim(UltraMskSabetKharidar.Text) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetKharidar.Text)) OrElse Trim(UltraMskSabetKharidar.Text) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي خريدار را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetKharidar.Focus()
                 Result = False

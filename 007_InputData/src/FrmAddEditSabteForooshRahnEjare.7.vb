@@ -252,7 +252,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         '***************
         If CheckKarshenasSabet.Checked = True Then
             ' A fixed fee of 0 counts as missing, as well as non-numeric text.
-            If Not IsNumeric(Trim(UltraMskSabetKarshenas.Text)) Or CDbl(Trim(UltraMskSabetKarshenas.Text)) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetKarshenas.Text)) OrElse CDbl(Trim(UltraMskSabetKarshenas.Text)) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي كارشناس را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetKarshenas.Focus()
                 Return r
@@ -296,7 +296,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         End If
         '**************
         If CheckForoshandeSabet.Checked = True Then
-            If Not IsNumeric(Trim(UltraMskSabetForooshande.Text)) Or CDbl(Trim(UltraMskSabetForooshande.Text)) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetForooshande.Text)) OrElse CDbl(Trim(UltraMskSabetForooshande.Text)) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي مالك را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetForooshande.Focus()
                 DataValidationUltraGroupBox4 = False
@@ -323,7 +323,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         End If
         '***************
         If CheckKharidarSabet.Checked = True Then
-            If Not IsNumeric(Trim(UltraMskSabetKharidar.Text)) Or CDbl(Trim(UltraMskSabetKharidar.Text)) = 0 Then
+            If Not IsNumeric(Trim(UltraMskSabetKharidar.Text)) OrElse CDbl(Trim(UltraMskSabetKharidar.Text)) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ كميسيون ثابت براي مستاجر را به طور صحيح انتخاب كنيد.")
                 UltraMskSabetKharidar.Focus()
                 DataValidationUltraGroupBox4 = False
@@ -360,12 +360,12 @@ Err:
                 Else
                     ' The deposit and rent amounts must both be numeric and nonzero before
                     ' ValidationMainData runs last.
-                    If Not IsNumeric(Trim(UltraMskPriceKol.Text)) Or CDbl(Trim(UltraMskPriceKol.Text)) = 0 Then
+                    If Not IsNumeric(Trim(UltraMskPriceKol.Text)) OrElse CDbl(Trim(UltraMskPriceKol.Text)) = 0 Then
                         DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ رهن را به طور صحيح انتخاب كنيد.")
                         UltraMskPriceKol.Focus()
                         DataValidationUltraGroupBox3 = False
                     Else
-                        If Not IsNumeric(Trim(UltraMskPriceKolEjare.Text)) Or CDbl(Trim(UltraMskPriceKolEjare.Text)) = 0 Then
+                        If Not IsNumeric(Trim(UltraMskPriceKolEjare.Text)) OrElse CDbl(Trim(UltraMskPriceKolEjare.Text)) = 0 Then
                             DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ اجاره را به طور صحيح انتخاب كنيد.")
                             UltraMskPriceKolEjare.Focus()
                             DataValidationUltraGroupBox3 = False

@@ -56,7 +56,7 @@ Partial Public Class FrmEditRahn_EjareOrder
             ' then left unchanged.
             TagItem.BedRooms = CDec(Trim(UltraMskBedRooms.Text))
             TagItem.Description = Trim(txtDesc.Text)
-            TagItem.DateRahnEjare = (New RequireClass.ClassDateTime).miladi(TagItem.DateRahnEjare)
+            TagItem.DateRahnEjare = (New RequireClass.ClassDateTime).miladi(Trim(txtDate.Text))
             TagItem.Infrastructure = CDec(Trim(UltraMskInfrastructure.Text))
             TagItem.PriceEjareMin = CDec(Trim(UltraMskPriceEjareMin.Text))
             TagItem.PriceEjareMax = CDec(Trim(UltraMskPriceEjareMax.Text))

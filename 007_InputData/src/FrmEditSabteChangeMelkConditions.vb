@@ -98,7 +98,7 @@ Public Class FrmEditSabteChangeMelkConditions
                 Flag = False
                 Exit Function
             End If
-            If Not IsNumeric(UltraMskPrice.Text) Or UltraMskPrice.Text = 0 Then
+            If Not IsNumeric(UltraMskPrice.Text) OrElse UltraMskPrice.Text = 0 Then
                 ErrorMsgBox("", False, "لطفا  مبلغ را به طور صحيح انتخاب كنيد.")
                 UltraMskPrice.Focus()
                 Flag = False

@@ -422,7 +422,7 @@ Public Class FrmNewDaryaftKomisiyoun
                 txtDate.Focus()
                 Val = False
 
-            ElseIf Not IsNumeric(Trim(UltraMskPriceKol.Text)) Or Trim(UltraMskPriceKol.Text) = 0 Then
+            ElseIf Not IsNumeric(Trim(UltraMskPriceKol.Text)) OrElse Trim(UltraMskPriceKol.Text) = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا مبلغ دريافتي را به طور صحيح انتخاب كنيد.")
                 UltraMskPriceKol.Focus()
                 Val = False

@@ -129,6 +129,10 @@ Public Class NerkhTests
             NoErrors()
             Assert.Equal(2, Count("tblNerkh", "IdNerkhGroup", IdGroup))
             Assert.Equal(2, List.Items.Count)
+            ' The second band, entered in the same dialog, starts where the first ends and carries the
+            ' running total of both: 20,000 + 4,000,000 * 1 / 100.
+            Assert.Equal(1000000D, CDec(Scalar("SELECT PriceAz FROM tblNerkh WHERE IdNerkhGroup = @g AND PriceTa = 5000000", "@g", IdGroup)))
+            Assert.Equal(60000D, CDec(Scalar("SELECT PriceTajamo FROM tblNerkh WHERE IdNerkhGroup = @g AND PriceTa = 5000000", "@g", IdGroup)))
 
             SelectOnly(List, List.Items(0))
             ClickMenuOf(List, "LVDelete")

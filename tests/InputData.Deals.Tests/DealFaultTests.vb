@@ -144,4 +144,34 @@ Public Class DealFaultTests
         End Try
     End Sub
 
+    ' Issue 27: an emptied amount box gets its form's own message, where the checks used to convert
+    ' the empty text as well and end in an exception.
+    <Fact>
+    Public Sub AnEmptyAmountGetsTheFormsMessage()
+        Dim Commission As FrmNewDaryaftKomisiyoun = Open(New FrmNewDaryaftKomisiyoun With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Exchange As FrmAddEditSabteChangeMelk = Open(New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Condition As FrmEditSabteChangeMelkConditions = Open(New FrmEditSabteChangeMelkConditions With {.GetSetProperties = New PublicSabteChangeMelkConditionsSaveItem})
+        Dim Rent As FrmAddEditSabteForooshRahnEjare = Open(New FrmAddEditSabteForooshRahnEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Try
+            SetText(Commission, "txtDate", "1405/01/10")
+            SetPicked(Exchange, "txtIdForosh1", "1", NewListing())
+            SetPicked(Exchange, "txtIdForosh2", "2", NewListing())
+            SetText(Condition, "txtDate", "1405/01/10")
+            SetText(Rent, "txtDate", "1405/01/10")
+            SetText(Rent, "TxtShomare", UniqueName("ق"))
+            For Each Refused In {Tuple.Create(CType(Commission, Form), "UltraMskPriceKol", "DataValidationUltraGroupBox4", "لطفا مبلغ دريافتي را به طور صحيح انتخاب كنيد."),
+                                 Tuple.Create(CType(Exchange, Form), "UltraMskPriceKol1", "DataValidationUltraGroupBox1_2", "لطفا مبلغ فروش را به طور صحيح انتخاب كنيد."),
+                                 Tuple.Create(CType(Condition, Form), "UltraMskPrice", "DataValidation", "لطفا  مبلغ را به طور صحيح انتخاب كنيد."),
+                                 Tuple.Create(CType(Rent, Form), "UltraMskPriceKol", "DataValidationUltraGroupBox3", "لطفا مبلغ رهن را به طور صحيح انتخاب كنيد.")}
+                SetText(Refused.Item1, Refused.Item2, "")
+                Assert.False(CBool(CallMember(Refused.Item1, Refused.Item3)), Refused.Item3)
+                Assert.Contains(Messages, Function(M) M.EndsWith(Refused.Item4))
+            Next
+        Finally
+            For Each F As Form In {Commission, Exchange, Condition, Rent}
+                F.Close()
+            Next
+        End Try
+    End Sub
+
 End Class

@@ -64,6 +64,8 @@ Public Class RahnEjareTests
             Function(Itm) New FrmEditRahn_EjareOrder With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List), .GetSetRadif = Itm.Text, .GetSetProperties = Itm.Tag, .GetSetItem = Itm,
                                                            .GetSetMantaghe = New RequireClass.FindItem().FindMantagheForRahnEjareForOrder(ConnStr, Itm.Tag.Id),
                                                            .GetSetMelkType = New RequireClass.FindItem().FindMelkTypeForRahnEjareForOrder(ConnStr, Itm.Tag.Id)},
-            "UltraMskPriceRahnMax", "300000000", "PriceRahnMax")
+            "UltraMskPriceRahnMax", "300000000", "PriceRahnMax", Nothing,
+            Sub(Edit) SetText(Edit, "txtDate", "1405/09/20"),
+            Sub(Id) Assert.Equal("1405/09/20", RowWith(Lv(List), Desc).SubItems(1).Text))
     End Sub
 End Class
