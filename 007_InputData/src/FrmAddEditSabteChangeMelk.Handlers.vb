@@ -304,6 +304,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
                 FillConditionItem(Item, Frm.Tag)
             End If
         Next
+        RenumberConditions()
     End Sub
 
     Private Sub ToolStripMenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem22.Click

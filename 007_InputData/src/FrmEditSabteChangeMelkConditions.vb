@@ -50,7 +50,7 @@ Public Class FrmEditSabteChangeMelkConditions
         If DataValidation() Then
             ' The caller reads the result from Tag. Cancel closes without setting it, and the form
             ' closes only once validation passes.
-            Me.Tag = AddDirectItem(Trim(txtDate.Text), Trim(txtIncrease.Text), Trim(UltraMskPrice.Text))
+            Me.Tag = AddDirectItem(New RequireClass.ClassDateTime().miladi(Trim(txtDate.Text)), Trim(txtIncrease.Text), Trim(UltraMskPrice.Text))
             Me.Close()
         End If
     End Sub

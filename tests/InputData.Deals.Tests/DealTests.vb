@@ -146,4 +146,60 @@ Public Class DealTests
         End Try
     End Sub
 
+    ' Issue 30: a payment condition edited in the exchange's list (its menu's edit, FrmEditSabteChangeMelkConditions)
+    ' keeps its row number and is stored with the Gregorian date of the Shamsi date typed.
+    <Fact>
+    Public Sub ExchangeConditionEditedInItsListIsStored()
+        Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
+        Dim Frm As FrmAddEditSabteChangeMelk = Open(New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Dim Conditions As ListView = CType(Find(Frm, "LvDataConditions"), ListView)
+        ' Clicks the condition list's menu item and fills in the dialog it opens.
+        Dim Condition = Sub(MenuItem As String, DateText As String, Price As String)
+                            Dim Filled As Boolean = False
+                            Ticking(Sub() Conditions.ContextMenuStrip.Items(MenuItem).PerformClick(),
+                                    Sub()
+                                        If AnswerBox(DialogResult.OK) Then Exit Sub
+                                        For Each F As Form In Application.OpenForms
+                                            If Not Filled AndAlso F.Name.EndsWith("SabteChangeMelkConditions") AndAlso F.Visible AndAlso F.Modal Then
+                                                Filled = True
+                                                SetText(F, "txtDate", DateText)
+                                                SetText(F, "UltraMskPrice", Price)
+                                                F.GetType().GetMethod("BtnAccept_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F, New Object() {F, EventArgs.Empty})
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub)
+                            Assert.True(Filled)
+                        End Sub
+        Try
+            SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
+            SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
+            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+            SetText(Frm, "TxtShomare", UniqueName("م"))
+            SetText(Frm, "UltraMskPriceKol1", "3000000000")
+            SetText(Frm, "UltraMskPriceKol2", "2000000000")
+            CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+            Check(Frm, "CheckForoshandeSabet", True)
+            SetText(Frm, "UltraMskSabetForooshande", "700000")
+            ' The wizard's conditions step shows the list (a row is selected only in a shown list).
+            Find(Frm, "UltraGroupBox4").Visible = True
+            Condition("ToolStripMenuItem20", "1405/10/01", "150000000")
+            Condition("ToolStripMenuItem20", "1405/11/15", "200000000")
+            SelectOnly(Conditions, Conditions.Items(0))
+            Condition("ToolStripMenuItem21", "1405/10/20", "120000000")
+            Assert.Equal({"1", "1405/10/20", "120000000"}, {Conditions.Items(0).Text, Conditions.Items(0).SubItems(1).Text, Conditions.Items(0).SubItems(2).Text})
+            Raise(Frm, "BtnAccept_Click")
+            NoErrors()
+            Dim Stored As New List(Of String)
+            For Each R As DataRow In Table("SELECT C.DateStep, C.PriceStep FROM tblSabteChangeMelkConditions C JOIN tblSabteChangeMelk M ON M.Id = C.IdSabteChangeMelk WHERE M.IdFacilityHome1 = @l ORDER BY C.Id", "@l", Listing1.Id).Rows
+                Stored.Add(CDate(R(0)).ToString("yyyy-MM-dd") & " " & CDec(R(1)).ToString("0"))
+            Next
+            Assert.Equal(New List(Of String) From {"2027-01-10 120000000", "2027-02-04 200000000"}, Stored)
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
 End Class
