@@ -258,7 +258,8 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
         ''' <summary>
         ''' Lets through what the mask allows: control keys, digits up to the mask's places, one
-        ''' decimal separator when the mask has decimals, and a leading minus. The KeyPress event is
+        ''' decimal separator when the mask has decimals, and a leading minus; a digit typed into a
+        ''' lone 0 (one a form puts back into an emptied box) takes its place. The KeyPress event is
         ''' raised first, so the form's handlers see every key.
         ''' </summary>
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
@@ -268,6 +269,7 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
             Dim grouped As Boolean
             CountPlaces(intPlaces, fracPlaces, grouped)
             If intPlaces < 0 Then Return
+            If Char.IsDigit(e.KeyChar) AndAlso MyBase.Text = "0" Then SelectAll()
 
             Dim before As String = MyBase.Text.Substring(0, SelectionStart)
             Dim after As String = MyBase.Text.Substring(SelectionStart + SelectionLength)

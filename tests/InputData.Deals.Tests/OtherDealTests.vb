@@ -52,6 +52,34 @@ Public Class OtherDealTests
         End Try
     End Function
 
+    ''' <summary>
+    ''' The sale deal's contract price emptied by keyboard (all selected, Delete): its KeyUp handler
+    ''' puts 0 back, and the digits then typed (each a WM_CHAR to the box, then its KeyUp) make the
+    ''' number typed, not that number with the 0 behind it.
+    ''' </summary>
+    <Fact>
+    Public Sub DigitsTypedIntoAnEmptiedPriceReplaceTheZero()
+        Dim Frm As New FrmAddEditSabteForooshMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId}
+        Try
+            Open(Frm)
+            Dim Box As Control = Find(Frm, "UltraMskPriceKol")
+            Dim WndProc As Reflection.MethodInfo = Box.GetType().GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Box.Focus()
+            CType(Box, TextBox).SelectAll()
+            WndProc.Invoke(Box, New Object() {Message.Create(Box.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero)})
+            Assert.Equal("", Box.Text)
+            Raise(Frm, "UltraMskPriceKol_KeyUp", New KeyEventArgs(Keys.Delete))
+            Assert.Equal("0", Box.Text)
+            For Each C As Char In "2000000000"
+                WndProc.Invoke(Box, New Object() {Message.Create(Box.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
+                Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
+            Next
+            Assert.Equal("2000000000", Box.Text)
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LoanSaleIsSavedWithItsVoucher()
         SaveDeal(New FrmAddEditSabteForooshVam With {.GetSetUserName = "admin", .GetSetNewSalId = SalId}, "tblVam", New PublicVamSaveItem, "tblSabteVam", "IdVam")
