@@ -793,8 +793,8 @@ Public Class FrmNerkh1
     End Sub
 
     ''' <summary>
-    ''' Enter picks a group only in picking mode. It hands back the TreeNode itself, while a
-    ''' double-click hands back the node's Tag.
+    ''' Enter picks a group only in picking mode. Like a double-click, it hands back the node's
+    ''' Tag.
     ''' </summary>
     Private Sub TVNerkh_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TVNerkh.KeyDown
 
@@ -808,7 +808,7 @@ Public Class FrmNerkh1
                         TVNerkh.SelectedNode.Bounds.Location + _
                         New Size(0, ContextMenuStripTreeView.Size.Height) - _
                         New Size(0, 15)
-                    Me.Tag = TVNerkh.SelectedNode
+                    Me.Tag = TVNerkh.SelectedNode.Tag
                     Me.Close()
                 Else
                     Me.Tag = Nothing

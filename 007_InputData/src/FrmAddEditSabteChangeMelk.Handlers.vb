@@ -411,8 +411,8 @@ Partial Public Class FrmAddEditSabteChangeMelk
     ''' <summary>
     ''' The commission that a rate table gives for a contract price, worked out as the rate buttons
     ''' do: the band holding the price adds (price - PriceAz) x rate / 100, with the rate in Name,
-    ''' and each band wholly below the price adds PriceTajamo / 100. Found is False when no band
-    ''' holds the price.
+    ''' and each band wholly below the price adds its own commission, PriceNerkh. Found is False
+    ''' when no band holds the price.
     ''' </summary>
     Private Function SumNerkhForPrice(ByVal ArrayOfNerkh As ArrayList, ByVal Price As Decimal, ByRef Found As Boolean) As Decimal
         Dim Total As Decimal = 0
@@ -423,7 +423,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
                     Total += ((Price - Nerkh.PriceAz) * Convert.ToDecimal(Nerkh.Name)) / 100
                     Found = True
                 Else
-                    Total += Nerkh.PriceTajamo / 100
+                    Total += Nerkh.PriceNerkh
                 End If
             End If
         Next

@@ -419,9 +419,9 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
                 ' This is a tiered sum over every bracket whose PriceAz is at or below the price.
                 ' The bracket containing the price adds (price - PriceAz) x rate / 100, with the
-                ' rate parsed from Name. Each bracket below it adds PriceTajamo / 100. Example:
+                ' rate parsed from Name. Each bracket below it adds its PriceNerkh. Example:
                 ' price 150,000,000 in a bracket starting at 100,000,000 with Name "2" gives
-                ' 50,000,000 x 2 / 100 = 1,000,000, plus the lower brackets' PriceTajamo / 100.
+                ' 50,000,000 x 2 / 100 = 1,000,000, plus the lower brackets' PriceNerkh.
                 For j As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                     x = CType(ArrayOfListViewForoshande.Item(j), SaveItem.PublicNerkhSaveItem)
                     If PriceKol >= x.PriceAz Then
@@ -431,7 +431,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                             SumOfNerkhDarSad += ((PriceKol - x.PriceAz) * Convert.ToDecimal(x.Name)) / 100
                             OkState = True
                         Else
-                            SumOfNerkhDarSad += x.PriceTajamo / 100
+                            SumOfNerkhDarSad += x.PriceNerkh
                             OkState = True
                         End If
 

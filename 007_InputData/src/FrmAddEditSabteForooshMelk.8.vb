@@ -31,8 +31,8 @@ Partial Public Class FrmAddEditSabteForooshMelk
                     Dim SaveItemNkhFwrshndh As SaveItem.PublicNerkhSaveItem = CType(ItemC(0).Tag, SaveItem.PublicNerkhSaveItem)
                     SaveItemNerkhGroup = SaveItemNkhFwrshndh.NerkhGroup
                 End If
-                Me.ArrayOfListViewForoshande.Clear()
-                Me.ArrayOfListViewForoshande = New FindItem().FindNerkh(Me.ConnStr, SaveItemNerkhGroup.Id)
+                Me.ArrayOfListViewKharidar.Clear()
+                Me.ArrayOfListViewKharidar = New FindItem().FindNerkh(Me.ConnStr, SaveItemNerkhGroup.Id)
                 ' An empty or non-numeric contract price throws here, and the Catch returns False.
                 Dim PriceKolKharidar As Decimal = CType(UltraMskPriceKol.Text, Decimal)
                 Dim PriceTajamoKharidar As Decimal = 0
@@ -40,8 +40,8 @@ Partial Public Class FrmAddEditSabteForooshMelk
                 Dim SaveItemNerkhkharidar As New SaveItem.PublicNerkhSaveItem()
                 ' This loop keeps only the last bracket. The check below takes that bracket's
                 ' PriceTa as the top of the whole table, so the order FindNerkh returns matters.
-                For i As Integer = 0 To Me.ArrayOfListViewForoshande.Count - 1
-                    SaveItemNerkhkharidar = CType(Me.ArrayOfListViewForoshande.Item(i), SaveItem.PublicNerkhSaveItem)
+                For i As Integer = 0 To Me.ArrayOfListViewKharidar.Count - 1
+                    SaveItemNerkhkharidar = CType(Me.ArrayOfListViewKharidar.Item(i), SaveItem.PublicNerkhSaveItem)
                 Next
                 ' A price above the table ends here and returns False, leaving the form's fields
                 ' as they were.
@@ -49,8 +49,8 @@ Partial Public Class FrmAddEditSabteForooshMelk
                     DialogDescription.Show.InfoMsgBox("نرخي براي  مبلغ قرارداد تعريف نشده است.")
                     Exit Function
                 End If
-                For i As Integer = 0 To Me.ArrayOfListViewForoshande.Count - 1
-                    SaveItemNerkhkharidar = CType(Me.ArrayOfListViewForoshande.Item(i), SaveItem.PublicNerkhSaveItem)
+                For i As Integer = 0 To Me.ArrayOfListViewKharidar.Count - 1
+                    SaveItemNerkhkharidar = CType(Me.ArrayOfListViewKharidar.Item(i), SaveItem.PublicNerkhSaveItem)
                     If PriceKolKharidar >= SaveItemNerkhkharidar.PriceAz Then
                         If PriceKolKharidar <= SaveItemNerkhkharidar.PriceTa Then
                             ' A partly covered bracket charges its rate, held as text in Name,
@@ -60,11 +60,10 @@ Partial Public Class FrmAddEditSabteForooshMelk
                             PriceTajamoKharidar += ((PriceKolKharidar - SaveItemNerkhkharidar.PriceAz) * Convert.ToDecimal(SaveItemNerkhkharidar.Name)) / 100
                             ResalatKharidar = True
                         Else
-                            ' A bracket the price fully passes adds PriceTajamo / 100. To agree
-                            ' with the partial case, PriceTajamo has to hold the bracket width
-                            ' times its rate. For example, 0–1000 at rate 2 stores 2000 and adds
-                            ' 20, so with the example above the buyer amount comes to 40.
-                            PriceTajamoKharidar += SaveItemNerkhkharidar.PriceTajamo / 100
+                            ' A bracket the price fully passes adds its own commission, PriceNerkh
+                            ' (width x rate / 100). For example, 0–1000 at rate 2 adds 20, so
+                            ' with the example above the buyer amount comes to 40.
+                            PriceTajamoKharidar += SaveItemNerkhkharidar.PriceNerkh
                             ResalatKharidar = True
                         End If
 

@@ -265,8 +265,8 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
                 ' Every tier whose lower bound the price reaches contributes. The tier containing
                 ' the price adds (price - PriceAz) × rate / 100, and each tier wholly below it
-                ' adds PriceTajamo / 100. Example: price 3000, with tier 0–1000 having PriceTajamo
-                ' 2000 and tier 1000–5000 at rate 1, gives 20 + 20 = 40.
+                ' adds its PriceNerkh. Example: price 3000, with tier 0–1000 having PriceNerkh
+                ' 20 and tier 1000–5000 at rate 1, gives 20 + 20 = 40.
                 For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                     SaveItem = ArrayOfListViewForoshande(i)
 
@@ -279,7 +279,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                             Tajamo = Tajamo + ((PriceKol - SaveItem.PriceAz) * Convert.ToDecimal(SaveItem.Name)) / 100
                             Ok = True
                         Else
-                            Tajamo = Tajamo + ((SaveItem.PriceTajamo) / 100)
+                            Tajamo = Tajamo + SaveItem.PriceNerkh
                             Ok = True
                         End If
                     End If
@@ -343,10 +343,8 @@ Partial Public Class FrmAddEditSabteForooshPhone
                     NerkhGroup = Item1.NerkhGroup
                 End If
 
-                ' The buyer calculation reuses ArrayOfListViewForoshande, so the tiers loaded for
-                ' the seller are replaced here.
-                ArrayOfListViewForoshande.Clear()
-                ArrayOfListViewForoshande = New FindItem().FindNerkh(ConnStr, NerkhGroup.Id)
+                ArrayOfListViewKharidar.Clear()
+                ArrayOfListViewKharidar = New FindItem().FindNerkh(ConnStr, NerkhGroup.Id)
 
                 Dim PriceKol As Decimal = UltraMskPriceKol.Text
 
@@ -354,8 +352,8 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
                 Dim Tajamo As Decimal = 0
                 Dim SaveItem As New SaveItem.PublicNerkhSaveItem
-                For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                    SaveItem = ArrayOfListViewForoshande(i)
+                For i As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                    SaveItem = ArrayOfListViewKharidar(i)
                 Next
 
                 If PriceKol > SaveItem.PriceTa Then
@@ -363,15 +361,15 @@ Partial Public Class FrmAddEditSabteForooshPhone
                     Exit Function
                 End If
 
-                For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                    SaveItem = ArrayOfListViewForoshande(i)
+                For i As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                    SaveItem = ArrayOfListViewKharidar(i)
 
                     If PriceKol >= SaveItem.PriceAz Then
                         If PriceKol <= SaveItem.PriceTa Then
                             Tajamo = Tajamo + ((PriceKol - SaveItem.PriceAz) * Convert.ToDecimal(SaveItem.Name)) / 100
                             Ok = True
                         Else
-                            Tajamo = Tajamo + ((SaveItem.PriceTajamo) / 100)
+                            Tajamo = Tajamo + SaveItem.PriceNerkh
                             Ok = True
                         End If
                     End If

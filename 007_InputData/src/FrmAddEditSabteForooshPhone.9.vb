@@ -368,11 +368,11 @@ Partial Public Class FrmAddEditSabteForooshPhone
                     If (PriceKol >= Item.PriceAz) And (PriceKol <= Item.PriceTa) Then
                         Me.txtNerkhForoshande.Text = Item.Name
                         ' Tiered amount: the part of the price above the band start, times the
-                        ' band rate held in Item.Name, plus PriceTajamo minus PriceNerkh. For
-                        ' example, with PriceAz 1000, rate 0.02, PriceTajamo 30, PriceNerkh 10 and
-                        ' a price of 3000, the result is 2000*0.02 + 20 = 60. Item.Name must parse
+                        ' band's percent in Item.Name / 100, plus PriceTajamo minus PriceNerkh. For
+                        ' example, with PriceAz 1000, rate 2, PriceTajamo 30, PriceNerkh 10 and
+                        ' a price of 3000, the result is 2000*2/100 + 20 = 60. Item.Name must parse
                         ' as a decimal.
-                        Me.UltraMskPriceNerkhForoshande.Text = ((PriceKol - Item.PriceAz) * Convert.ToDecimal((Item.Name))) + (Item.PriceTajamo - Item.PriceNerkh)
+                        Me.UltraMskPriceNerkhForoshande.Text = ((PriceKol - Item.PriceAz) * Convert.ToDecimal((Item.Name)) / 100) + (Item.PriceTajamo - Item.PriceNerkh)
                         Me.txtNerkhForoshande.Tag = Item
                         Me.UltraMskPriceKolForoshande.Text = Convert.ToDecimal(Me.UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(Me.UltraMskSabetForooshande.Text)
                         IsSelectedForoshande = True
@@ -402,7 +402,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                     Dim Item As SaveItem.PublicNerkhSaveItem = ArrayOfListViewKharidar(i)
                     If (PriceKol >= Item.PriceAz) And (PriceKol <= Item.PriceTa) Then
                         Me.txtNerkhKharidar.Text = Item.Name
-                        Me.UltraMskPriceNerkhKharidar.Text = ((PriceKol - Item.PriceAz) * Convert.ToDecimal((Item.Name))) + (Item.PriceTajamo - Item.PriceNerkh)
+                        Me.UltraMskPriceNerkhKharidar.Text = ((PriceKol - Item.PriceAz) * Convert.ToDecimal((Item.Name)) / 100) + (Item.PriceTajamo - Item.PriceNerkh)
                         Me.txtNerkhKharidar.Tag = Item
                         Me.UltraMskPriceKolKharidar.Text = Convert.ToDecimal(Me.UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(Me.UltraMskSabetKharidar.Text)
                         IsSelectedKharidar = True
@@ -428,9 +428,8 @@ Partial Public Class FrmAddEditSabteForooshPhone
             ' The expert amount is only recomputed once an expert rate has been chosen, which sets
             ' the Tag.
             If txtNerkhKarshenas.Tag IsNot Nothing Then
-                ' The expert rate is a percentage of seller total plus buyer total. The seller and
-                ' buyer band rates are not divided by 100. For example, rate 10 with totals 60 and
-                ' 40 gives 10*100/100 = 10.
+                ' The expert rate is a percentage of seller total plus buyer total. For example,
+                ' rate 10 with totals 60 and 40 gives 10*100/100 = 10.
                 Me.UltraMskPriceNerkhKarshenas.Text = (Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(Me.UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(Me.UltraMskPriceKolKharidar.Text))) / 100
                 Me.UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(Me.UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(Me.UltraMskSabetKarshenas.Text)
             End If

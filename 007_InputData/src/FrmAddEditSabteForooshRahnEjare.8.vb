@@ -295,10 +295,10 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                         TotalNerkh = TotalNerkh + (((Price - NerkhSaveItem.PriceAz) * Convert.ToDecimal(NerkhSaveItem.Name)) / 100)
                         Find = True
                     Else
-                        ' A band lying wholly below the price adds its PriceTajamo divided by 100
+                        ' A band lying wholly below the price adds its own commission, PriceNerkh,
                         ' instead of a computed share. Every band whose PriceAz is at or below the
                         ' price adds something.
-                        TotalNerkh = TotalNerkh + (NerkhSaveItem.PriceTajamo / 100)
+                        TotalNerkh = TotalNerkh + NerkhSaveItem.PriceNerkh
                         Find = True
                     End If
                 End If
@@ -345,31 +345,29 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                 Dim Obj As SaveItem.PublicNerkhSaveItem = LV(0).Tag
                 NerkhGroup = Obj.NerkhGroup
             End If
-            ' The buyer calculation reuses the seller's list, so each pick replaces what the other
-            ' one loaded.
-            ArrayOfListViewForoshande.Clear()
-            ArrayOfListViewForoshande = New FindItem().FindNerkh(ConnStr, NerkhGroup.Id)
+            ArrayOfListViewKharidar.Clear()
+            ArrayOfListViewKharidar = New FindItem().FindNerkh(ConnStr, NerkhGroup.Id)
 
             Dim Price As Decimal = UltraMskPriceKol.Text
             Dim PriceNerkh As Decimal = 0
             Dim TotalNerkh As Decimal = 0
             Dim Find As Boolean = False
             Dim NerkhSaveItem As New SaveItem.PublicNerkhSaveItem
-            For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                NerkhSaveItem = ArrayOfListViewForoshande.Item(I)
+            For I As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                NerkhSaveItem = ArrayOfListViewKharidar.Item(I)
             Next
             If Price > NerkhSaveItem.PriceTa Then
                 DialogDescription.Show.InfoMsgBox("نرخي براي  مبلغ قرارداد تعريف نشده است.")
                 Exit Sub
             End If
-            For J As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                NerkhSaveItem = ArrayOfListViewForoshande.Item(J)
+            For J As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                NerkhSaveItem = ArrayOfListViewKharidar.Item(J)
                 If Price >= NerkhSaveItem.PriceAz Then
                     If Price <= NerkhSaveItem.PriceTa Then
                         TotalNerkh = TotalNerkh + (((Price - NerkhSaveItem.PriceAz) * Convert.ToDecimal(NerkhSaveItem.Name)) / 100)
                         Find = True
                     Else
-                        TotalNerkh = TotalNerkh + (NerkhSaveItem.PriceTajamo / 100)
+                        TotalNerkh = TotalNerkh + NerkhSaveItem.PriceNerkh
                         Find = True
                     End If
                 End If

@@ -246,9 +246,9 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
 
             ' Tiered commission. Each tier at or below the amount either adds its part up to the
-            ' amount, or adds PriceTajamo / 100 when the amount passes it. For example, take tiers
-            ' 0–100 at rate 2 with PriceTajamo 200, then 100–500 at rate 1. An amount of 300 gives
-            ' 200/100 + (300-100)*1/100 = 4. An amount that sits on a shared boundary takes the
+            ' amount, or adds its PriceNerkh when the amount passes it. For example, take tiers
+            ' 0–100 at rate 2 with PriceNerkh 2, then 100–500 at rate 1. An amount of 300 gives
+            ' 2 + (300-100)*1/100 = 4. An amount that sits on a shared boundary takes the
             ' in-range branch in both tiers, and the upper tier adds 0.
             For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                 ValueSV = CType(ArrayOfListViewForoshande(I), SaveItem.PublicNerkhSaveItem)
@@ -257,7 +257,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                         MablaghHastPasAzAnjamKole += ((Mablagh - ValueSV.PriceAz) * Convert.ToDecimal(ValueSV.Name)) / 100
                         Exists = True
                     Else
-                        MablaghHastPasAzAnjamKole += ValueSV.PriceTajamo / 100
+                        MablaghHastPasAzAnjamKole += ValueSV.PriceNerkh
                         Exists = True
 
                     End If
@@ -309,31 +309,29 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
 
 
-            ' The buyer tiers are loaded into the same list the seller calculation uses, which
-            ' replaces whatever the seller pick loaded.
-            ArrayOfListViewForoshande.Clear()
-            ArrayOfListViewForoshande = (New Finditem).FindNerkh(ConnStr, NerkhGroupS.Id)
+            ArrayOfListViewKharidar.Clear()
+            ArrayOfListViewKharidar = (New Finditem).FindNerkh(ConnStr, NerkhGroupS.Id)
             Dim Mablagh As Decimal = CDec(UltraMskPriceKol.Text)
 
             Dim MablaghHastPasAzAnjamKole As Decimal = 0
             Dim Exists As Boolean = False
             Dim ValueSV As New SaveItem.PublicNerkhSaveItem
-            For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                ValueSV = CType(ArrayOfListViewForoshande(I), SaveItem.PublicNerkhSaveItem)
+            For I As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                ValueSV = CType(ArrayOfListViewKharidar(I), SaveItem.PublicNerkhSaveItem)
             Next
             If Mablagh > ValueSV.PriceTa Then
                 DialogDescription.Show.InfoMsgBox("نرخي براي  مبلغ قرارداد تعريف نشده است.")
                 Exit Sub
             End If
 
-            For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                ValueSV = CType(ArrayOfListViewForoshande(I), SaveItem.PublicNerkhSaveItem)
+            For I As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                ValueSV = CType(ArrayOfListViewKharidar(I), SaveItem.PublicNerkhSaveItem)
                 If Mablagh >= ValueSV.PriceAz Then
                     If Mablagh <= ValueSV.PriceTa Then
                         MablaghHastPasAzAnjamKole += ((Mablagh - ValueSV.PriceAz) * Convert.ToDecimal(ValueSV.Name)) / 100
                         Exists = True
                     Else
-                        MablaghHastPasAzAnjamKole += ValueSV.PriceTajamo / 100
+                        MablaghHastPasAzAnjamKole += ValueSV.PriceNerkh
                         Exists = True
 
                     End If

@@ -385,12 +385,12 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                     ' a shared boundary goes to the earlier bracket in the list.
                     If TempTxtPriceKol >= TempPublicNerkhSaveItem.PriceAz And TempTxtPriceKol <= TempPublicNerkhSaveItem.PriceTa Then
                         txtNerkhForoshande.Text = TempPublicNerkhSaveItem.Name
-                        ' Bracket formula: amount above the bracket start times the rate in Name,
-                        ' plus PriceTajamo minus PriceNerkh. For example, price 150, PriceAz 100,
-                        ' Name "0.02", PriceTajamo 5 and PriceNerkh 2 give 50 * 0.02 + 3 = 4. Name
-                        ' must parse as a decimal, or the Catch below ends the handler and the
-                        ' remaining fields are not updated.
-                        UltraMskPriceNerkhForoshande.Text = (TempTxtPriceKol - TempPublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(TempPublicNerkhSaveItem.Name) + (TempPublicNerkhSaveItem.PriceTajamo - TempPublicNerkhSaveItem.PriceNerkh)
+                        ' Bracket formula: amount above the bracket start times the percent in Name
+                        ' / 100, plus PriceTajamo minus PriceNerkh. For example, price 150, PriceAz
+                        ' 100, Name "2", PriceTajamo 5 and PriceNerkh 2 give 50 * 2 / 100 + 3 = 4.
+                        ' Name must parse as a decimal, or the Catch below ends the handler and
+                        ' the remaining fields are not updated.
+                        UltraMskPriceNerkhForoshande.Text = (TempTxtPriceKol - TempPublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(TempPublicNerkhSaveItem.Name) / 100 + (TempPublicNerkhSaveItem.PriceTajamo - TempPublicNerkhSaveItem.PriceNerkh)
                         txtNerkhForoshande.Tag = TempPublicNerkhSaveItem
 
                         UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
@@ -417,7 +417,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                     Dim TempPublicNerkhSaveItem As SaveItem.PublicNerkhSaveItem = ArrayOfListViewKharidar(k)
                     If TempTxtPriceKol >= TempPublicNerkhSaveItem.PriceAz And TempTxtPriceKol <= TempPublicNerkhSaveItem.PriceTa Then
                         txtNerkhKharidar.Text = TempPublicNerkhSaveItem.Name
-                        UltraMskPriceNerkhKharidar.Text = (TempTxtPriceKol - TempPublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(TempPublicNerkhSaveItem.Name) + (TempPublicNerkhSaveItem.PriceTajamo - TempPublicNerkhSaveItem.PriceNerkh)
+                        UltraMskPriceNerkhKharidar.Text = (TempTxtPriceKol - TempPublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(TempPublicNerkhSaveItem.Name) / 100 + (TempPublicNerkhSaveItem.PriceTajamo - TempPublicNerkhSaveItem.PriceNerkh)
                         txtNerkhKharidar.Tag = TempPublicNerkhSaveItem
 
                         UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)

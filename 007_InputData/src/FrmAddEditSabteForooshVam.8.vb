@@ -208,9 +208,9 @@ Partial Public Class FrmAddEditSabteForooshVam
                 Return
             End If
             ' Tiered fee. Each tier whose PriceAz the price reaches adds to the fee. The tier
-            ' holding the price adds its partial share, and each tier below it adds PriceTajamo /
-            ' 100. Example: tier 0–1000 with PriceTajamo 2000, then tier 1000–5000 at rate 1, and
-            ' price 3000. That gives 2000/100 + (3000−1000)×1/100 = 20 + 20 = 40.
+            ' holding the price adds its partial share, and each tier below it adds its PriceNerkh.
+            ' Example: tier 0–1000 with PriceNerkh 20, then tier 1000–5000 at rate 1, and
+            ' price 3000. That gives 20 + (3000−1000)×1/100 = 20 + 20 = 40.
             For xi = 0 To ArrayOfListViewForoshande.Count - 1
                 PublicNerkhSaveItem = ArrayOfListViewForoshande(xi)
                 If PriceKol >= PublicNerkhSaveItem.PriceAz Then
@@ -220,7 +220,7 @@ Partial Public Class FrmAddEditSabteForooshVam
                         PriceNerkh += (((PriceKol - PublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(PublicNerkhSaveItem.Name)) / 100)
                         IsEnter = True
                     Else
-                        PriceNerkh += (PublicNerkhSaveItem.PriceTajamo / 100)
+                        PriceNerkh += PublicNerkhSaveItem.PriceNerkh
                         IsEnter = True
                     End If
                 End If
@@ -265,30 +265,28 @@ Partial Public Class FrmAddEditSabteForooshVam
                 Dim SelectedNerkhSaveItem As PublicNerkhSaveItem = Items.Item(0).Tag
                 PublicNerkhGroupSaveItem = SelectedNerkhSaveItem.NerkhGroup
             End If
-            ' Buyer rates reuse the seller's list field. Each rate pick reloads it, so it holds
-            ' the tiers of whichever side was picked last.
-            ArrayOfListViewForoshande.Clear()
-            ArrayOfListViewForoshande = New FindItem().FindNerkh(ConnStr, PublicNerkhGroupSaveItem.Id)
+            ArrayOfListViewKharidar.Clear()
+            ArrayOfListViewKharidar = New FindItem().FindNerkh(ConnStr, PublicNerkhGroupSaveItem.Id)
             Dim PriceKol As Decimal = UltraMskPriceKol.Text
             Dim PriceNerkh As Decimal = 0
             Dim PriceSabet As Decimal = 0
             Dim IsEnter As Boolean = False
             Dim PublicNerkhSaveItem As New PublicNerkhSaveItem
-            For xi = 0 To ArrayOfListViewForoshande.Count - 1
-                PublicNerkhSaveItem = ArrayOfListViewForoshande(xi)
+            For xi = 0 To ArrayOfListViewKharidar.Count - 1
+                PublicNerkhSaveItem = ArrayOfListViewKharidar(xi)
             Next
             If PriceKol > PublicNerkhSaveItem.PriceTa Then
                 DialogDescription.Show.InfoMsgBox("نرخي براي  مبلغ قرارداد تعريف نشده است.")
                 Return
             End If
-            For xi = 0 To ArrayOfListViewForoshande.Count - 1
-                PublicNerkhSaveItem = ArrayOfListViewForoshande(xi)
+            For xi = 0 To ArrayOfListViewKharidar.Count - 1
+                PublicNerkhSaveItem = ArrayOfListViewKharidar(xi)
                 If PriceKol >= PublicNerkhSaveItem.PriceAz Then
                     If PriceKol <= PublicNerkhSaveItem.PriceTa Then
                         PriceNerkh += (((PriceKol - PublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(PublicNerkhSaveItem.Name)) / 100)
                         IsEnter = True
                     Else
-                        PriceNerkh += (PublicNerkhSaveItem.PriceTajamo / 100)
+                        PriceNerkh += PublicNerkhSaveItem.PriceNerkh
                         IsEnter = True
                     End If
                 End If

@@ -348,11 +348,11 @@ Partial Public Class FrmAddEditSabteForooshVam
 
                         txtNerkhForoshande.Text = CType(arraynPrice.Name, String)
 
-                        ' The tier's Name holds the rate itself. The amount is the excess over
-                        ' PriceAz times that rate, plus PriceTajamo minus PriceNerkh. For example,
-                        ' PriceAz 1,000,000, rate 0.01, PriceTajamo 50,000, PriceNerkh 10,000 and
-                        ' an amount of 3,000,000 give 2,000,000 × 0.01 + 40,000 = 60,000.
-                        UltraMskPriceNerkhForoshande.Text = ((ListPriceVam - arraynPrice.PriceAz) * Convert.ToDecimal(arraynPrice.Name)) + (arraynPrice.PriceTajamo - arraynPrice.PriceNerkh)
+                        ' The tier's Name holds the rate as a percent. The amount is the excess
+                        ' over PriceAz times that rate / 100, plus PriceTajamo minus PriceNerkh. For
+                        ' example, PriceAz 1,000,000, rate 1, PriceTajamo 50,000, PriceNerkh 10,000
+                        ' and an amount of 3,000,000 give 2,000,000 × 1 / 100 + 40,000 = 60,000.
+                        UltraMskPriceNerkhForoshande.Text = ((ListPriceVam - arraynPrice.PriceAz) * Convert.ToDecimal(arraynPrice.Name) / 100) + (arraynPrice.PriceTajamo - arraynPrice.PriceNerkh)
                         ' Other handlers treat a non-null Tag on a rate box as a chosen rate, as
                         ' with txtNerkhKarshenas below.
                         txtNerkhForoshande.Tag = arraynPrice
@@ -390,7 +390,7 @@ Partial Public Class FrmAddEditSabteForooshVam
 
                         txtNerkhKharidar.Text = CType(arraynPrice.Name, String)
 
-                        UltraMskPriceNerkhKharidar.Text = ((ListPriceVam - arraynPrice.PriceAz) * Convert.ToDecimal(arraynPrice.Name)) + (arraynPrice.PriceTajamo - arraynPrice.PriceNerkh)
+                        UltraMskPriceNerkhKharidar.Text = ((ListPriceVam - arraynPrice.PriceAz) * Convert.ToDecimal(arraynPrice.Name) / 100) + (arraynPrice.PriceTajamo - arraynPrice.PriceNerkh)
                         txtNerkhKharidar.Tag = arraynPrice
                         UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
                         VojodNerkhKharidar = True

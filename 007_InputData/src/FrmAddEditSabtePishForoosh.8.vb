@@ -319,8 +319,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
             End If
 
             ' Each tier whose range contains Price adds (Price - PriceAz) * rate / 100, and each
-            ' tier wholly below Price adds PriceTajamo / 100. For example, Price 20000 with tiers
-            ' 0-10000 at 5 (PriceTajamo 50000) and 10000-50000 at 10 gives 500 + 1000 = 1500. A
+            ' tier wholly below Price adds its PriceNerkh. For example, Price 20000 with tiers
+            ' 0-10000 at 5 (PriceNerkh 500) and 10000-50000 at 10 gives 500 + 1000 = 1500. A
             ' tier above Price adds nothing.
             For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                 MySaveItem = CType(ArrayOfListViewForoshande(i), PublicNerkhSaveItem)
@@ -337,7 +337,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                                                                      100)
                         Bool_if_Was_Applied_Any_Nerkh = True
                     Else
-                        TotalPriceAfterCalc = TotalPriceAfterCalc + (MySaveItem.PriceTajamo / 100)
+                        TotalPriceAfterCalc = TotalPriceAfterCalc + MySaveItem.PriceNerkh
                         Bool_if_Was_Applied_Any_Nerkh = True
                     End If
                 End If
@@ -403,10 +403,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
 
             End If
 
-            ' The buyer's tiers are loaded into the same ArrayOfListViewForoshande buffer the
-            ' seller side uses, so each pick replaces whatever the other side loaded.
-            ArrayOfListViewForoshande.Clear()
-            ArrayOfListViewForoshande = New RequireClass.FindItem().FindNerkh(ConnStr, SaveItem.Id)
+            ArrayOfListViewKharidar.Clear()
+            ArrayOfListViewKharidar = New RequireClass.FindItem().FindNerkh(ConnStr, SaveItem.Id)
 
             Dim Price As Decimal
 
@@ -423,8 +421,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
             TotalPriceAfterCalc = 0
             Bool_if_Was_Applied_Any_Nerkh = False
             MySaveItem = New PublicNerkhSaveItem
-            For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                MySaveItem = CType(ArrayOfListViewForoshande(i), PublicNerkhSaveItem)
+            For i As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                MySaveItem = CType(ArrayOfListViewKharidar(i), PublicNerkhSaveItem)
             Next
             'if the amount contract is not available it shows MsgBox and stops.
             If Price > MySaveItem.PriceTa Then
@@ -432,8 +430,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
                 Exit Sub
             End If
 
-            For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
-                MySaveItem = CType(ArrayOfListViewForoshande(i), PublicNerkhSaveItem)
+            For i As Integer = 0 To ArrayOfListViewKharidar.Count - 1
+                MySaveItem = CType(ArrayOfListViewKharidar(i), PublicNerkhSaveItem)
                 If Price >= MySaveItem.PriceAz Then
                     If Price <= MySaveItem.PriceTa Then
                         ' check price from the begining until the end of the group.
@@ -444,7 +442,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                                                                      100)
                         Bool_if_Was_Applied_Any_Nerkh = True
                     Else
-                        TotalPriceAfterCalc = TotalPriceAfterCalc + (MySaveItem.PriceTajamo / 100)
+                        TotalPriceAfterCalc = TotalPriceAfterCalc + MySaveItem.PriceNerkh
                         Bool_if_Was_Applied_Any_Nerkh = True
                     End If
                 End If

@@ -375,10 +375,10 @@ Partial Public Class FrmAddEditSabtePishForoosh
                     If Price >= objtag.PriceAz And Price <= objtag.PriceTa Then
                         txtNerkhForoshande.Text = objtag.Name
                         ' The commission is the excess over the band start times the band rate
-                        ' held in Name, plus PriceTajamo minus PriceNerkh. For example, price 150,
-                        ' PriceAz 100, Name "2", PriceTajamo 500 and PriceNerkh 200 give 50 * 2 +
-                        ' 300 = 400.
-                        UltraMskPriceNerkhForoshande.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) + (objtag.PriceTajamo - objtag.PriceNerkh)))
+                        ' held in Name / 100, plus PriceTajamo minus PriceNerkh. For example, price
+                        ' 150, PriceAz 100, Name "2", PriceTajamo 5 and PriceNerkh 2 give 50 * 2 /
+                        ' 100 + 3 = 4.
+                        UltraMskPriceNerkhForoshande.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) / 100 + (objtag.PriceTajamo - objtag.PriceNerkh)))
                         txtNerkhForoshande.Tag = objtag
                         UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
                         Nerkhsaveiro = True
@@ -410,7 +410,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                     Dim objtag As PublicNerkhSaveItem = ArrayOfListViewKharidar(z)
                     If Price >= objtag.PriceAz And Price <= objtag.PriceTa Then
                         txtNerkhKharidar.Text = objtag.Name
-                        UltraMskPriceNerkhKharidar.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) + (objtag.PriceTajamo - objtag.PriceNerkh)))
+                        UltraMskPriceNerkhKharidar.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) / 100 + (objtag.PriceTajamo - objtag.PriceNerkh)))
                         txtNerkhKharidar.Tag = objtag
                         UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
                         Nerkhsaveiro2 = True

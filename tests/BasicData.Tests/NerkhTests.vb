@@ -150,4 +150,21 @@ Public Class NerkhTests
             Scalar("DELETE FROM tblNerkhGroup WHERE Id = @g", "@g", IdGroup)
         End Try
     End Sub
+
+    ' Issue 32: in picking mode, Enter on a group hands the caller the group (the node's Tag) as a
+    ' double-click does; the deal forms' rate buttons look for a PublicNerkhGroupSaveItem.
+    <Fact>
+    Public Sub EnterPicksTheGroupAsADoubleClickDoes()
+        Dim IdGroup As Object = Scalar("INSERT INTO tblNerkhGroup (Name, ActiveDeActive, UserName) VALUES (@n, 1, 'admin'); SELECT SCOPE_IDENTITY()", "@n", UniqueName("گروه"))
+        Dim Frm As FrmNerkh1 = Open(New FrmNerkh1 With {.GetSetUserName = "admin", .ISDoubleClickOrEnter = True})
+        Try
+            Tree(Frm).SelectedNode = GroupNode(Frm, IdGroup)
+            Enter(Frm, "TVNerkh", Tree(Frm).SelectedNode.Text)
+            Assert.IsType(Of RequireClass.SaveItem.PublicNerkhGroupSaveItem)(Frm.Tag)
+            Assert.Equal(CDec(IdGroup), CDec(Frm.Tag.Id))
+        Finally
+            Frm.Close()
+            Scalar("DELETE FROM tblNerkhGroup WHERE Id = @g", "@g", IdGroup)
+        End Try
+    End Sub
 End Class

@@ -8,13 +8,15 @@ Imports RequireClass.SaveItem
 ' together; extra experts (UcKarshenasCalc) follow the same rule and no expert may stand twice.
 Public Class CommissionTests
 
-    Private Shared Function Band(ByVal Az As Decimal, ByVal Ta As Decimal, ByVal Percent As Decimal) As PublicNerkhSaveItem
+    ''' <summary>A band as FrmNewNerkh stores it: its commission in PriceNerkh, the running total (after Before) in PriceTajamo.</summary>
+    Private Shared Function Band(ByVal Az As Decimal, ByVal Ta As Decimal, ByVal Percent As Decimal, Optional ByVal Before As Decimal = 0) As PublicNerkhSaveItem
         Dim N As New PublicNerkhSaveItem
         N.Id = 1
         N.PriceAz = Az
         N.PriceTa = Ta
         N.Name = Percent
-        N.PriceTajamo = (Ta - Az) * Percent
+        N.PriceNerkh = (Ta - Az) * Percent / 100
+        N.PriceTajamo = Before + N.PriceNerkh
         Return N
     End Function
 
@@ -27,7 +29,7 @@ Public Class CommissionTests
             Check(Frm, "CheckForoshandeNerkh", True)
             Check(Frm, "CheckKharidarNerkh", True)
             Dim F As Reflection.FieldInfo = GetType(FrmAddEditSabteForooshMelk).GetField("ArrayOfListViewForoshande", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            F.SetValue(Frm, New ArrayList From {Band(0, 1000000000, 1), Band(1000000000, 100000000000, 0.5D)})
+            F.SetValue(Frm, New ArrayList From {Band(0, 1000000000, 1), Band(1000000000, 100000000000, 0.5D, 10000000)})
             Dim K As Reflection.FieldInfo = GetType(FrmAddEditSabteForooshMelk).GetField("ArrayOfListViewKharidar", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             K.SetValue(Frm, New ArrayList From {Band(0, 100000000000, 1)})
             ' The expert's rate: 10 percent.

@@ -4,16 +4,51 @@ Imports RequireClass.SaveItem
 
 ' Issue 21: the commission by rate is worked out from the band's own rate (tblNerkh.Name), not
 ' from its group's name; the exchange form takes a second exchange after a save; saving an edited
-' deal ends its edit mark (UserEditor), so another user can edit it next.
+' deal ends its edit mark (UserEditor), so another user can edit it next. Issue 32: the amount by
+' rate agrees with the rate table as FrmNewNerkh stores it, for each side from its own group.
 Public Class DealFaultTests
 
-    <Fact>
-    Public Sub SellerAndBuyerCommissionByRateComeFromTheBandsRate()
-        ' A group whose name is not a number, with two bands as FrmNewNerkh stores them: 1% up to
-        ' 1,000,000,000 and 2% above it.
+    ''' <summary>
+    ''' A rate group as FrmNewNerkh stores it (PriceNerkh the band's commission, width x rate / 100;
+    ''' PriceTajamo the running total), under a name that is not a number: 1% up to 1,000,000, 2% up
+    ''' to 5,000,000, 3% up to 10,000,000.
+    ''' </summary>
+    Private Shared Function ThreeBands() As Decimal
         Dim IdGroup As Decimal = Insert("INSERT INTO tblNerkhGroup (Name, ActiveDeActive) VALUES (@n, 1)", "@n", UniqueName("G"))
-        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 0, 1000000000, 1, 10000000, 10000000)", "@g", IdGroup)
-        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 1000000000, 100000000000, 2, 1980000000, 1990000000)", "@g", IdGroup)
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 0, 1000000, 1, 10000, 10000)", "@g", IdGroup)
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 1000000, 5000000, 2, 80000, 90000)", "@g", IdGroup)
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 5000000, 10000000, 3, 150000, 240000)", "@g", IdGroup)
+        Return IdGroup
+    End Function
+
+    ''' <summary>Clicks a rate button of the deal form; the group is double-clicked in the tree of the rate list (FrmNerkh1) it opens.</summary>
+    Private Shared Sub PickGroup(ByVal Frm As Form, ByVal Button As String, ByVal IdGroup As Decimal)
+        Dim Picked As Boolean = False
+        Ticking(Sub() CallMember(Frm, Button, Frm, EventArgs.Empty),
+                Sub()
+                    If AnswerBox(DialogResult.OK) Then Exit Sub
+                    For Each F As Form In Application.OpenForms
+                        If Not Picked AndAlso TypeOf F Is BasicData.FrmNerkh1 AndAlso F.Visible AndAlso F.Modal Then
+                            Dim Tv As TreeView = CType(F.Controls.Find("TVNerkh", True)(0), TreeView)
+                            For Each Node As TreeNode In Tv.Nodes(0).Nodes
+                                If CDec(Node.Tag.Id) = IdGroup Then Tv.SelectedNode = Node
+                            Next
+                            Picked = True
+                            F.GetType().GetMethod("TVNerkh_MouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F, New Object() {Tv, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
+                            Exit For
+                        End If
+                    Next
+                End Sub)
+        Assert.True(Picked)
+    End Sub
+
+    ' Issue 32: each band the price wholly passes adds its own commission (PriceNerkh), and the
+    ' buyer's rate button loads the buyer's bands, which the price box works out again.
+    <Fact>
+    Public Sub SellerAndBuyerCommissionByRateComeFromTheirOwnGroupsBands()
+        Dim SellerGroup As Decimal = ThreeBands()
+        Dim BuyerGroup As Decimal = Insert("INSERT INTO tblNerkhGroup (Name, ActiveDeActive) VALUES (@n, 1)", "@n", UniqueName("G"))
+        Insert("INSERT INTO tblNerkh (IdNerkhGroup, PriceAz, PriceTa, Name, PriceNerkh, PriceTajamo) VALUES (@g, 0, 10000000, 1, 100000, 100000)", "@g", BuyerGroup)
         Dim Listing As PublicFacilityHomeStaticSaveItem = NewListing()
         Dim Buyer As PublicPersonsSaveItem = NewPerson("خريدار")
         Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
@@ -25,40 +60,49 @@ Public Class DealFaultTests
             SetPicked(Frm, "txtKharidar", Buyer.FN_LN, Buyer)
             SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
             SetText(Frm, "TxtShomare", UniqueName("ق"))
-            SetText(Frm, "UltraMskPriceKol", "500000000")
+            SetText(Frm, "UltraMskPriceKol", "7000000")
             Check(Frm, "CheckForoshandeNerkh", True)
             Check(Frm, "CheckKharidarNerkh", True)
-            ' Each rate button opens the rate list (FrmNerkh1); the group is double-clicked in its tree.
-            For Each Button As String In {"BtnNerkhForoshande_Click", "BtnNerkhKharidar_Click"}
-                Dim Picked As Boolean = False
-                Ticking(Sub() CallMember(Frm, Button, Frm, EventArgs.Empty),
-                        Sub()
-                            If AnswerBox(DialogResult.OK) Then Exit Sub
-                            For Each F As Form In Application.OpenForms
-                                If Not Picked AndAlso TypeOf F Is BasicData.FrmNerkh1 AndAlso F.Visible AndAlso F.Modal Then
-                                    Dim Tv As TreeView = CType(F.Controls.Find("TVNerkh", True)(0), TreeView)
-                                    For Each Node As TreeNode In Tv.Nodes(0).Nodes
-                                        If CDec(Node.Tag.Id) = IdGroup Then Tv.SelectedNode = Node
-                                    Next
-                                    Picked = True
-                                    F.GetType().GetMethod("TVNerkh_MouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F, New Object() {Tv, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
-                                    Exit For
-                                End If
-                            Next
-                        End Sub)
-                Assert.True(Picked)
-            Next
-            ' The form's formula: the band holding the price adds (price - PriceAz) x its rate / 100.
-            Assert.Equal(5000000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
-            Assert.Equal(5000000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
+            PickGroup(Frm, "BtnNerkhForoshande_Click", SellerGroup)
+            PickGroup(Frm, "BtnNerkhKharidar_Click", BuyerGroup)
+            ' Seller: 10,000 + 80,000 for the bands passed, 2,000,000 x 3 / 100 in the band holding the price.
+            Assert.Equal(150000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
+            Assert.Equal(70000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
+            ' The price retyped: each side from its own group again (seller 10,000 + 2,000,000 x 2 / 100).
+            SetText(Frm, "UltraMskPriceKol", "3000000")
+            Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
+            Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
+            Assert.Equal(30000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
 
             Raise(Frm, "BtnAccept_Click")
             NoErrors()
             Dim Deal As DataTable = Table("SELECT IdSanad, PriceNerkhForoshande, PriceNerkhKharidar FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)
             Assert.Equal(1, Deal.Rows.Count)
-            Assert.Equal(5000000D, CDec(Deal.Rows(0)("PriceNerkhForoshande")))
-            Assert.Equal(5000000D, CDec(Deal.Rows(0)("PriceNerkhKharidar")))
-            Assert.Equal(New List(Of String) From {"101:5000000:0", "101:5000000:0", "105:0:5000000", "105:0:5000000"}, SanadRows(Deal.Rows(0)("IdSanad")))
+            Assert.Equal(50000D, CDec(Deal.Rows(0)("PriceNerkhForoshande")))
+            Assert.Equal(30000D, CDec(Deal.Rows(0)("PriceNerkhKharidar")))
+            Assert.Equal(New List(Of String) From {"101:30000:0", "101:50000:0", "105:0:30000", "105:0:50000"}, SanadRows(Deal.Rows(0)("IdSanad")))
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
+    ' Issue 32: the goodwill sale's price box takes a band's rate as a percent, as its rate buttons do.
+    <Fact>
+    Public Sub GoodwillSaleCommissionByRateFollowsTheRetypedPrice()
+        Dim IdGroup As Decimal = ThreeBands()
+        Dim Frm As FrmAddEditSabteForooshSarGhofli = Open(New FrmAddEditSabteForooshSarGhofli With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Try
+            SetText(Frm, "UltraMskPriceKol", "7000000")
+            Check(Frm, "CheckForoshandeNerkh", True)
+            Check(Frm, "CheckKharidarNerkh", True)
+            PickGroup(Frm, "BtnNerkhForoshande_Click", IdGroup)
+            PickGroup(Frm, "BtnNerkhKharidar_Click", IdGroup)
+            Assert.Equal(150000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
+            Assert.Equal(150000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
+            SetText(Frm, "UltraMskPriceKol", "3000000")
+            Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
+            Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
+            Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
         Finally
             Frm.Close()
         End Try
