@@ -117,16 +117,7 @@ Public Class DealFaultTests
             Open(Frm)
             ' Seller fixed, expert by rate (10% of the commissions), twice on the same form.
             For Each Fixed As Decimal In {700000D, 900000D}
-                Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
-                Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
-                Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
-                SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
-                SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
-                SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
-                SetText(Frm, "TxtShomare", UniqueName("م"))
-                SetText(Frm, "UltraMskPriceKol1", "3000000000")
-                SetText(Frm, "UltraMskPriceKol2", "2000000000")
-                CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+                Dim Listing1 As PublicFacilityHomeStaticSaveItem = FillExchange(Frm)
                 Check(Frm, "CheckKarshenasNerkh", True)
                 SetPicked(Frm, "txtNerkhKarshenas", "10", Rate)
                 Check(Frm, "CheckForoshandeSabet", True)

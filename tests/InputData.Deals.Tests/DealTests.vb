@@ -80,21 +80,12 @@ Public Class DealTests
 
     <Fact>
     Public Sub PropertyExchangeIsSavedEditedWithItsVoucher()
-        Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
-        Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
-        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
         Dim List As FrmSabteChangeMelk = Open(New FrmSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
         Dim Frm As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List)}
         Try
             Open(Frm)
-            SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
-            SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
-            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
-            SetText(Frm, "TxtShomare", UniqueName("م"))
+            Dim Listing1 As PublicFacilityHomeStaticSaveItem = FillExchange(Frm)
             SetText(Frm, "TxtIdRahgiri", "X-" & Listing1.Id)
-            SetText(Frm, "UltraMskPriceKol1", "3000000000")
-            SetText(Frm, "UltraMskPriceKol2", "2000000000")
-            CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
             Assert.Equal(1000000000D, CDec(Find(Frm, "UltraMskPriceSub2").Text))
             Check(Frm, "CheckForoshandeSabet", True)
             SetText(Frm, "UltraMskSabetForooshande", "700000")
@@ -150,9 +141,6 @@ Public Class DealTests
     ' keeps its row number and is stored with the Gregorian date of the Shamsi date typed.
     <Fact>
     Public Sub ExchangeConditionEditedInItsListIsStored()
-        Dim Listing1 As PublicFacilityHomeStaticSaveItem = NewListing()
-        Dim Listing2 As PublicFacilityHomeStaticSaveItem = NewListing()
-        Dim Expert As PublicKarshenasSaveItem = NewKarshenas()
         Dim Frm As FrmAddEditSabteChangeMelk = Open(New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
         Dim Conditions As ListView = CType(Find(Frm, "LvDataConditions"), ListView)
         ' Clicks the condition list's menu item and fills in the dialog it opens.
@@ -174,13 +162,7 @@ Public Class DealTests
                             Assert.True(Filled)
                         End Sub
         Try
-            SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
-            SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
-            SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
-            SetText(Frm, "TxtShomare", UniqueName("م"))
-            SetText(Frm, "UltraMskPriceKol1", "3000000000")
-            SetText(Frm, "UltraMskPriceKol2", "2000000000")
-            CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+            Dim Listing1 As PublicFacilityHomeStaticSaveItem = FillExchange(Frm)
             Check(Frm, "CheckForoshandeSabet", True)
             SetText(Frm, "UltraMskSabetForooshande", "700000")
             ' The wizard's conditions step shows the list (a row is selected only in a shown list).

@@ -165,6 +165,25 @@ Public Module DealsUi
                 Function(Itm) Itm.Tag IsNot Nothing AndAlso CDec(CallByName(Itm.Tag, "Id", CallType.Get)) = CDec(Id))
     End Sub
 
+    ''' <summary>
+    ''' Fills the exchange form's first steps: two new listings, a new expert, a contract number and
+    ''' the prices 3,000,000,000 and 2,000,000,000 (their KeyUp makes the difference 1,000,000,000).
+    ''' Returns the first listing, by which the saved exchange is found.
+    ''' </summary>
+    Public Function FillExchange(ByVal Frm As Form) As RequireClass.SaveItem.PublicFacilityHomeStaticSaveItem
+        Dim Listing1 As RequireClass.SaveItem.PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Listing2 As RequireClass.SaveItem.PublicFacilityHomeStaticSaveItem = NewListing()
+        Dim Expert As RequireClass.SaveItem.PublicKarshenasSaveItem = NewKarshenas()
+        SetPicked(Frm, "txtIdForosh1", CStr(Listing1.Id), Listing1)
+        SetPicked(Frm, "txtIdForosh2", CStr(Listing2.Id), Listing2)
+        SetPicked(Frm, "txtKarshenas", Expert.FN_LN, Expert)
+        SetText(Frm, "TxtShomare", UniqueName("م"))
+        SetText(Frm, "UltraMskPriceKol1", "3000000000")
+        SetText(Frm, "UltraMskPriceKol2", "2000000000")
+        CallMember(Frm, "UltraMskPrice_KeyUp", Find(Frm, "UltraMskPriceKol2"), KeyArgs())
+        Return Listing1
+    End Function
+
     ''' <summary>The key a KeyUp handler of an amount box is given (a digit typed).</summary>
     Public Function KeyArgs() As KeyEventArgs
         Return New KeyEventArgs(Keys.D0)
