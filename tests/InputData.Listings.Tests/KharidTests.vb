@@ -11,18 +11,7 @@ Public Class KharidTests
         Run(List, "tblKharidFacilityHome", Desc,
             New FrmNewKharid With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List)},
             Sub(F)
-                Dim N As FrmNewKharid = F
-                SetTag(F, "txtPersons", B.Person)
-                Invoke(F, "Active")
-                N.ArrayOfMantaghe.Add(B.Street)
-                SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
-                N.ArrayOfMelkType.Add(B.MelkType())
-                SetTag(F, "txtMelkType", N.ArrayOfMelkType)
-                SetText(F, "UltraMskBedRooms", "2")
-                SetText(F, "UltraMskInfrastructureMin", "80")
-                SetText(F, "UltraMskInfrastructureMax", "150")
-                SetText(F, "UltraMskPriceMin", "1000000000")
-                SetText(F, "UltraMskPriceMax", "3000000000")
+                FillPropertyBuyer(F, B)
                 SetText(F, "txtDesc", Desc)
             End Sub,
             Function() SearchByPerson(New FrmSearchKharid, B),
@@ -40,12 +29,7 @@ Public Class KharidTests
         Run(List, "tblKharidVam", Desc,
             New FrmNewKharidVam With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List)},
             Sub(F)
-                SetTag(F, "txtPersons", B.Person)
-                Invoke(F, "Active")
-                SetText(F, "UltraMskPriceMin", "10000000")
-                SetText(F, "UltraMskPriceMax", "20000000")
-                SetText(F, "UltraMskPriceVamMin", "100000000")
-                SetText(F, "UltraMskPriceVamMax", "200000000")
+                FillLoanBuyer(F, B)
                 SetText(F, "txtDesc", Desc)
             End Sub,
             Function() QuickSearch(List, "شرح", Desc),
@@ -84,20 +68,51 @@ Public Class KharidTests
         Run(List, "tblKharidSarGhofli", Desc,
             New FrmNewKharidSarGhofli With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List)},
             Sub(F)
-                Dim N As FrmNewKharidSarGhofli = F
-                SetTag(F, "txtPersons", B.Person)
-                Invoke(F, "Active")
-                N.ArrayOfMantaghe.Add(B.Street)
-                SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
-                SetText(F, "UltraMskAreaMin", "20")
-                SetText(F, "UltraMskAreaMax", "60")
-                SetText(F, "UltraMskPriceMin", "500000000")
-                SetText(F, "UltraMskPriceMax", "900000000")
+                FillGoodwillBuyer(F, B)
                 SetText(F, "txtDesc", Desc)
             End Sub,
             Function() QuickSearch(List, "شرح", Desc),
             Function(Itm) New FrmEditKharidSarGhofli With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List), .GetSetRadif = Itm.Text, .GetSetProperties = Itm.Tag, .GetSetItem = Itm,
                                                            .GetSetMantaghe = New RequireClass.FindItem().FindMantagheForKharidSarGhofli(ConnStr, Itm.Tag.Id)},
             "UltraMskPriceMax", "950000000", "PriceMax")
+    End Sub
+
+    ''' <summary>Fills FrmNewKharid for the seed's person (its own fields, no description).</summary>
+    Friend Shared Sub FillPropertyBuyer(ByVal F As Form, ByVal B As Seed)
+        Dim N As FrmNewKharid = F
+        SetTag(F, "txtPersons", B.Person)
+        Invoke(F, "Active")
+        N.ArrayOfMantaghe.Add(B.Street)
+        SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
+        N.ArrayOfMelkType.Add(B.MelkType())
+        SetTag(F, "txtMelkType", N.ArrayOfMelkType)
+        SetText(F, "UltraMskBedRooms", "2")
+        SetText(F, "UltraMskInfrastructureMin", "80")
+        SetText(F, "UltraMskInfrastructureMax", "150")
+        SetText(F, "UltraMskPriceMin", "1000000000")
+        SetText(F, "UltraMskPriceMax", "3000000000")
+    End Sub
+
+    ''' <summary>Fills FrmNewKharidVam for the seed's person (its own fields, no description).</summary>
+    Friend Shared Sub FillLoanBuyer(ByVal F As Form, ByVal B As Seed)
+        SetTag(F, "txtPersons", B.Person)
+        Invoke(F, "Active")
+        SetText(F, "UltraMskPriceMin", "10000000")
+        SetText(F, "UltraMskPriceMax", "20000000")
+        SetText(F, "UltraMskPriceVamMin", "100000000")
+        SetText(F, "UltraMskPriceVamMax", "200000000")
+    End Sub
+
+    ''' <summary>Fills FrmNewKharidSarGhofli for the seed's person (its own fields, no description).</summary>
+    Friend Shared Sub FillGoodwillBuyer(ByVal F As Form, ByVal B As Seed)
+        Dim N As FrmNewKharidSarGhofli = F
+        SetTag(F, "txtPersons", B.Person)
+        Invoke(F, "Active")
+        N.ArrayOfMantaghe.Add(B.Street)
+        SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
+        SetText(F, "UltraMskAreaMin", "20")
+        SetText(F, "UltraMskAreaMax", "60")
+        SetText(F, "UltraMskPriceMin", "500000000")
+        SetText(F, "UltraMskPriceMax", "900000000")
     End Sub
 End Class

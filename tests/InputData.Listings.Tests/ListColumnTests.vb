@@ -12,47 +12,17 @@ Public Class ListColumnTests
         Dim SarGhofli As FrmKharidSarGhofli = Open(New FrmKharidSarGhofli With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetStrSearch = Mine(B)})
         Try
             Dim Day As String = Add(New FrmNewKharid With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(Kharid)},
-                Sub(F)
-                    Dim N As FrmNewKharid = F
-                    SetTag(F, "txtPersons", B.Person)
-                    Invoke(F, "Active")
-                    N.ArrayOfMantaghe.Add(B.Street)
-                    SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
-                    N.ArrayOfMelkType.Add(B.MelkType())
-                    SetTag(F, "txtMelkType", N.ArrayOfMelkType)
-                    SetText(F, "UltraMskBedRooms", "2")
-                    SetText(F, "UltraMskInfrastructureMin", "80")
-                    SetText(F, "UltraMskInfrastructureMax", "150")
-                    SetText(F, "UltraMskPriceMin", "1000000000")
-                    SetText(F, "UltraMskPriceMax", "3000000000")
-                End Sub)
+                Sub(F) KharidTests.FillPropertyBuyer(F, B))
             Check(Kharid, "نام خريدار", B, Day)
             Assert.True(Kharid.RefreshData(Kharid.GetSetStrSearch, Kharid.GetSetStrSearch2))
             Check(Kharid, "نام خريدار", B, Day)
 
             Day = Add(New FrmNewKharidVam With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(Vam)},
-                Sub(F)
-                    SetTag(F, "txtPersons", B.Person)
-                    Invoke(F, "Active")
-                    SetText(F, "UltraMskPriceMin", "10000000")
-                    SetText(F, "UltraMskPriceMax", "20000000")
-                    SetText(F, "UltraMskPriceVamMin", "100000000")
-                    SetText(F, "UltraMskPriceVamMax", "200000000")
-                End Sub)
+                Sub(F) KharidTests.FillLoanBuyer(F, B))
             Check(Vam, "نام متقاضي", B, Day)
 
             Day = Add(New FrmNewKharidSarGhofli With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(SarGhofli)},
-                Sub(F)
-                    Dim N As FrmNewKharidSarGhofli = F
-                    SetTag(F, "txtPersons", B.Person)
-                    Invoke(F, "Active")
-                    N.ArrayOfMantaghe.Add(B.Street)
-                    SetTag(F, "txtMantaghe", N.ArrayOfMantaghe)
-                    SetText(F, "UltraMskAreaMin", "20")
-                    SetText(F, "UltraMskAreaMax", "60")
-                    SetText(F, "UltraMskPriceMin", "500000000")
-                    SetText(F, "UltraMskPriceMax", "900000000")
-                End Sub)
+                Sub(F) KharidTests.FillGoodwillBuyer(F, B))
             Check(SarGhofli, "نام متقاضي", B, Day)
         Finally
             Kharid.Close()
