@@ -167,17 +167,17 @@ Partial Public Class FrmAddEditSabteForooshMelk
     ''' <summary>
     ''' The commission that a rate table gives for a contract price, worked out as the rate buttons
     ''' do: the band holding the price adds (price - PriceAz) x rate / 100, with the rate in Name,
-    ''' and each band wholly below the price adds its own commission, PriceNerkh. Found is False
-    ''' when no band holds the price.
+    ''' and each band wholly below the price adds its own commission, PriceNerkh. Band is the first
+    ''' band holding the price, Nothing when none does.
     ''' </summary>
-    Private Function SumNerkhForPrice(ByVal ArrayOfNerkh As ArrayList, ByVal Price As Decimal, ByRef Found As Boolean) As Decimal
+    Private Function SumNerkhForPrice(ByVal ArrayOfNerkh As ArrayList, ByVal Price As Decimal, ByRef Band As RequireClass.SaveItem.PublicNerkhSaveItem) As Decimal
         Dim Total As Decimal = 0
-        Found = False
+        Band = Nothing
         For Each Nerkh As RequireClass.SaveItem.PublicNerkhSaveItem In ArrayOfNerkh
             If Price >= Nerkh.PriceAz Then
                 If Price <= Nerkh.PriceTa Then
                     Total += ((Price - Nerkh.PriceAz) * Convert.ToDecimal(Nerkh.Name)) / 100
-                    Found = True
+                    If Band Is Nothing Then Band = Nerkh
                 Else
                     Total += Nerkh.PriceNerkh
                 End If
@@ -198,14 +198,26 @@ Partial Public Class FrmAddEditSabteForooshMelk
                 UltraMskPriceKol.Text = 0
             End If
             Dim PriceKol As Decimal = Convert.ToDecimal(UltraMskPriceKol.Text)
-            Dim Found As Boolean = False
+            Dim Band As RequireClass.SaveItem.PublicNerkhSaveItem = Nothing
             If ArrayOfListViewForoshande.Count > 0 Then
-                UltraMskPriceNerkhForoshande.Text = SumNerkhForPrice(ArrayOfListViewForoshande, PriceKol, Found)
-                NoNerkhForoshande = Not Found
+                UltraMskPriceNerkhForoshande.Text = SumNerkhForPrice(ArrayOfListViewForoshande, PriceKol, Band)
+                NoNerkhForoshande = Band Is Nothing
+                If NoNerkhForoshande Then
+                    CheckForoshandeNerkh.Checked = False
+                Else
+                    txtNerkhForoshande.Text = Band.Name
+                    txtNerkhForoshande.Tag = Band
+                End If
             End If
             If ArrayOfListViewKharidar.Count > 0 Then
-                UltraMskPriceNerkhKharidar.Text = SumNerkhForPrice(ArrayOfListViewKharidar, PriceKol, Found)
-                NoNerkhKharidar = Not Found
+                UltraMskPriceNerkhKharidar.Text = SumNerkhForPrice(ArrayOfListViewKharidar, PriceKol, Band)
+                NoNerkhKharidar = Band Is Nothing
+                If NoNerkhKharidar Then
+                    CheckKharidarNerkh.Checked = False
+                Else
+                    txtNerkhKharidar.Text = Band.Name
+                    txtNerkhKharidar.Tag = Band
+                End If
             End If
             UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
             UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)

@@ -73,14 +73,42 @@ Public Class DealFaultTests
             Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
             Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
             Assert.Equal(30000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
+            ' Issue 35: the rate box takes the band that holds the price, and the deal keeps its Id.
+            Assert.Equal(2D, CDec(Find(Frm, "txtNerkhForoshande").Text))
 
             Raise(Frm, "BtnAccept_Click")
             NoErrors()
-            Dim Deal As DataTable = Table("SELECT IdSanad, PriceNerkhForoshande, PriceNerkhKharidar FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)
+            Dim Deal As DataTable = Table("SELECT IdSanad, PriceNerkhForoshande, PriceNerkhKharidar, IdNerkhForoshande FROM tblSabteMelk WHERE IdFacilityHome = @l", "@l", Listing.Id)
             Assert.Equal(1, Deal.Rows.Count)
+            Assert.Equal(CDec(Scalar("SELECT Id FROM tblNerkh WHERE IdNerkhGroup = @g AND PriceAz = 1000000", "@g", SellerGroup)), CDec(Deal.Rows(0)("IdNerkhForoshande")))
             Assert.Equal(50000D, CDec(Deal.Rows(0)("PriceNerkhForoshande")))
             Assert.Equal(30000D, CDec(Deal.Rows(0)("PriceNerkhKharidar")))
             Assert.Equal(New List(Of String) From {"101:30000:0", "101:50000:0", "105:0:30000", "105:0:50000"}, SanadRows(Deal.Rows(0)("IdSanad")))
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
+    ' Issue 35: a price that no band holds unticks each side's rate, leaving 0 and the form's message.
+    <Fact>
+    Public Sub APriceAboveTheRateTableUnticksTheRate()
+        Dim IdGroup As Decimal = ThreeBands()
+        Dim Frm As FrmAddEditSabteForooshMelk = Open(New FrmAddEditSabteForooshMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId,
+                                                                                          .GetSetAmlakOperation = RequireClass.CssEnum.ShareCssEnum.AmlakOperation.Forush})
+        Try
+            SetText(Frm, "UltraMskPriceKol", "7000000")
+            Check(Frm, "CheckForoshandeNerkh", True)
+            Check(Frm, "CheckKharidarNerkh", True)
+            PickGroup(Frm, "BtnNerkhForoshande_Click", IdGroup)
+            PickGroup(Frm, "BtnNerkhKharidar_Click", IdGroup)
+            SetText(Frm, "UltraMskPriceKol", "20000000")
+            Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
+            Assert.Contains(Messages, Function(M) M.EndsWith("نرخي براي  كميسيون خريدار و فروشنده تعريف نشده است."))
+            For Each Side In {"Foroshande", "Kharidar"}
+                Assert.False(CType(Find(Frm, "Check" & Side & "Nerkh"), CheckBox).Checked, Side)
+                Assert.Equal(0D, CDec(Find(Frm, "UltraMskPriceNerkh" & Side).Text))
+                Assert.Equal("", Find(Frm, "txtNerkh" & Side).Text)
+            Next
         Finally
             Frm.Close()
         End Try
