@@ -79,28 +79,6 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     End Sub
 
     ''' <summary>
-    ''' The commission that a rate table gives for a contract price, worked out as the rate buttons
-    ''' do: the band holding the price adds (price - PriceAz) x rate / 100, with the rate in Name,
-    ''' and each band wholly below the price adds its own commission, PriceNerkh. Band is the first
-    ''' band holding the price, Nothing when none does.
-    ''' </summary>
-    Private Function SumNerkhForPrice(ByVal ArrayOfNerkh As ArrayList, ByVal Price As Decimal, ByRef Band As RequireClass.SaveItem.PublicNerkhSaveItem) As Decimal
-        Dim Total As Decimal = 0
-        Band = Nothing
-        For Each Nerkh As RequireClass.SaveItem.PublicNerkhSaveItem In ArrayOfNerkh
-            If Price >= Nerkh.PriceAz Then
-                If Price <= Nerkh.PriceTa Then
-                    Total += ((Price - Nerkh.PriceAz) * Convert.ToDecimal(Nerkh.Name)) / 100
-                    If Band Is Nothing Then Band = Nerkh
-                Else
-                    Total += Nerkh.PriceNerkh
-                End If
-            End If
-        Next
-        Return Total
-    End Function
-
-    ''' <summary>
     ''' Each key released in the contract price works the seller and buyer rate amounts out again
     ''' from the rate tables chosen for them, then the totals and the expert amount.
     ''' </summary>
@@ -112,26 +90,11 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                 UltraMskPriceKol.Text = 0
             End If
             Dim PriceKol As Decimal = Convert.ToDecimal(UltraMskPriceKol.Text)
-            Dim Band As RequireClass.SaveItem.PublicNerkhSaveItem = Nothing
             If ArrayOfListViewForoshande.Count > 0 Then
-                UltraMskPriceNerkhForoshande.Text = SumNerkhForPrice(ArrayOfListViewForoshande, PriceKol, Band)
-                NoNerkhForoshande = Band Is Nothing
-                If NoNerkhForoshande Then
-                    CheckForoshandeNerkh.Checked = False
-                Else
-                    txtNerkhForoshande.Text = Band.Name
-                    txtNerkhForoshande.Tag = Band
-                End If
+                NoNerkhForoshande = Not SetNerkhForPrice(ArrayOfListViewForoshande, PriceKol, UltraMskPriceNerkhForoshande, txtNerkhForoshande, CheckForoshandeNerkh)
             End If
             If ArrayOfListViewKharidar.Count > 0 Then
-                UltraMskPriceNerkhKharidar.Text = SumNerkhForPrice(ArrayOfListViewKharidar, PriceKol, Band)
-                NoNerkhKharidar = Band Is Nothing
-                If NoNerkhKharidar Then
-                    CheckKharidarNerkh.Checked = False
-                Else
-                    txtNerkhKharidar.Text = Band.Name
-                    txtNerkhKharidar.Tag = Band
-                End If
+                NoNerkhKharidar = Not SetNerkhForPrice(ArrayOfListViewKharidar, PriceKol, UltraMskPriceNerkhKharidar, txtNerkhKharidar, CheckKharidarNerkh)
             End If
             UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text) + Convert.ToDecimal(UltraMskPriceNerkhForoshandeEjare.Text)
             UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text) + Convert.ToDecimal(UltraMskPriceNerkhKharidarEjare.Text)
