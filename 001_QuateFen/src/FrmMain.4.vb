@@ -11,6 +11,9 @@ Partial Public Class FrmMain
 
 #Region "Variables and Declares"
 
+    Private UserManagerMenuFrmMain As FrmMain
+    Private UserManagerOwnerFrmMain As FrmMain
+
 #End Region
 
 #Region "Declare Public variable"
@@ -491,7 +494,11 @@ Partial Public Class FrmMain
         ' not the items on this window, and the constructor below gets yet another new FrmMain,
         ' neither this one nor Me.
         Dim NewFrmMain As New FrmMain
-        Dim oFrmUserManager As New UserManager.FrmUserManager(New FrmMain, Me.Tag.UserName)
+        Dim OwnerFrmMain As New FrmMain
+        Dim oFrmUserManager As New UserManager.FrmUserManager(OwnerFrmMain, Me.Tag.UserName)
+        UserManagerMenuFrmMain = NewFrmMain
+        UserManagerOwnerFrmMain = OwnerFrmMain
+        AddHandler oFrmUserManager.FormClosed, AddressOf UserManager_FormClosed
         Dim ArrOfMenu As New ArrayList
         ArrOfMenu.Add(NewFrmMain.MenuItem021)
         ArrOfMenu.Add(NewFrmMain.MenuItem024)
@@ -512,14 +519,22 @@ Partial Public Class FrmMain
         oFrmUserManager.Show()
         mnuMain.Refresh()
 
-        ' Show does not wait for the user manager to close, so this reads MyUserName just after
-        ' the form is built, not after any change made in it.
-        Me.Tag.UserName = oFrmUserManager.MyUserName
-        Me.GetSetNewUser = Me.Tag.UserName
+        ' Show does not wait for the user manager to close, so MyUserName is read back in
+        ' UserManager_FormClosed.
         RegisterMenuHandlers()
         Me.Cursor = Cursors.Default
 
 
+    End Sub
+
+    Private Sub UserManager_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        Dim oFrmUserManager As UserManager.FrmUserManager = CType(sender, UserManager.FrmUserManager)
+        Me.Tag.UserName = oFrmUserManager.MyUserName
+        Me.GetSetNewUser = Me.Tag.UserName
+        If UserManagerMenuFrmMain IsNot Nothing Then UserManagerMenuFrmMain.Dispose()
+        If UserManagerOwnerFrmMain IsNot Nothing Then UserManagerOwnerFrmMain.Dispose()
+        UserManagerMenuFrmMain = Nothing
+        UserManagerOwnerFrmMain = Nothing
     End Sub
 
 #End Region
