@@ -129,9 +129,10 @@ Partial Public Class FrmMain
     ''' GetSetExitModel when it closed.
     ''' </summary>
     Private Function FunctionExitModel() As CssEnum.ExitModel
-        Dim FrmExit As New FrmExitWithBackup
-        FrmExit.ShowDialog()
-        Return FrmExit.GetSetExitModel
+        Using FrmExit As New FrmExitWithBackup
+            FrmExit.ShowDialog()
+            Return FrmExit.GetSetExitModel
+        End Using
     End Function
 
     ''' <summary>
@@ -451,6 +452,7 @@ Partial Public Class FrmMain
                 ' backup route.
                 ExitByCancelLogin = True
                 Me.Close()
+                BackupAndReturn = True
             Catch
                 ' If the exception is raised after Shell, the backup tool is already running while
                 ' this window stays open.
