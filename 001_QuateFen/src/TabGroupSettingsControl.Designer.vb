@@ -475,7 +475,7 @@ Partial Class TabGroupSettingsControl
         Me.chkLstScrollButtonTypes.IntegralHeight = False
         Me.chkLstScrollButtonTypes.Location = New System.Drawing.Point(4, 112)
         Me.chkLstScrollButtonTypes.Name = "chkLstScrollButtonTypes"
-        Me.chkLstScrollButtonTypes.Size = New System.Drawing.Size(290, 212)
+        Me.chkLstScrollButtonTypes.Size = New System.Drawing.Size(284, 96)
         Me.chkLstScrollButtonTypes.TabIndex = 7
         '
         'chkScrollButtonTypes
