@@ -390,12 +390,12 @@ Public Class TabGroupSettingsControl
         If checkBox Is Me.chkUseInterTabSpacing Then
 
             If isChecked Then
-                tgs.InterTabSpacing = Infragistics.Win.DefaultableInteger.[Default]
-            Else
                 tgs.InterTabSpacing = Infragistics.Win.DefaultableInteger.FromInteger(Convert.ToInt32(Me.udInterTabSpacing.Value))
+            Else
+                tgs.InterTabSpacing = Infragistics.Win.DefaultableInteger.[Default]
             End If
 
-            Me.udInterTabSpacing.Enabled = Not (isChecked)
+            Me.udInterTabSpacing.Enabled = isChecked
         ElseIf checkBox Is Me.chkScrollButtonTypes Then
             If isChecked Then
                 tgs.ScrollButtonTypes = CType(1, ScrollButtonTypes)
