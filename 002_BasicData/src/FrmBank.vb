@@ -145,6 +145,7 @@ Public Class FrmBank
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
     End Function
@@ -165,6 +166,7 @@ Public Class FrmBank
             Frm.GetSetInfo = CType(LVData.SelectedItems(I).Tag, SaveItem.PublicBankSaveItem)
             Frm.GetSetItem = LVData.SelectedItems.Item(I)
             Frm.ShowDialog()
+            Frm.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -172,6 +174,7 @@ Public Class FrmBank
         Frm.GetSetUserName = GetSetUserName
         Frm.GetSetLst = LVData
         Frm.ShowDialog()
+        Frm.Dispose()
     End Sub
     ''' <summary>
     ''' This also handles BtnCancle, the form's CancelButton, so Escape returns the current
@@ -203,6 +206,7 @@ Public Class FrmBank
         Else
             GetSetStrSerach = ""
         End If
+        Frm.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
 
     End Sub
