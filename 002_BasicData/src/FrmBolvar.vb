@@ -140,7 +140,7 @@ Public Class FrmBolvar
             Cnn.Close()
 
         Catch ex As Exception
-
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
         Finally
             FillDs = Ds
             If Not Cnn.State = ConnectionState.Closed Then Cnn.Close()
@@ -186,6 +186,7 @@ Public Class FrmBolvar
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات .")
             Return False
         End Try
 
@@ -213,6 +214,7 @@ Public Class FrmBolvar
             F.GetSetProperties = Me.LVData.SelectedItems(i).Tag
             F.GetSetItem = Me.LVData.SelectedItems(i)
             F.ShowDialog()
+            F.Dispose()
         Next
     End Sub
 
@@ -224,6 +226,7 @@ Public Class FrmBolvar
         frm.GetSetUserName = Me.GetSetUserName
         frm.GetSetLst = LVData
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
 #End Region
@@ -257,6 +260,7 @@ Public Class FrmBolvar
         Else
             GetSetStrSerach = ""
         End If
+        Frm.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
     End Sub
 
