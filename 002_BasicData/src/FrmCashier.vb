@@ -122,6 +122,7 @@ Public Class FrmCashier
             MyAdp.Fill(MyDs)
             MyCn.Close()
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
         Finally
             FillDs = MyDs
             If MyCn.State = ConnectionState.Open Then
@@ -164,6 +165,7 @@ Public Class FrmCashier
             End If
             Return True
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات .")
             Return False
         End Try
     End Function
@@ -179,6 +181,7 @@ Public Class FrmCashier
             ln.GetSetInfo = DirectCast(LVData.SelectedItems(i).Tag, PublicCashierSaveItem)
             ln.GetSetItem = LVData.SelectedItems(i)
             ln.ShowDialog()
+            ln.Dispose()
         Next
     End Sub
 
@@ -187,6 +190,7 @@ Public Class FrmCashier
         FrmNewCas.GetSetLst = LVData
         FrmNewCas.GetSetUserName = GetSetUserName
         FrmNewCas.ShowDialog()
+        FrmNewCas.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
@@ -213,6 +217,7 @@ Public Class FrmCashier
         Else
             GetSetStrSerach = ""
         End If
+        FSF.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
     End Sub
     Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
