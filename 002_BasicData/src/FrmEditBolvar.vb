@@ -13,6 +13,7 @@ Public Class FrmEditBolvar
     Dim UserName As String = ""
     Dim MenuName As String = "MenuItem1"
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
 
     Public Property GetSetMenuName() As String
         Get
@@ -37,8 +38,8 @@ Public Class FrmEditBolvar
             Return MyItem
         End Get
         Set(ByVal value As ListViewItem)
-            ' Assigning a row recolours it to mark it as being edited; Cancel restores the default
-            ' colours.
+            ' Assigning a row recolours it to mark it as being edited; closing it unsaved restores the
+            ' default colours.
             value.BackColor = BackColorForSelectItemOnListViewWhenUpdate
             value.ForeColor = ForeColorForSelectItemOnListViewWhenUpdate
             MyItem = value
@@ -86,14 +87,14 @@ Public Class FrmEditBolvar
             If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ويرايش نماييد؟", False) = Windows.Forms.DialogResult.OK Then
                 ' DataValidation has already ensured txtMantaghe.Tag is not Nothing, so the
                 ' district item passed here is set.
-                Me.EditData(CType(Me.txtMantaghe.Tag, RequireClass.SaveItem.PublicMantagheSaveItem))
-                UpdateDirectItem(GetSetItem, Me.txtname.Text)
+                If Me.EditData(CType(Me.txtMantaghe.Tag, RequireClass.SaveItem.PublicMantagheSaveItem)) Then
+                    UpdateDirectItem(GetSetItem, Trim(Me.txtname.Text))
+                    Accepted = True
+                End If
                 Me.txtname.Focus()
             End If
             ' The dialog closes whether the question is confirmed or declined.
             Me.Close()
-        Else
-            DialogDescription.Show.ErrorMsgBox("", False, "لطفا نام را به طور كامل وارد كنيد.")
         End If
     End Sub
 
@@ -110,21 +111,19 @@ Public Class FrmEditBolvar
 
     Public Function UpdateDirectItem(ByVal Item As ListViewItem, ByVal Name As String) As Boolean
         Try
-            ' The row's Tag must be a PublicBolvarSaveItem; its names are overwritten from the
-            ' district item in txtMantaghe.Tag and shown in sub-items 1 to 4 (province, city,
+            ' The row's Tag must be a PublicBolvarSaveItem; its district is replaced by the
+            ' district item in txtMantaghe.Tag and its names are shown in sub-items 1 to 4 (province, city,
             ' district, boulevard).
             Dim xTmp As RequireClass.SaveItem.PublicBolvarSaveItem = Item.Tag
             xTmp.Name = Name
-            xTmp.Mantaghe.Shahr.Ostan.Name = Me.txtMantaghe.Tag.Shahr.Ostan.Name
-            xTmp.Mantaghe.Shahr.Name = Me.txtMantaghe.Tag.Shahr.Name
-            xTmp.Mantaghe.Name = Me.txtMantaghe.Tag.Name
+            xTmp.Mantaghe = CType(Me.txtMantaghe.Tag, RequireClass.SaveItem.PublicMantagheSaveItem)
             Item.SubItems(1).Text = xTmp.Mantaghe.Shahr.Ostan.Name
             Item.SubItems(2).Text = xTmp.Mantaghe.Shahr.Name
             Item.SubItems(3).Text = xTmp.Mantaghe.Name
             Item.SubItems(4).Text = xTmp.Name
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Public Function DataValidation() As Boolean
@@ -218,7 +217,7 @@ Public Class FrmEditBolvar
         End If
     End Sub
     Private Sub ClickBtnMantaghe()
-        Dim frm As New FrmMantaghe
+        Using frm As New FrmMantaghe
         frm.ISDoubleClickOrEnter = True
         frm.GetSetUserName = Me.GetSetUserName
         frm.GetSetSV = CType(Me.txtMantaghe.Tag, RequireClass.SaveItem.PublicMantagheSaveItem)
@@ -239,6 +238,7 @@ Public Class FrmEditBolvar
         Else
             Exit Sub
         End If
+        End Using
     End Sub
 
     Private Sub txtMantaghe_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMantaghe.KeyPress
@@ -251,4 +251,11 @@ Public Class FrmEditBolvar
     End Sub
 
 
+    Private Sub FrmEditBolvar_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = DefaultForeColorForListViewItem
+            GetSetItem.BackColor = DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
