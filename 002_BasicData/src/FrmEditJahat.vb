@@ -4,6 +4,7 @@ Public Class FrmEditJahat
     Dim Radif As String
     Dim UserName As String = ""
     Dim MyItem As ListViewItem
+    Private Accepted As Boolean = False
     Public Property GetSetUserName() As String
         Get
             Return UserName
@@ -20,7 +21,7 @@ Public Class FrmEditJahat
 
         Set(ByVal value As ListViewItem)
             ' The value must not be Nothing. It is recolored with the update highlight before
-            ' being stored, and the Cancel button restores the default colors.
+            ' being stored, and closing unsaved restores the default colors.
             value.BackColor = RequireClass.DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             value.ForeColor = RequireClass.DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
             MyItem = value
@@ -53,7 +54,8 @@ Public Class FrmEditJahat
                     DialogDescription.Show.InfoMsgBox("اطلاعات با موفقيت به روز در آوري گرديد.")
                     ' The list row changes only after the procedure succeeds, so the list never
                     ' shows a name the database did not accept.
-                    Me.UpdateDirectItem(Me.GetSetItem, Me.txtname.Text)
+                    Me.UpdateDirectItem(Me.GetSetItem, Trim(Me.txtname.Text))
+                    Accepted = True
                     Me.Close()
                 End If
             End If
@@ -68,7 +70,7 @@ Public Class FrmEditJahat
 
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Function LoadData(ByVal LdI As RequireClass.SaveItem.PublicJahatSaveItem) As RequireClass.ResultBack.PublicResultBack
@@ -164,4 +166,11 @@ Public Class FrmEditJahat
         End If
     End Sub
 
+    Private Sub FrmEditJahat_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
