@@ -24,12 +24,13 @@ Public Class FrmEditKarbari
 
 #Region "گرفتن کنترل لیست برای ویرایش برای اتصال"
     Dim MyItem As ListViewItem
+    Private Accepted As Boolean = False
     Public Property GetSetItem() As ListViewItem
         Get
             Return MyItem
         End Get
         Set(ByVal value As ListViewItem)
-            ' The row is coloured as being edited; only the cancel handler restores the default
+            ' The row is coloured as being edited; closing unsaved restores the default
             ' colours.
             value.BackColor = DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             value.ForeColor = DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
@@ -68,7 +69,8 @@ Public Class FrmEditKarbari
                 ' exception.
                 If EditData(GetSetInfo.Id) = True Then
                     DialogDescription.Show.InfoMsgBox("اطلاعات با موفقيت به روز در آوري گرديد.")
-                    UpdateDirectItem(GetSetItem, txtname.Text)
+                    UpdateDirectItem(GetSetItem, Trim(txtname.Text))
+                    Accepted = True
                     Me.Close()
                 End If
             End If
@@ -88,7 +90,7 @@ Public Class FrmEditKarbari
             Item.SubItems(1).Text = TagInfo.Name
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 #End Region
@@ -198,4 +200,11 @@ Public Class FrmEditKarbari
     End Sub
 #End Region
 
+    Private Sub FrmEditKarbari_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
