@@ -8,6 +8,7 @@ Public Class FrmEditMantaghe
     Private UserName As String = ""
     Private MenuName As String = "MenuItem1"
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
 
 
     Public Property GetSetMenuName() As String
@@ -31,7 +32,7 @@ Public Class FrmEditMantaghe
             Return MyItem
         End Get
         Set(ByVal Value As ListViewItem)
-            ' The row is highlighted while it is being edited, and Cancel restores the default
+            ' The row is highlighted while it is being edited, and closing unsaved restores the default
             ' colours. A Nothing value throws here.
             Value.BackColor = RequireClass.DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             Value.ForeColor = RequireClass.DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
@@ -87,15 +88,16 @@ Public Class FrmEditMantaghe
             If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ويرايش نماييد؟", False) = Windows.Forms.DialogResult.OK Then
                 ' The picked county's Id goes to @IdShahr. EditData reports its own errors and
                 ' shows a message when the save fails.
-                EditData(Me.txtShahr.Tag)
-                UpdateDirectItem(GetSetItem, Me.txtname.Text)
+                If EditData(Me.txtShahr.Tag) Then
+                    UpdateDirectItem(GetSetItem, Trim(Me.txtname.Text))
+                    Accepted = True
+                End If
                 Me.txtname.Focus()
             End If
             ' The dialog closes whether the user confirms or declines. Only a validation failure
             ' keeps it open.
             Me.Close()
         Else
-            DialogDescription.Show.ErrorMsgBox("", False, "لطفا نام را به طور كامل وارد كنيد.")
         End If
     End Sub
     Public Function UpdateDirectItem(ByVal Item As ListViewItem, ByVal Name As String) As Boolean
@@ -121,7 +123,7 @@ Public Class FrmEditMantaghe
 
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Public Function DataValidation() As Boolean
@@ -228,6 +230,7 @@ Public Class FrmEditMantaghe
             End If
         Else
         End If
+        Frm.Dispose()
     End Sub
     Private Sub txtShahr_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtShahr.KeyPress
         ' Any key pressed in the read-only county box opens the picker.
@@ -235,5 +238,12 @@ Public Class FrmEditMantaghe
         If Not Me.txtShahr.Tag Is Nothing Then
             BtnAccept.Focus()
         End If
+    End Sub
+    Private Sub FrmEditMantaghe_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
     End Sub
 End Class
