@@ -25,12 +25,13 @@ Public Class FrmEditMelkType
         End Set
     End Property
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
     Public Property GetSetItem() As ListViewItem
         Get
             Return MyItem
         End Get
         Set(ByVal vNewValue As ListViewItem)
-            ' Highlights the row being edited. Cancel restores the default colours; a successful
+            ' Highlights the row being edited. Closing unsaved restores the default colours; a successful
             ' save leaves them as they are.
             vNewValue.BackColor = Global.RequireClass.DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             vNewValue.ForeColor = Global.RequireClass.DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
@@ -82,7 +83,8 @@ Public Class FrmEditMelkType
                 ' throws.
                 If EditData(GetSetProperties.Id) = True Then
                     Global.DialogDescription.Show.InfoMsgBox("اطلاعات با موفقيت به روز در آوري گرديد.")
-                    UpdateDirectItem(GetSetItem, txtname.Text)
+                    UpdateDirectItem(GetSetItem, Trim(txtname.Text))
+                    Accepted = True
                     Close()
                 End If
             End If
@@ -100,13 +102,13 @@ Public Class FrmEditMelkType
         Try
             Dim ItemResult As RequireClass.SaveItem.PublicMelkTypeSaveItem
             ' Item.Tag must hold a PublicMelkTypeSaveItem, and column 1 shows its name. Any
-            ' exception is swallowed and True is still returned.
+            ' exception is swallowed and False is returned.
             ItemResult = Item.Tag
             ItemResult.Name = Name
             Item.SubItems(1).Text = ItemResult.Name
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Public Function DataValidation() As Boolean
@@ -164,6 +166,13 @@ Public Class FrmEditMelkType
         ' Radif is read once here, so it must be set before Show.
         Text = "ويرايش اطلاعات به نوع ملك مربوط به رديف شماره " & Radif
         LoadData(GetSetProperties)
+    End Sub
+    Private Sub FrmEditMelkType_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = Global.RequireClass.DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = Global.RequireClass.DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
     End Sub
     Public Function LoadData(ByVal LdI As RequireClass.SaveItem.PublicMelkTypeSaveItem) As RequireClass.ResultBack.PublicResultBack
         Dim Result As New RequireClass.ResultBack.PublicResultBack()
