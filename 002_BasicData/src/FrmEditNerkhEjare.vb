@@ -14,6 +14,7 @@ Public Class FrmEditNerkhEjare
     Private Radif As String = ""
     Private Lst As ListView
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
     Private UserName As String = ""
 #Region "GetSetItem"
     Public Property GetSetItem() As ListViewItem
@@ -78,6 +79,7 @@ Public Class FrmEditNerkhEjare
                 If EditData() Then
                     DialogDescription.Show.InfoMsgBox("ثبت ويرايش اطلاعات نرخ كميسيون اجاره با موفقيت صورت گرفت.")
                     UpdateDirectItem(GetSetItem)
+                    Accepted = True
                     Me.Close()
                 End If
             End If
@@ -98,7 +100,7 @@ Public Class FrmEditNerkhEjare
             Item.SubItems(1).Text = MyRs.Kasr
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 #End Region
@@ -112,11 +114,12 @@ Public Class FrmEditNerkhEjare
 #Region "DataValidation"
     ''' <summary>
     ''' Numerator checks come before denominator checks. The first failure focuses its box and ends
-    ''' validation. IsNumeric runs before Convert.ToDecimal so the conversion never sees non-numeric
-    ''' text.
+    ''' validation. Decimal.TryParse runs before Convert.ToDecimal so the conversion never sees text
+    ''' it cannot read.
     ''' </summary>
     Public Function DataValidation() As Boolean
         Dim Bolval As Boolean = True
+        Dim Num As Decimal
         If txtSorat.Text = "" Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا صورت كسر را به طور صحيح وارد كنيد.")
             txtSorat.Focus()
@@ -125,7 +128,7 @@ Public Class FrmEditNerkhEjare
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا مخرج كسر را به طور صحيح وارد كنيد.")
             txtMakhraj.Focus()
             Bolval = False
-        ElseIf Not IsNumeric(Trim(txtSorat.Text)) Then
+        ElseIf Not Decimal.TryParse(Trim(txtSorat.Text), Num) Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا صورت كسر را عدد ،البته به جز صفر وارد كنيد.")
             txtSorat.Focus()
             Bolval = False
@@ -133,7 +136,7 @@ Public Class FrmEditNerkhEjare
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا صورت كسر را عدد ،البته به جز صفر وارد كنيد.")
             txtSorat.Focus()
             Bolval = False
-        ElseIf Not IsNumeric(Trim(txtMakhraj.Text)) Then
+        ElseIf Not Decimal.TryParse(Trim(txtMakhraj.Text), Num) Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا مخرج كسر را عدد ،البته به جز صفر وارد كنيد.")
             txtMakhraj.Focus()
             Bolval = False
@@ -229,4 +232,11 @@ Public Class FrmEditNerkhEjare
         End If
     End Sub
 #End Region
+    Private Sub FrmEditNerkhEjare_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = DefaultForeColorForListViewItem
+            GetSetItem.BackColor = DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
