@@ -7,6 +7,7 @@ Public Class FrmEditOstan
     Private Radif As String
     Private UserName As String = ""
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
 
     Public Property GetSetUserName() As String
         Get
@@ -18,7 +19,7 @@ Public Class FrmEditOstan
     End Property
     Public Property GetSetItem() As ListViewItem
         Set(ByVal Value As ListViewItem)
-            ' Marks the row as being edited; Cancel restores the default colours.
+            ' Marks the row as being edited; closing the form unsaved restores the default colours.
             Value.BackColor = RequireClass.DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             Value.ForeColor = RequireClass.DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
             MyItem = Value
@@ -53,7 +54,8 @@ Public Class FrmEditOstan
                 If EditData(GetSetInfo.Id) Then
                     DialogDescription.Show.InfoMsgBox("اطلاعات با موفقيت به روز در آوري گرديد.")
                     ' The list row is changed only after the database update has succeeded.
-                    UpdateDirectItem(GetSetItem, txtname.Text)
+                    UpdateDirectItem(GetSetItem, Trim(txtname.Text))
+                    Accepted = True
                     Close()
                 End If
             End If
@@ -68,7 +70,7 @@ Public Class FrmEditOstan
             Item.SubItems(1).Text = MyInfo.Name
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Public Function LoadData(ByVal LdI As RequireClass.SaveItem.PublicOstanSaveItem) As RequireClass.ResultBack.PublicResultBack
@@ -134,6 +136,14 @@ Public Class FrmEditOstan
         Catch
         End Try
         Close()
+    End Sub
+    Private Sub FrmEditOstan_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
+        Catch
+        End Try
     End Sub
     Public Function DataValidation() As Boolean
         Dim MyBack As Boolean = True
