@@ -10,6 +10,7 @@ Public Class FrmEditPersons
     Private UserName As String = ""
     Private Lst As ListView
     Private MyItem As ListViewItem
+    Private Accepted As Boolean = False
     Public Property GetSetUserName() As String
         Get
             Return UserName
@@ -24,7 +25,7 @@ Public Class FrmEditPersons
             Return (MyItem)
         End Get
         Set(ByVal Value As System.Windows.Forms.ListViewItem)
-            ' Highlights the row while the dialog is open. Only the Cancel path restores the
+            ' Highlights the row while the dialog is open. Closing unsaved restores the
             ' default colours.
             Value.BackColor = BackColorForSelectItemOnListViewWhenUpdate
             Value.ForeColor = ForeColorForSelectItemOnListViewWhenUpdate
@@ -71,7 +72,8 @@ Public Class FrmEditPersons
         If (EditData(CStr(GetSetInfo.Id))) Then
             DialogDescription.Show.InfoMsgBox("اطلاعات با موفقيت به روز در آوري گرديد.")
             ' The row is refreshed only after the stored procedure ran without an exception.
-            UpdateDirectItem(GetSetItem, txtname.Text)
+            UpdateDirectItem(GetSetItem, Trim(txtname.Text))
+            Accepted = True
             Me.Close()
         End If
     End Sub
@@ -103,7 +105,7 @@ Public Class FrmEditPersons
             End With
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     Function LoadData(ByVal LdI As SaveItem.PublicPersonsSaveItem) As ResultBack.PublicResultBack
@@ -140,8 +142,8 @@ Public Class FrmEditPersons
                 Cmd.Parameters.Add("@Id", SqlDbType.Decimal)
                 Cmd.Parameters.Add("@Name", SqlDbType.VarChar, 50)
                 Cmd.Parameters.Add("@Family", SqlDbType.VarChar, 50)
-                ' The text boxes allow up to 50 characters (500 for address and notes), but
-                ' SqlClient truncates input values to the parameter Size, here 20, 200 or 300.
+                ' The Load handler limits the text boxes to these sizes, because SqlClient
+                ' truncates input values to the parameter Size, here 20, 200 or 300.
                 Cmd.Parameters.Add("@TelNumber1", SqlDbType.VarChar, 20)
                 Cmd.Parameters.Add("@TelNumber2", SqlDbType.VarChar, 20)
                 Cmd.Parameters.Add("@FaxNumber", SqlDbType.VarChar, 20)
@@ -188,6 +190,12 @@ Public Class FrmEditPersons
         ' them.
         Me.Text = "ويرايش اطلاعات شخص مربوط به رديف " & Me.Radif
         ConnStr = New ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
+        txtPhon1.MaxLength = 20
+        txtPhon2.MaxLength = 20
+        TxtFax.MaxLength = 20
+        txtMobil.MaxLength = 20
+        txtAddress.MaxLength = 200
+        txtDescription.MaxLength = 300
         LoadData(Me.GetSetInfo)
     End Sub
 
@@ -236,5 +244,12 @@ Public Class FrmEditPersons
         If (e.KeyChar = Chr(13)) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
         End If
+    End Sub
+    Private Sub FrmEditPersons_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = DefaultForeColorForListViewItem
+            GetSetItem.BackColor = DefaultBackColorForListViewItem
+        Catch : End Try
     End Sub
 End Class
