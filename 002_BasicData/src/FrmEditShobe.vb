@@ -16,6 +16,7 @@ Public Class FrmEditShobe
     Dim UserName As String = ""
     Dim MenuName As String = "MenuItem1"
     Dim MyItem As ListViewItem
+    Private Accepted As Boolean = False
 
 
     Public Property GetSetMenuName() As String
@@ -40,7 +41,7 @@ Public Class FrmEditShobe
             Return MyItem
         End Get
         Set(ByVal value As ListViewItem)
-            ' Setting the row marks it as being edited; BtnCancel restores the default colours, so
+            ' Setting the row marks it as being edited; closing unsaved restores the default colours, so
             ' this setter must be given the calling list's row before the form is shown.
             value.BackColor = DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             value.ForeColor = DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
@@ -92,15 +93,15 @@ Public Class FrmEditShobe
             If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ويرايش نماييد؟", False) = Windows.Forms.DialogResult.OK Then
                 ' DataValidation has already ensured txtOstan.Tag is not Nothing, so the cast
                 ' receives a bank item.
-                EditData(DirectCast(txtOstan.Tag, PublicBankSaveItem))
-                UpdateDirectItem(GetSetItem, txtname.Text)
+                If EditData(DirectCast(txtOstan.Tag, PublicBankSaveItem)) Then
+                    UpdateDirectItem(GetSetItem, Trim(txtname.Text))
+                    Accepted = True
+                End If
                 txtname.Focus()
             End If
             ' The dialog closes whether or not the user confirmed the edit.
             Me.Close()
 
-        Else
-            DialogDescription.Show.ErrorMsgBox("", False, "لطفا نام را به طور كامل وارد كنيد.")
         End If
     End Sub
 
@@ -127,7 +128,7 @@ Public Class FrmEditShobe
             Item.SubItems(2).Text = Rs.Name
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
@@ -267,6 +268,7 @@ Public Class FrmEditShobe
         Else
 
         End If
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -280,4 +282,11 @@ Public Class FrmEditShobe
         End If
     End Sub
 
+    Private Sub FrmEditShobe_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
