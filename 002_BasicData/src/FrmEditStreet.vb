@@ -25,6 +25,7 @@ Public Class FrmEditStreet
     Dim MenuName As String = "MenuItem1"
     '----------->
     Dim MyItem As ListViewItem
+    Private Accepted As Boolean = False
 #Region " Properties "
     '---------------------------------> 
     Public Property GetSetMenuName() As String
@@ -50,7 +51,7 @@ Public Class FrmEditStreet
             Return MyItem
         End Get
         Set(ByVal Value As ListViewItem)
-            ' The item is tinted as being edited, and Cancel restores the default colours. Passing
+            ' The item is tinted as being edited, and closing unsaved restores the default colours. Passing
             ' Nothing here throws.
             Value.BackColor = RequireClass.DesignClass.BackColorForSelectItemOnListViewWhenUpdate
             Value.ForeColor = RequireClass.DesignClass.ForeColorForSelectItemOnListViewWhenUpdate
@@ -104,10 +105,12 @@ Public Class FrmEditStreet
             If dd.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ويرايش نماييد؟", False) = DialogResult.OK Then
                 ' DataValidation has just confirmed that txtBolvar.Tag holds a boulevard, so
                 ' EditData always gets one here.
-                EditData(CType(txtBolvar.Tag, RequireClass.SaveItem.PublicBolvarSaveItem))
-                ' This runs after the database call and writes the new values into the street
-                ' object taken from the list item's Tag.
-                Me.UpdateDirectItem(Me.GetSetItem, txtname.Text)
+                If EditData(CType(txtBolvar.Tag, RequireClass.SaveItem.PublicBolvarSaveItem)) Then
+                    ' This runs after the database call and writes the new values into the street
+                    ' object taken from the list item's Tag.
+                    Me.UpdateDirectItem(Me.GetSetItem, Trim(txtname.Text))
+                    Accepted = True
+                End If
                 txtname.Focus()
 
             End If
@@ -115,8 +118,6 @@ Public Class FrmEditStreet
             ' The dialog closes whether or not the user confirmed. Only a failed validation keeps
             ' it open.
             Me.Close()
-        Else
-            dd.Show.ErrorMsgBox("", False, "لطفا نام را به طور كامل وارد كنيد.")
         End If
 
     End Sub
@@ -152,7 +153,7 @@ Public Class FrmEditStreet
 
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     '------------------------------------------------>
@@ -292,6 +293,7 @@ Public Class FrmEditStreet
         Else
 
         End If
+        Frm1.Dispose()
     End Sub
     '-------------------------------------------->
     Private Sub txtShahr_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBolvar.KeyPress
@@ -304,4 +306,11 @@ Public Class FrmEditStreet
     End Sub
 #End Region
 
+    Private Sub FrmEditStreet_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Accepted Then Return
+        Try
+            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
+            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
+        Catch : End Try
+    End Sub
 End Class
