@@ -198,6 +198,7 @@ Public Class FrmFacility
         Catch ex As Exception
             ' Any failure, such as a missing column, ends the fill. Rows added before it stay in
             ' the list, because the list was cleared first.
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
 
@@ -223,6 +224,7 @@ Public Class FrmFacility
             FormEdit.GetSetInfo = LVData.SelectedItems(i).Tag
             FormEdit.GetSetItem = LVData.SelectedItems(i)
             FormEdit.ShowDialog()
+            FormEdit.Dispose()
         Next
     End Sub
 
@@ -232,6 +234,7 @@ Public Class FrmFacility
         FrmNew_Q.GetSetOnlyList = OnlyList
         FrmNew_Q.GetSetLst = LVData
         FrmNew_Q.ShowDialog()
+        FrmNew_Q.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem5_Click(
@@ -268,6 +271,7 @@ ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
         Else
             GetSetStrSerach = ""
         End If
+        FrmS_held.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
     End Sub
 
