@@ -184,6 +184,7 @@ Public Class FrmFacilityDetails
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
     End Function
@@ -207,6 +208,7 @@ Public Class FrmFacilityDetails
             EditForm.GetSetProperties = LVData.SelectedItems(CountLvi).Tag
             EditForm.GetSetItem = LVData.SelectedItems(CountLvi)
             EditForm.ShowDialog()
+            EditForm.Dispose()
         Next
     End Sub
 
@@ -218,6 +220,7 @@ Public Class FrmFacilityDetails
         New2Form.GetSetUserName = GetSetUserName
         New2Form.GetSetLst = LVData
         New2Form.ShowDialog()
+        New2Form.Dispose()
     End Sub
 
     ''' <summary>
@@ -260,6 +263,7 @@ Public Class FrmFacilityDetails
         Else
             GetSetStrSerach = ""
         End If
+        SearchForm.Dispose()
         Call RefreshData(ConnStr, GetSetStrSerach, GetSetStrSerach2)
     End Sub
 #End Region
