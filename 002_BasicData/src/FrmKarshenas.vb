@@ -129,6 +129,7 @@ Public Class FrmKarshenas
             Sdp.Fill(Ds)
             Scn.Close()
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
         Finally
             FillDs = Ds
             If Scn.State = ConnectionState.Open Then
@@ -189,6 +190,7 @@ Public Class FrmKarshenas
             EditFrm.GetSetInfo = CType(LVData.SelectedItems(i).Tag, RequireClass.SaveItem.PublicKarshenasSaveItem)
             EditFrm.GetSetItem = LVData.SelectedItems(i)
             EditFrm.ShowDialog()
+            EditFrm.Dispose()
         Next
     End Sub
 
@@ -197,6 +199,7 @@ Public Class FrmKarshenas
         NewFrmCo.GetSetLst = LVData
         NewFrmCo.GetSetUserName = Me.GetSetUserName
         NewFrmCo.ShowDialog()
+        NewFrmCo.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
@@ -224,6 +227,7 @@ Public Class FrmKarshenas
         Else
             GetSetStrSerach = ""
         End If
+        FrmSC.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
     End Sub
 
