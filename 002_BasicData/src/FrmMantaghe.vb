@@ -168,6 +168,7 @@ Public Class FrmMantaghe
             End If
             Return True
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
     End Function
@@ -191,6 +192,7 @@ Public Class FrmMantaghe
             ' data.
             EditMantaghe.GetSetItem = LVData.SelectedItems(i)
             EditMantaghe.ShowDialog()
+            EditMantaghe.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -199,6 +201,7 @@ Public Class FrmMantaghe
         ' No reload follows this dialog; the new-area form receives LVData itself.
         NewMantaghe.GetSetLst = LVData
         NewMantaghe.ShowDialog()
+        NewMantaghe.Dispose()
     End Sub
     ''' <summary>
     ''' Exit and the hidden cancel button (Escape, via CancelButton) also return the current
@@ -232,6 +235,7 @@ Public Class FrmMantaghe
         Else
             Me.GetSetStrSerach = ""
         End If
+        frmSearch.Dispose()
         Call RefreshData(ConnStr, Me.GetSetStrSerach)
     End Sub
 
