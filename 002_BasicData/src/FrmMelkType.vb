@@ -56,7 +56,7 @@ Public Class FrmMelkType
     '**************************************************************************************
     Public Property GetSetFilterData() As Boolean
         Set(ByVal value As Boolean)
-            FilterData = False
+            FilterData = value
         End Set
         Get
             Return FilterData
@@ -178,6 +178,7 @@ Public Class FrmMelkType
             Cnctn.Close()
             '**********
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
         Finally
             '*********
             FillDs = ds
@@ -289,6 +290,7 @@ Public Class FrmMelkType
             FBDC.GetSetRadif = Trim(LVData.SelectedItems(i).Text)
             FBDC.GetSetItem = LVData.SelectedItems(i)
             FBDC.ShowDialog()
+            FBDC.Dispose()
         Next
     End Sub
     '**************************************************************************************
@@ -297,6 +299,7 @@ Public Class FrmMelkType
         FBNC.GetSetUserName = GetSetUserName
         FBNC.GetSetLst = LVData
         FBNC.ShowDialog()
+        FBNC.Dispose()
     End Sub
     '**************************************************************************************
     Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
@@ -331,6 +334,7 @@ Public Class FrmMelkType
         Else
             GetSetStrSerach = FSPC.Tag
         End If
+        FSPC.Dispose()
         Call RefreshData(ConnStr, GetSetStrSerach)
     End Sub
     '***************************************************************************************
