@@ -103,9 +103,9 @@ Public Class FrmNerkh1
         ConnStr = (New ConfigConnection).GetSettings.AppSettings.ConnectionString.Value
         FillTreeView()
         LoadClass.LoadDesign.LoadState(LVNerkh)
-        ' When a group Id was preset, the selection is made inside FillTreeView on the node with
-        ' that Id, so nothing more is needed here.
-        If TempIdGroupNerkh IsNot Nothing Then
+        ' When a group Id was preset and found, the selection is made inside FillTreeView on the
+        ' node with that Id, so nothing more is needed here.
+        If TempIdGroupNerkh IsNot Nothing AndAlso TVNerkh.SelectedNode IsNot Nothing Then
 
         Else
             ' Setting SelectedNode raises AfterSelect, which builds the columns and loads every
@@ -152,6 +152,7 @@ Public Class FrmNerkh1
             da.Fill(ds)
             cn.Close()
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
         Finally
             If cn.State = ConnectionState.Open Then
                 cn.Close()
@@ -234,6 +235,7 @@ Public Class FrmNerkh1
             da.Fill(ds)
             cn.Close()
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
         Finally
             FillDs = ds
             If cn.State = ConnectionState.Open Then
@@ -347,7 +349,7 @@ Public Class FrmNerkh1
             cn.Open()
             ' The first value the procedure returns is taken as the new group's Id.
             SVThree.Id = cm.ExecuteScalar
-            SVThree.Name = TVNerkh.Nodes(0).Text
+            SVThree.Name = Trim(TempText)
             SVThree.ActiveDeActive = True
             N.Tag = SVThree
             cn.Close()
@@ -567,12 +569,14 @@ Public Class FrmNerkh1
             ' the text unchanged keeps the default name, because AfterLabelEdit does nothing when
             ' Label is Nothing.
             Dim NewNode As System.Windows.Forms.TreeNode = InsertNodeThreeView()
-            NewNode.Text = TempText
             If NewNode IsNot Nothing Then
+                NewNode.Text = TempText
                 TVNerkh.LabelEdit = True
                 TVNerkh.Nodes(0).Nodes.Add(NewNode)
                 NewNode.Parent.Expand()
                 NewNode.BeginEdit()
+            Else
+                DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با شكست روبه رو گرديد.")
             End If
         Catch ex As Exception
         Finally
@@ -619,6 +623,7 @@ Public Class FrmNerkh1
     End Sub
 
     Private Sub TVUpdateActiveDeActive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TVUpdateActiveDeActive.Click
+        If TVNerkh.SelectedNode Is Nothing OrElse TVNerkh.SelectedNode Is TVNerkh.Nodes(0) Then Exit Sub
         Dim sp As SaveItem.PublicNerkhGroupSaveItem = TVNerkh.SelectedNode.Tag
         ' This local Flag hides the form-level Flag, so toggling a group never changes the list's
         ' column mode.
@@ -746,8 +751,9 @@ Public Class FrmNerkh1
                         e.Node.Tag = sp
                     Else
                         DialogDescription.Show.InfoMsgBox("امكان به روز درآوري اين خانه وجود ندارد.")
-                        ' CancelEdit puts the label back as it was before the edit when the
-                        ' database update fails.
+                        ' The old text is restored and the edit cancelled when the database
+                        ' update fails.
+                        e.Node.Text = OldText
                         e.CancelEdit = True
                     End If
                 Else
@@ -939,7 +945,7 @@ Public Class FrmNerkh1
             If TVNerkh.GetNodeAt(Templocation) Is Nothing And MyStateKey = StateKey.ByMouse Then
                 TVNerkh.SelectedNode = Nothing
                 LVNerkh.Items.Clear()
-            Else
+            ElseIf MyStateKey = StateKey.ByKeyboard Then
                 ContextMenuStripTreeView.Location = Templocation
             End If
 
