@@ -228,6 +228,7 @@ Public Class FrmNewBolvar
             End If
         Else
         End If
+        frm.Dispose()
     End Sub
     ''' <summary>
     ''' The field is read-only, so any key press opens the lookup instead. Focus moves to Accept
