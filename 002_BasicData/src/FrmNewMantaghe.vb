@@ -212,6 +212,7 @@ Public Class FrmNewMantaghe
 
             End If
         End If
+        Frm.Dispose()
     End Sub
 
     Private Sub txtShahr_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtShahr.KeyPress
