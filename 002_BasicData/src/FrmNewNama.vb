@@ -151,6 +151,7 @@ Public Class FrmNewNama
 
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "افزودن به فهرست با شكست روبه رو گرديد.")
             Return False
         End Try
     End Function
