@@ -213,6 +213,7 @@ Public Class FrmNewStreet
                 Me.txtBolvar.Tag = sv
             End If
         End If
+        FrmSearch.Dispose()
     End Sub
     ''' <summary>
     ''' Any key in this read-only box opens the search, and focus moves to Accept only once a
