@@ -142,7 +142,7 @@ Public Class FrmPersons
             Sqladapter.Fill(ds)
             SqlConn.Close()
         Catch ex As Exception
-
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام خواندن اطلاعات .")
         Finally
             If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
             FillDs = ds
@@ -222,6 +222,7 @@ Public Class FrmPersons
 
             Edt.GetSetItem = LVData.SelectedItems(i)
             Edt.ShowDialog()
+            Edt.Dispose()
         Next
     End Sub
 
@@ -230,6 +231,7 @@ Public Class FrmPersons
         newPersonsForm.GetSetLst = LVData
         newPersonsForm.GetSetUserName = Me.GetSetUserName
         newPersonsForm.ShowDialog()
+        newPersonsForm.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
@@ -257,6 +259,7 @@ Public Class FrmPersons
             GetSetStrSearch = CStr(Fs.Tag)
             RefreshData(ConnStr, GetSetStrSearch)
         End If
+        Fs.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
