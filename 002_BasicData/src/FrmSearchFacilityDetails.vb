@@ -25,8 +25,8 @@ Public Class FrmSearchFacilityDetails
                 str = " ( Name Like '%" & nameValue & "%' ) and (TypeFacility=2)and (ViewFacility=1)"
             End If
         Else
-            ' With no name, only the type condition applies; ViewFacility is not filtered.
-            str = " TypeFacility=2"
+            ' With no name, only the type and visibility conditions apply.
+            str = " (TypeFacility=2) and (ViewFacility=1)"
         End If
 
         Return str
