@@ -114,6 +114,7 @@ Public Class FrmServis
             Everythings = True
             Return Everythings
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
     End Function
