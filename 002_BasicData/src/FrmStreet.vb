@@ -140,7 +140,7 @@ Public Class FrmStreet
             SqlDa.Fill(Ds)
             SqlCn.Close()
         Catch ex As Exception
-
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
         Finally
             If SqlCn.State = ConnectionState.Open Then
                 SqlCn.Close()
@@ -192,6 +192,7 @@ Public Class FrmStreet
 
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات .")
             Return False
         End Try
 
@@ -212,6 +213,7 @@ Public Class FrmStreet
             Frm.GetSetProperties = CType(LVData.SelectedItems(j).Tag, RequireClass.SaveItem.PublicStreetSaveItem)
             Frm.GetSetItem = LVData.SelectedItems(j)
             Frm.ShowDialog()
+            Frm.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -219,6 +221,7 @@ Public Class FrmStreet
         Frm.GetSetUserName = GetSetUserName
         Frm.GetSetLst = LVData
         Frm.ShowDialog()
+        Frm.Dispose()
 
     End Sub
     Private Sub ToolStripMenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click
@@ -244,6 +247,7 @@ Public Class FrmStreet
         Else
             GetSetStrSerach = ""
         End If
+        Fr.Dispose()
         RefreshData(ConnStr, GetSetStrSerach)
     End Sub
     Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
