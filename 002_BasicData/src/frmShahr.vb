@@ -171,6 +171,7 @@ Public Class FrmShahr
         Catch ex As Exception
             ' Any failure returns False. The list was cleared first, so it may be empty or partly
             ' filled.
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بارگذاري اطلاعات .")
             Return False
         End Try
 
@@ -195,6 +196,7 @@ Public Class FrmShahr
             FrmEditShahr.GetSetProperties = LVData.SelectedItems(i).Tag
             FrmEditShahr.GetSetItem = LVData.SelectedItems(i)
             FrmEditShahr.ShowDialog()
+            FrmEditShahr.Dispose()
 
         Next
 
@@ -206,6 +208,7 @@ Public Class FrmShahr
         NewShahrForm.GetSetUserName = GetSetUserName
         NewShahrForm.GetSetLst = LVData
         NewShahrForm.ShowDialog()
+        NewShahrForm.Dispose()
     End Sub
 
     ''' <summary>
@@ -241,6 +244,7 @@ Public Class FrmShahr
         Else
             Me.GetSetStrSerach = ""
         End If
+        FrmSearchShahr.Dispose()
         RefreshData(ConnStr, Me.GetSetStrSerach)
     End Sub
 
