@@ -451,7 +451,7 @@ Public Class FrmSearchCreator
                 Case TypeValue.MaskedTextBoxForNumber
                     Dim MaskedNumber As MaskedTextBox = CType(PublisClass.Tag6, MaskedTextBox)
                     Dim ValueNumber As String = MaskedNumber.Text
-                    If Trim(ValueNumber) = "" Then
+                    If Trim(ValueNumber) = "" Or IsNumeric(ValueNumber) = False Then
                         If IsNumeric(ValueNumber) = False Then
                             MaskedNumber.Focus()
                             Call (New DialogDescription.Show).ErrorMsgBox("",
@@ -720,7 +720,9 @@ Public Class FrmSearchCreator
             cmb.Items.Add(PsEqualTag)
         End If
         ' "=" is preselected for every list that has items.
-        cmb.SelectedIndex = 0
+        If cmb.Items.Count > 0 Then
+            cmb.SelectedIndex = 0
+        End If
     End Sub
 #End Region
 
