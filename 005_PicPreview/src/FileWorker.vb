@@ -12,6 +12,7 @@ Public Class FileWorker
 
             worker.ReportProgress(0)
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
