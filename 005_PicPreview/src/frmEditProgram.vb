@@ -50,14 +50,14 @@ Public Class frmEditProgram
     End Sub
     Private Function CheckValidation() As Boolean
         Dim IsValid As Boolean = True
-        ' The path is trimmed here, but the name below is compared as typed.
+        ' The path and the name are both trimmed before they are compared.
         If txtNewProgramPath.Text.Trim = "" Then
             DialogDescription.Show.InfoMsgBox("لطفا مسير نرم افزار را انتخاب نماييد.")
             txtNewProgramPath.Focus()
             Return False
         End If
 
-        If txtNewProgramName.Text = "" Then
+        If txtNewProgramName.Text.Trim = "" Then
             DialogDescription.Show.InfoMsgBox("لطفا نام نمايشي نرم افزار را وارد نماييد.")
             txtNewProgramName.Focus()
             Return False
@@ -120,11 +120,11 @@ Public Class frmEditProgram
     End Sub
     Private Function LoadForm(ByVal ds As DataSet) As Boolean
         Try
-            ' The result is False only when the query returned no row. The panel stays disabled in
-            ' that case.
+            ' The result is False when the query failed or returned no row. The panel stays disabled
+            ' in that case.
             LoadForm = True
             ' Index 1 is the filled table. Index 0 is the empty table that LoadData added first.
-            If ds.Tables(1).Rows.Count = 0 Then
+            If ds.Tables.Count < 2 OrElse ds.Tables(1).Rows.Count = 0 Then
                 LoadForm = False
 
             Else
@@ -135,6 +135,7 @@ Public Class frmEditProgram
             End If
         Catch ex As Exception
             DialogDescription.Show.ErrorMsgBox("" & Err.Number & ": " & Err.Description, True, "بروز خطا در هنگام بارگزاري اطلاعات.")
+            LoadForm = False
         End Try
     End Function
     Private Function LoadData(ByVal Id As Decimal) As DataSet
@@ -168,7 +169,7 @@ Public Class frmEditProgram
             AD.Fill(DS)
             Con.Close()
         Catch ex As Exception
-
+            DialogDescription.Show.ErrorMsgBox("" & Err.Number & ": " & Err.Description, True, "بروز خطا در هنگام بارگزاري اطلاعات.")
         Finally
             ' Set in Finally, so the DataSet is returned even when the query failed.
             LoadData = DS
