@@ -124,6 +124,7 @@ Public Class frmPerviewOnlyImageOfCustomer
             adp.Fill(ds)
             cnn.Close()
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox("" & Err.Number & ": " & Err.Description, True, "بروز خطا در هنگام بارگزاري اطلاعات.")
         Finally
             If cnn.State = ConnectionState.Open Then
                 cnn.Close()
@@ -138,10 +139,11 @@ Public Class frmPerviewOnlyImageOfCustomer
                 Dim FilePath As String = Path.Combine(Application.StartupPath, "Temp", "ViewFile.POU")
                 ' The name is fixed, so each view overwrites the previous temp file. A missing
                 ' Temp folder throws and is reported below.
-                Dim fs As New FileStream(FilePath, FileMode.Create)
-                Dim B() As Byte = btnEllipse.Tag
-                fs.Write(B, 0, B.Length)
-                fs.Close()
+                Using fs As New FileStream(FilePath, FileMode.Create)
+                    Dim B() As Byte = btnEllipse.Tag
+                    fs.Write(B, 0, B.Length)
+                    fs.Close()
+                End Using
                 ' Both paths are quoted so that spaces in them survive Shell's command-line
                 ' parsing.
                 Dim jobWorker As FileWorker = New FileWorker("""" & CmbSoftware.SelectedItem.Path & """" & " " & """" & FilePath & """")
@@ -182,7 +184,7 @@ Public Class frmPerviewOnlyImageOfCustomer
             ElseIf e.Cancelled Then
             Else
                 Try
-                    File.Delete(Application.StartupPath & "\Temp\" & GetSetRow)
+                    File.Delete(Application.StartupPath & "\Temp\ViewFile.POU")
                 Catch ex As Exception
                     DialogDescription.Show.ErrorMsgBox("Error: " & ex.Message, True, "بروز خطا در هنگام تكميل عمليات Thread و حذف فايل.")
                 End Try
