@@ -60,7 +60,7 @@ Public Class FrmChPass
             conn.Close()
             ' Fill writes into a new table named "Table", while the pre-added unnamed table
             ' becomes "Table1". The query result is therefore at index 1, and index 0 stays empty.
-            If CType(DataSet.Tables(1).Rows(0).Item(1), Boolean) = True Then
+            If DataSet.Tables(1).Rows.Count <> 1 OrElse CType(DataSet.Tables(1).Rows(0).Item(1), Boolean) = True Then
                 If DataSet.Tables(1).Rows.Count = 1 Then
                     SetPass = DataSet.Tables(1).Rows(0).Item(0)
                     ReturnValue.Result = True
