@@ -91,7 +91,10 @@ Partial Public Class FrmAddEditSabteChangeMelk : Inherits WinCreatorComponent.Fr
             End If
         Else
             Me.Text = "ويرايش اطلاعات ثبت معاوضه ملك مربوط به رديف " & Radif
-            LoadData(GetSetProperties)
+            If LoadData(GetSetProperties).Result = False Then
+                ClearData()
+                Exit Sub
+            End If
             Dim Rs0 As RequireClass.ResultBack.PublicResultBackProfessional = LoadAllUc(GetSetProperties)
             Dim RsUc As RequireClass.ResultBack.PublicResultBackProfessional
             ' If the stored fee settings cannot be read, the panels are still built without them
@@ -126,8 +129,9 @@ Partial Public Class FrmAddEditSabteChangeMelk : Inherits WinCreatorComponent.Fr
                 ' Only the first row matching the Id is used.
                 Return RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
             End If
+            Rps.Result = False
         End If
-        ' When the query fails or finds no row, the query result itself is returned unchanged.
+        ' When the query fails or finds no row, the query result itself is returned, marked as not successful.
         Return Rps
     End Function
 
