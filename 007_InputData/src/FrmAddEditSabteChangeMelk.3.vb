@@ -70,11 +70,11 @@ Partial Public Class FrmAddEditSabteChangeMelk
             ' parameters. With two extra appraisers the names are @IdKarshenas2 and @IdKarshenas3,
             ' and the procedure must accept every numbered name sent.
             Dim cnt As Integer = 2
-            ' The totals start from the form's appraiser amounts and add each extra appraiser. For
-            ' example, 100 on the form plus 50 and 30 gives 180. Empty text makes CDec throw,
-            ' which ends in the Catch.
-            Dim sumPriceNerkhKarshenas As Decimal = CDec(Me.UltraMskPriceNerkhKarshenas.Text)
-            Dim sumPriceNerkhSabetKarshenas As Decimal = CDec(Me.UltraMskSabetKarshenas.Text)
+            ' The totals start from the form's appraiser amounts (0 for an unticked box) and add
+            ' each extra appraiser. For example, 100 on the form plus 50 and 30 gives 180. Empty
+            ' text in a ticked box makes CDec throw, which ends in the Catch.
+            Dim sumPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(Me.UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim sumPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(Me.UltraMskSabetKarshenas.Text), 0D)
             For Each v As SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 com.Parameters.Add("@IdKarshenas" & cnt, SqlDbType.Decimal).Value = v.IdKarshenas
                 com.Parameters.Add("@IdNerkhKarshenas" & cnt, SqlDbType.Decimal).Value = v.IdNerkhKarshenas
@@ -187,14 +187,14 @@ Partial Public Class FrmAddEditSabteChangeMelk
                 " طي قرارداد شماره " & TxtShomare.Text & " مورخه " & txtDate.Text & _
                " و كد رهگيري " & TxtIdRahgiri.Text
             com.Parameters.Item("@Description3").Value = "قرارداد " & TxtShomare.Text & " مورخه " & txtDate.Text & _
-                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv1.Persons.FN_LN & " فروشنده " & sv2.Persons.FN_LN & _
+                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv2.Persons.FN_LN & " فروشنده " & sv1.Persons.FN_LN & _
                  " كارشناس " & txtKarshenas.Text
             com.Parameters.Item("@Description4").Value = "قرارداد " & TxtShomare.Text & " مورخه " & txtDate.Text & _
-                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv1.Persons.FN_LN & " فروشنده " & sv2.Persons.FN_LN & _
+                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv2.Persons.FN_LN & " فروشنده " & sv1.Persons.FN_LN & _
                  " كارشناس " & txtKarshenas.Text
             com.Parameters.Item("@Description5").Value = "قرارداد " & TxtShomare.Text & " مورخه " & txtDate.Text & _
-                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv1.Persons.FN_LN & _
-                 " فروشنده " & sv2.Persons.FN_LN
+                 " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv2.Persons.FN_LN & _
+                 " فروشنده " & sv1.Persons.FN_LN
             ' Callers must set GetSetNewSalId and GetSetUserName before calling AddData.
             com.Parameters.Item("@IdSal").Value = Me.GetSetNewSalId
             com.Parameters.Item("@MDate").Value = Trim(System.DateTime.Now.ToShortDateString)
