@@ -91,12 +91,16 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
                 ' The record fields are filled before the panels load, so the price boxes passed
                 ' to ExecAllUc already hold the saved totals.
-                LoadData(GetSetProperties)
+                If LoadData(GetSetProperties).Result = False Then
+                    ClearData()
+                    ClearTag()
+                    Exit Sub
+                End If
                 Dim BRs As ResultBack.PublicResultBackProfessional = LoadAllUc(GetSetProperties)
                 Dim Rs As ResultBack.PublicResultBackProfessional
                 ' If the saved panel data cannot be read, the form still opens with empty panels
                 ' instead of stopping.
-                If BRs.Result = True And BRs.ResultError = False Then
+                If (BRs.Result = True And BRs.ResultError = False) AndAlso TypeOf BRs.Obj Is ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc) Then
                     Dim Arr As ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc) = BRs.Obj
                     Rs = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Arr, ConnStr)
                 Else
