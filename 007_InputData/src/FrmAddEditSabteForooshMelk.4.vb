@@ -79,10 +79,11 @@ Partial Public Class FrmAddEditSabteForooshMelk
             ' must match what UpdateSabteMelk declares.
             ii = 2
             ' The totals start from the first appraiser's boxes and then add every extra
-            ' appraiser. For example, 1,000 plus extras of 500 and 250 sends 1,750. CDec throws on
-            ' empty or non-numeric text, and the Catch turns that into False.
-            PriceKarNerkh = CDec(UltraMskPriceNerkhKarshenas.Text)
-            PriceKarNerkhSabet = CDec(UltraMskSabetKarshenas.Text)
+            ' appraiser. For example, 1,000 plus extras of 500 and 250 sends 1,750. An unchecked
+            ' box counts as zero. CDec throws on empty or non-numeric text in a checked box, and
+            ' the Catch turns that into False.
+            If CheckKarshenasNerkh.Checked Then PriceKarNerkh = CDec(UltraMskPriceNerkhKarshenas.Text)
+            If CheckKarshenasSabet.Checked Then PriceKarNerkhSabet = CDec(UltraMskSabetKarshenas.Text)
 
             ' An empty collection adds no numbered parameters, so each sum equals the first
             ' appraiser's value alone.
