@@ -73,11 +73,11 @@ Partial Public Class FrmAddEditSabteForooshMelk
             '///بررسي رخدادهاي فرم
             Dim i As Integer = 2
 
-            ' The totals start from the main appraiser's boxes whether or not its check boxes are
-            ' ticked, so both boxes must hold numbers. Empty or non-numeric text fails the whole
-            ' save through the Catch.
-            Dim SumPriceNerkhKarshenas As Decimal = Me.UltraMskPriceNerkhKarshenas.Text
-            Dim SumPriceNerkhSabetKarshenas As Decimal = Me.UltraMskSabetKarshenas.Text
+            ' The totals start from the main appraiser's boxes only when their check boxes are
+            ' ticked; an unticked box counts as zero. Empty or non-numeric text in a ticked box
+            ' fails the whole save through the Catch.
+            Dim SumPriceNerkhKarshenas As Decimal = If(Me.CheckKarshenasNerkh.Checked, Convert.ToDecimal(Trim(Me.UltraMskPriceNerkhKarshenas.Text)), 0D)
+            Dim SumPriceNerkhSabetKarshenas As Decimal = If(Me.CheckKarshenasSabet.Checked, Convert.ToDecimal(Trim(Me.UltraMskSabetKarshenas.Text)), 0D)
 
             ' A collection of Nothing makes For Each throw, which the Catch reports as a failed
             ' save. An empty collection adds no suffixed parameters.
