@@ -216,6 +216,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
             SViTag.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             SViTag.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             SViTag.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            SViTag.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
 
             SViTag.Kharidar.Id = Sv2.Id
             SViTag.Kharidar.Name = Sv2.Name
@@ -225,6 +226,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
             SViTag.Kharidar.TelNumber1 = Sv2.TelNumber1
             SViTag.Kharidar.TelNumber2 = Sv2.TelNumber2
             SViTag.Kharidar.FaxNumber = Sv2.FaxNumber
+            SViTag.Kharidar.Mobil = Sv2.Mobil
 
             SViTag.Karshenas.Id = Sv3.Id
             SViTag.Karshenas.Name = Sv3.Name
@@ -348,7 +350,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
             End If
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 End Class
