@@ -267,12 +267,15 @@ Partial Public Class FrmAddEditSabteForooshMelk
             ArrOfSVKarshenasCalc = CType(DataResultBack.Obj, Collections.ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc))
 
             If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ثبت نماييد؟", False) = Windows.Forms.DialogResult.OK Then
-                ' If this lookup fails, MaxDateEslahiGhati stays empty. An empty string sorts
-                ' before any date, so the check below then lets the save go ahead.
+                ' If this lookup fails because of a database error, nothing is saved.
                 Dim ResultBackDate As ResultBack.PublicResultBackProfessional = (New FindItem).FindUserEditorForDateGhati(ConnStr)
                 Dim MaxDateEslahiGhati As String = ""
                 If ResultBackDate.Result = True And ResultBackDate.ResultError = False Then
                     MaxDateEslahiGhati = CStr(ResultBackDate.Obj.DateGhati)
+                End If
+                If ResultBackDate.ResultError = True Then
+                    DialogDescription.Show.ErrorMsgBox("", False, "بروز خطا در هنگام دريافت تاريخ قطعي از بانك اطلاعاتي. مجددا تلاش نماييد.")
+                    Exit Sub
                 End If
                 ' The comparison is strict, so a contract dated on the finalized date itself is
                 ' refused along with every earlier date.
@@ -404,6 +407,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                 Dim SumOfNerkh As Decimal = 0
                 Dim SumOfNerkhDarSad As Decimal = 0
                 Dim x As New SaveItem.PublicNerkhSaveItem
+                Dim xMatch As SaveItem.PublicNerkhSaveItem = Nothing
                 ' This loop only leaves x on the last row. The check below treats that row's
                 ' PriceTa as the top of the table, which holds only if the rows come back in
                 ' ascending bracket order. With no rows, x is a blank item.
@@ -429,6 +433,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                             ' A non-numeric Name makes Convert.ToDecimal throw, which ends in the
                             ' Catch.
                             SumOfNerkhDarSad += ((PriceKol - x.PriceAz) * Convert.ToDecimal(x.Name)) / 100
+                            If xMatch Is Nothing Then xMatch = x
                             OkState = True
                         Else
                             SumOfNerkhDarSad += x.PriceNerkh
@@ -437,14 +442,16 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
                     End If
                 Next
-                ' x is the last row of the group at this point, so the box shows that row's rate.
-                ' The Tag still points into the group, which the picker reads back through
-                ' NerkhGroup.
+                ' The box shows the rate of the row the price fell in, or of the group's last row
+                ' when none did. The Tag still points into the group, which the picker reads back
+                ' through NerkhGroup.
+                If xMatch IsNot Nothing Then x = xMatch
                 Me.txtNerkhForoshande.Text = CStr(x.Name)
                 ' This box holds only the rate-based part. The caller adds the fixed amount.
                 Me.UltraMskPriceNerkhForoshande.Text = CStr(SumOfNerkhDarSad)
                 Me.txtNerkhForoshande.Tag = x
                 If txtNerkhKarshenas.Tag Is Nothing = False Then
+                    Me.UltraMskPriceKolForoshande.Text = CStr(Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text))
                     ' The appraiser rate applies to the seller total plus the buyer total as the
                     ' boxes read now. For example, rate 10 on 2,000,000 + 1,000,000 gives 300,000,
                     ' to which the fixed appraiser amount is then added.
@@ -464,6 +471,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
             Return OkState
 
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام محاسبه نرخ كميسيون فروشنده.")
             Return False
         End Try
 
