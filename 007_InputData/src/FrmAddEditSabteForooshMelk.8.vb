@@ -38,6 +38,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                 Dim PriceTajamoKharidar As Decimal = 0
                 Dim Price As Decimal = 0
                 Dim SaveItemNerkhkharidar As New SaveItem.PublicNerkhSaveItem()
+                Dim SaveItemNerkhMatch As SaveItem.PublicNerkhSaveItem = Nothing
                 ' This loop keeps only the last bracket. The check below takes that bracket's
                 ' PriceTa as the top of the whole table, so the order FindNerkh returns matters.
                 For i As Integer = 0 To Me.ArrayOfListViewKharidar.Count - 1
@@ -58,6 +59,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                             ' 3000 in the 1000–5000 bracket at rate 1 adds (3000 - 1000) * 1 / 100
                             ' = 20.
                             PriceTajamoKharidar += ((PriceKolKharidar - SaveItemNerkhkharidar.PriceAz) * Convert.ToDecimal(SaveItemNerkhkharidar.Name)) / 100
+                            If SaveItemNerkhMatch Is Nothing Then SaveItemNerkhMatch = SaveItemNerkhkharidar
                             ResalatKharidar = True
                         Else
                             ' A bracket the price fully passes adds its own commission, PriceNerkh
@@ -69,16 +71,18 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
                     End If
                 Next
-                ' After the loop this holds the last bracket in the list, not the one the price
-                ' fell in. Its rate is what gets shown, and it is kept as the Tag whose group is
+                ' This holds the bracket the price fell in, or the last bracket in the list when
+                ' none did. Its rate is what gets shown, and it is kept as the Tag whose group is
                 ' reused the next time the dialog opens.
+                If SaveItemNerkhMatch IsNot Nothing Then SaveItemNerkhkharidar = SaveItemNerkhMatch
                 txtNerkhKharidar.Text = CType(SaveItemNerkhkharidar.Name, String)
                 UltraMskPriceNerkhKharidar.Text = CType(PriceTajamoKharidar, String)
                 txtNerkhKharidar.Tag = SaveItemNerkhkharidar
                 If txtNerkhKarshenas.Tag IsNot Nothing Then
                     ' The appraiser amount is its rate as a percent of the seller total plus the
-                    ' buyer total. The buyer total is refreshed by the caller only after this
-                    ' function returns, so the previous buyer total is used here.
+                    ' buyer total. The buyer total is refreshed here first, so the new buyer
+                    ' total is used.
+                    UltraMskPriceKolKharidar.Text = (Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)).ToString
                     UltraMskPriceNerkhKarshenas.Text = ((Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text))) / 100).ToString
                     UltraMskPriceKolKarshenas.Text = (Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)).ToString
                 End If
@@ -240,7 +244,8 @@ Partial Public Class FrmAddEditSabteForooshMelk
         FrmS.GetSetSV = CType(txtNerkhKarshenas.Tag, SaveItem.PublicNerkhKarshenasSaveItem)
         FrmS.ShowDialog()
         If FrmS.Tag IsNot Nothing Then
-            Dim PriceKolKarshenas As Decimal = CType(UltraMskPriceKolKarshenas.Text, Decimal)
+            Dim PriceKolKarshenas As Decimal
+            Decimal.TryParse(UltraMskPriceKolKarshenas.Text, PriceKolKarshenas)
             Dim ItemC As ListView.SelectedListViewItemCollection = CType(FrmS.Tag, ListView.SelectedListViewItemCollection)
             If ItemC.Count > 0 Then
                 Dim S As SaveItem.PublicNerkhKarshenasSaveItem = CType(ItemC(0).Tag, SaveItem.PublicNerkhKarshenasSaveItem)
@@ -294,7 +299,11 @@ Partial Public Class FrmAddEditSabteForooshMelk
 
     Private Sub txtNerkhKarshenas_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
         ' This runs on every key press, not only Enter.
-        ClickBtnNerkhKarshenas()
+        e.Handled = True
+        Try
+            BtnNerkhkarshenas_Click(sender, System.EventArgs.Empty)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub txtDesc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDesc.KeyPress
@@ -393,15 +402,15 @@ Partial Public Class FrmAddEditSabteForooshMelk
                     "توضيحات:" & txtDesc.Text & Microsoft.VisualBasic.vbNewLine & Microsoft.VisualBasic.vbNewLine & _
                     "نرخ كميسيون فروشنده:" & txtNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
                     "مبلغ كميسيون:" & UltraMskPriceNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetForooshande.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetForooshande.Text & Seperator.SeperatorForTafsilyGroup & _
                     "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & Microsoft.VisualBasic.vbNewLine & _
                     "نرخ كميسيون خريدار:" & txtNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                     "مبلغ كميسيون:" & UltraMskPriceNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetKharidar.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                     "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & Microsoft.VisualBasic.vbNewLine & _
                     "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                     "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                     "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & Microsoft.VisualBasic.vbNewLine
 
                     ' Each extra appraiser panel adds a line in the same layout as the main
@@ -412,7 +421,7 @@ Partial Public Class FrmAddEditSabteForooshMelk
                             TxtDesAll.Text = TxtDesAll.Text & _
                             "نرخ كميسيون كارشناس:" & ITem.txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                        "مبلغ كميسيون:" & ITem.UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
-                       "كميسيون ثابت:" & ITem.UltraMskSabetKarshenas.Text & _
+                       "كميسيون ثابت:" & ITem.UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                        "كل كميسيون كارشناس:" & ITem.UltraMskPriceKolKarshenas.Text & Microsoft.VisualBasic.vbNewLine
 
                         End If
