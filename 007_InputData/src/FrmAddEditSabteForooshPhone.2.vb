@@ -92,20 +92,20 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
         Else
             Text = "ويرايش اطلاعات " & " ثبت فروش تلفن مربوط به رديف " & Radif
-            LoadData(GetSetProperties)
+            Dim RsLoad As ResultBack.PublicResultBack = LoadData(GetSetProperties)
 
             ' Saved fee calculators are read from the stored record first. If that read fails, the
             ' empty calculators below are loaded instead, so the form still opens.
             Dim Rs As ResultBack.PublicResultBackProfessional = LoadAllUc(GetSetProperties)
             Dim ArrOfKarshenas As ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc)
-            If Rs.Result And Not Rs.ResultError Then
+            If Rs.Result And Not Rs.ResultError And TypeOf Rs.Obj Is ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc) Then
                 ArrOfKarshenas = Rs.Obj
                 Rs = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, ArrOfKarshenas, ConnStr)
             Else
                 Rs = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Nothing, ConnStr)
             End If
 
-            If Rs.Result And Not Rs.ResultError Then
+            If Rs.Result And Not Rs.ResultError And RsLoad.Result Then
                 ArrOfUcKarshenasCalc = Rs.Obj
                 ' The editor is recorded only after the calculators load, so a dialog that opens
                 ' without them leaves the record's editor unchanged.
