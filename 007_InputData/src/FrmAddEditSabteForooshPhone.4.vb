@@ -59,11 +59,11 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
             'Karshenas
             Dim i As Integer = 2
-            ' The totals start from the main appraiser's rate and fixed fee, then add each extra
+            ' The totals start from the main appraiser's checked rate and fixed fee, then add each extra
             ' appraiser's fees. For example, a main rate of 1000 with extras of 200 and 300 gives
             ' @SumAllPriceNerkhKarshenas = 1500. CDec throws on non-numeric text, which ends in
             ' the Catch.
-            Dim SumAllPriceNerkhKarshenas As Decimal = CDec(UltraMskPriceNerkhKarshenas.Text), SumAllPriceNerkhSabetKarshenas As Decimal = CDec(UltraMskSabetKarshenas.Text)
+            Dim SumAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D), SumAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
             ' The main appraiser uses the unnumbered parameter names, so extra appraisers are
             ' numbered from 2 upward. An empty collection adds no numbered parameters, and the
             ' totals then equal the main appraiser's values.
