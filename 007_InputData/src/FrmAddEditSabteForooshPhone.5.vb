@@ -27,6 +27,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
             SaveIteme.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             SaveIteme.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             SaveIteme.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            SaveIteme.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
 
             SaveIteme.Kharidar.Id = Sv2.Id
             SaveIteme.Kharidar.Name = Sv2.Name
@@ -36,6 +37,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
             SaveIteme.Kharidar.TelNumber1 = Sv2.TelNumber1
             SaveIteme.Kharidar.TelNumber2 = Sv2.TelNumber2
             SaveIteme.Kharidar.FaxNumber = Sv2.FaxNumber
+            SaveIteme.Kharidar.Mobil = Sv2.Mobil
 
             SaveIteme.Karshenas.Id = Sv3.Id
             SaveIteme.Karshenas.Name = Sv3.Name
@@ -165,7 +167,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
             End If
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
 
     End Function
