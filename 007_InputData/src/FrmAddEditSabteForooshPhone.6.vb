@@ -71,12 +71,12 @@ Partial Public Class FrmAddEditSabteForooshPhone
             '---------------------------------------------------------------------
 
             Dim J As Integer = 2
-            ' Both totals start from the form's own appraiser amounts, whatever the state of the
-            ' appraiser check boxes, and then add each extra appraiser. For example, 1,000 on the
-            ' form plus extras of 200 and 300 gives 1,500. Empty or non-numeric text fails the
-            ' Decimal conversion, and the Catch block handles it.
-            Dim SumAllPriceNerkhKarshenas As Decimal = UltraMskPriceNerkhKarshenas.Text
-            Dim SumAllPriceNerkhSabetKarshenas As Decimal = UltraMskSabetKarshenas.Text
+            ' Both totals start from the form's own appraiser amounts, or from 0 when the matching
+            ' appraiser check box is unchecked, and then add each extra appraiser. For example, 1,000 on the
+            ' form plus extras of 200 and 300 gives 1,500. Empty or non-numeric text in a checked
+            ' amount fails the Decimal conversion, and the Catch block handles it.
+            Dim SumAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, Convert.ToDecimal(Trim(UltraMskPriceNerkhKarshenas.Text)), 0D)
+            Dim SumAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, Convert.ToDecimal(Trim(UltraMskSabetKarshenas.Text)), 0D)
             ' J starts at 2 because the unsuffixed appraiser parameters hold the appraiser chosen
             ' on the form. Each extra appraiser in the collection gets names suffixed 2, 3 and so
             ' on, and the stored procedure must accept every suffixed name sent.
