@@ -270,14 +270,15 @@ Partial Public Class FrmAddEditSabteForooshPhone
                 For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                     SaveItem = ArrayOfListViewForoshande(i)
 
-                    ' A price exactly on a boundary counts in full in the lower tier and adds zero
-                    ' from the next one, since price - PriceAz is 0 there.
+                    ' A price exactly on a boundary counts in full in the lower tier, where the
+                    ' loop stops.
                     If PriceKol >= SaveItem.PriceAz Then
                         If PriceKol <= SaveItem.PriceTa Then
                             ' Name holds the tier's percentage as text. Non-numeric text makes
                             ' Convert.ToDecimal throw, and the Catch turns that into False.
                             Tajamo = Tajamo + ((PriceKol - SaveItem.PriceAz) * Convert.ToDecimal(SaveItem.Name)) / 100
                             Ok = True
+                            Exit For
                         Else
                             Tajamo = Tajamo + SaveItem.PriceNerkh
                             Ok = True
@@ -285,12 +286,13 @@ Partial Public Class FrmAddEditSabteForooshPhone
                     End If
                 Next
 
-                ' After the loop SaveItem is the last tier in the list, not necessarily the one
-                ' containing the price. Its Name and the item itself are what get shown and
+                ' After the loop SaveItem is the tier containing the price, or the last tier when
+                ' none contains it. Its Name and the item itself are what get shown and
                 ' stored.
                 txtNerkhForoshande.Text = SaveItem.Name
                 UltraMskPriceNerkhForoshande.Text = Tajamo
                 txtNerkhForoshande.Tag = SaveItem
+                UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
 
                 If txtNerkhKarshenas.Tag IsNot Nothing Then
                     ' The expert's amount is a percentage of both parties' totals, so it is
@@ -368,6 +370,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                         If PriceKol <= SaveItem.PriceTa Then
                             Tajamo = Tajamo + ((PriceKol - SaveItem.PriceAz) * Convert.ToDecimal(SaveItem.Name)) / 100
                             Ok = True
+                            Exit For
                         Else
                             Tajamo = Tajamo + SaveItem.PriceNerkh
                             Ok = True
@@ -378,6 +381,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                 txtNerkhKharidar.Text = SaveItem.Name
                 UltraMskPriceNerkhKharidar.Text = Tajamo
                 txtNerkhKharidar.Tag = SaveItem
+                UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
 
                 If txtNerkhKarshenas.Tag IsNot Nothing Then
                     UltraMskPriceNerkhKarshenas.Text = (Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text))) / 100
@@ -397,10 +401,10 @@ Partial Public Class FrmAddEditSabteForooshPhone
     End Function
 
     Private Sub BtnNerkhKharidar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnNerkhKharidar.Click
-        ClickBtnNerkhKharidar()
-        ' This runs whether or not a rate was applied, so both fields must hold numbers or
-        ' Convert.ToDecimal throws.
-        UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
+        If ClickBtnNerkhKharidar() = True Then
+            ' Buyer total is only refreshed when a rate was actually applied.
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
+        End If
 
         If txtNerkhKharidar.Tag IsNot Nothing Then
             Me.SelectNextControl(sender, True, True, True, True)
@@ -455,7 +459,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
         F.GetSetSV = txtNerkhKarshenas.Tag
         F.ShowDialog()
         If Not F.Tag Is Nothing Then
-            Dim PriceKol As Decimal = UltraMskPriceKolKarshenas.Text
+            Dim PriceKol As Decimal = Val(UltraMskPriceKolKarshenas.Text)
             Dim Item As ListView.SelectedListViewItemCollection = F.Tag
             If Item.Count > 0 Then
                 Dim Item1 As SaveItem.PublicNerkhKarshenasSaveItem = Item(0).Tag
@@ -514,5 +518,6 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
     Private Sub txtNerkhKarshenas_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
         ClickBtnNerkhKarshenas()
+        UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
     End Sub
 End Class
