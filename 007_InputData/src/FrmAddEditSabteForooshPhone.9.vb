@@ -93,7 +93,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                         "آدرس مالك:" & Me.TxtAddressForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
                         "تلفن:" & Me.TxtForoshandePhone.Text & Seperator.SeperatorForTafsilyGroup & _
                         "موبايل:" & Me.txtForoshandeMobil.Text & Seperator.SeperatorForTafsilyGroup & _
-                        "فاكس:" & vbCrLf & vbCrLf & "نام خريدار:" & Me.txtKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
+                        "فاكس:" & Me.txtForoshandeFax.Text & vbCrLf & vbCrLf & "نام خريدار:" & Me.txtKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                         "آدرس خريدار:" & Me.TxtAddressKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                         "تلفن:" & Me.TxtKharidarPhone.Text & Seperator.SeperatorForTafsilyGroup & _
                         "موبايل:" & Me.txtKharidarMobil.Text & Seperator.SeperatorForTafsilyGroup & _
@@ -102,13 +102,13 @@ Partial Public Class FrmAddEditSabteForooshPhone
                         "مبلغ قرارداد:" & Me.UltraMskPriceKol.Text & Seperator.SeperatorForTafsilyGroup & _
                         "توضيحات:" & Me.txtDesc.Text & vbCrLf & vbCrLf & "نرخ كميسيون فروشنده:" & Me.txtNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
                         "مبلغ كميسيون:" & Me.UltraMskPriceNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
-                        "كميسيون ثابت:" & Me.UltraMskSabetForooshande.Text & "كل كميسيون فروشنده:" & Me.UltraMskPriceKolForoshande.Text & _
+                        "كميسيون ثابت:" & Me.UltraMskSabetForooshande.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون فروشنده:" & Me.UltraMskPriceKolForoshande.Text & _
                         vbCrLf & "نرخ كميسيون خريدار:" & Me.txtNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                         "مبلغ كميسيون:" & Me.UltraMskPriceNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
-                        "كميسيون ثابت:" & Me.UltraMskSabetKharidar.Text & "كل كميسيون خريدار:" & Me.UltraMskPriceKolKharidar.Text & _
+                        "كميسيون ثابت:" & Me.UltraMskSabetKharidar.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون خريدار:" & Me.UltraMskPriceKolKharidar.Text & _
                         vbCrLf & "نرخ كميسيون كارشناس:" & Me.txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                         "مبلغ كميسيون:" & Me.UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
-                        "كميسيون ثابت:" & Me.UltraMskSabetKarshenas.Text & "كل كميسيون كارشناس:" & Me.UltraMskPriceKolKarshenas.Text & vbCrLf
+                        "كميسيون ثابت:" & Me.UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & Me.UltraMskPriceKolKarshenas.Text & vbCrLf
 
                     ' Extra expert commission controls appear in the summary only when AllowUC is
                     ' set.
@@ -117,7 +117,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                             TxtDesAll.Text += "نرخ كميسيون كارشناس:" & UcKarshenasCalcNow.txtNerkhKarshenas.Text & _
                                         Seperator.SeperatorForTafsilyGroup & "مبلغ كميسيون:" & UcKarshenasCalcNow.UltraMskPriceNerkhKarshenas.Text & _
                                         Seperator.SeperatorForTafsilyGroup & "كميسيون ثابت:" & UcKarshenasCalcNow.UltraMskSabetKarshenas.Text & _
-                                         "كل كميسيون كارشناس:" & UcKarshenasCalcNow.UltraMskPriceKolKarshenas.Text & _
+                                        Seperator.SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & UcKarshenasCalcNow.UltraMskPriceKolKarshenas.Text & _
                                         vbCrLf
 
                         End If
@@ -445,7 +445,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
 
             End If
         Catch ex As Exception
-
+            DialogDescription.Show.InfoMsgBox(ex.Message)
         End Try
 
     End Sub
