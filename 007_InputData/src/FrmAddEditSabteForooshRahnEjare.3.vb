@@ -56,10 +56,14 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             ' LoadData runs before the panels are built so the seller and buyer total fields
             ' handed to ExecAllUc already hold the stored totals rather than the zeros ClearData
             ' left.
-            LoadData(GetSetProperties)
+            If LoadData(GetSetProperties).Result = False Then
+                ClearData()
+                ClearTag()
+                Exit Sub
+            End If
             ResultBack = LoadAllUc(GetSetProperties)
 
-            If ResultBack.Result And ResultBack.ResultError = False Then
+            If ResultBack.Result And ResultBack.ResultError = False AndAlso TypeOf ResultBack.Obj Is Collection(Of PublicSVKarshenasCalc) Then
                 Dim Arr As Collection(Of PublicSVKarshenasCalc) = ResultBack.Obj
                 ResultBack = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, _
                                  GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Arr, ConnStr)
