@@ -87,12 +87,12 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
 
             Dim i As Integer = 2
 
-            ' The totals start from the first appraiser's field text whether or not its check
-            ' boxes are set, then add each extra appraiser. For example, 1,000,000 in the field
+            ' The totals start from the first appraiser's field text when its check box is set,
+            ' or from 0 otherwise, then add each extra appraiser. For example, 1,000,000 in the field
             ' plus items of 500,000 and 250,000 gives @SumAllPriceNerkhKarshenas 1,750,000. Empty
-            ' text fails the implicit Decimal conversion and ends in the Catch.
-            Dim PriceSabtKarshenas As Decimal = UltraMskPriceNerkhKarshenas.Text
-            Dim PriceSabetKarshenas As Decimal = UltraMskSabetKarshenas.Text
+            ' text under a set check box fails the Decimal conversion and ends in the Catch.
+            Dim PriceSabtKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim PriceSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
 
             ' The loop numbers extra appraisers from 2 because the first appraiser goes in the
             ' unsuffixed @IdKarshenas, @IdNerkhKarshenas and price parameters. Each item adds
