@@ -25,6 +25,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             sh.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             sh.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             sh.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            sh.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
 
             sh.Kharidar.Id = sv2.Id
             sh.Kharidar.Name = sv2.Name
@@ -34,6 +35,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             sh.Kharidar.TelNumber1 = sv2.TelNumber1
             sh.Kharidar.TelNumber2 = sv2.TelNumber2
             sh.Kharidar.FaxNumber = sv2.FaxNumber
+            sh.Kharidar.Mobil = sv2.Mobil
 
             sh.Karshenas.Id = sv3.Id
             sh.Karshenas.Name = sv3.Name
@@ -224,7 +226,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
 
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
