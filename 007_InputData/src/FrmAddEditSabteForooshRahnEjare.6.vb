@@ -83,12 +83,13 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             ' @IdKarshenas2, @IdKarshenas3 and so on, and the stored procedure must declare every
             ' name sent here.
             Dim Cnt As Integer = 2
-            ' The totals start from the form's own expert amounts, and each extra expert is added
+            ' The totals start from the form's own expert amounts when their check boxes are
+            ' ticked, and from 0 otherwise, and each extra expert is added
             ' in the loop. For example, a form rate of 100 with extra experts at 50 and 30 sends
-            ' 180 in @SumAllPriceNerkhKarshenas. Empty or non-numeric text fails this conversion
-            ' inside the Try and ends in the error box.
-            Dim PriceKarshenas As Decimal = UltraMskPriceNerkhKarshenas.Text
-            Dim PriceSabetKarshenas As Decimal = UltraMskSabetKarshenas.Text
+            ' 180 in @SumAllPriceNerkhKarshenas. Empty or non-numeric text in a ticked box fails
+            ' this conversion inside the Try and ends in the error box.
+            Dim PriceKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim PriceSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
 
             For Each Sv As PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 SqlCmd.Parameters.Add("@IdKarshenas" & Cnt, SqlDbType.Decimal).Value = Sv.IdKarshenas
