@@ -82,12 +82,16 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         If ObjReturnCollection.Result = True And ObjReturnCollection.ResultError = False Then
             Dim Collection As ObjectModel.Collection(Of SaveItem.PublicSVKarshenasCalc) = ObjReturnCollection.Obj
             If DialogDescription.Show.QuestionMsgBox("آيا ميخواهيد اطلاعات را ثبت نماييد؟", False) = Windows.Forms.DialogResult.OK Then
-                ' If the closing date cannot be read, User stays empty, and every non-empty date
-                ' then passes the checks below.
+                ' If the closing date cannot be read because of a database error, nothing is
+                ' saved.
                 Dim ObjResultFindUserEditor As ResultBack.PublicResultBackProfessional = New FindItem().FindUserEditorForDateGhati(ConnStr)
                 Dim User As String = ""
                 If ObjResultFindUserEditor.Result = True And ObjResultFindUserEditor.ResultError = False Then
                     User = ObjResultFindUserEditor.Obj.DateGhati
+                End If
+                If ObjResultFindUserEditor.ResultError = True Then
+                    DialogDescription.Show.ErrorMsgBox("", False, "بروز خطا در هنگام دريافت تاريخ قطعي از بانك اطلاعاتي. مجددا تلاش نماييد.")
+                    Exit Sub
                 End If
                 If GetSetFormMode = FormMode.NewMode Then 'حالت جدید
                     ' Dates are compared as strings. The record date must be strictly after the
@@ -230,10 +234,10 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     Private Sub BtnNerkhForoshande_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnNerkhForoshande.Click
         ClickBtnNerkhForoshande()
 
-        ' The seller total is the rate fee plus the fixed fee. Unlike the rent-fee button, this
-        ' sum leaves out the rent fee. It runs even when the dialog was cancelled, using whatever
+        ' The seller total is the rate fee plus the fixed fee. As with the rent-fee button, this
+        ' sum includes the rent fee. It runs even when the dialog was cancelled, using whatever
         ' the boxes already hold.
-        UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
+        UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text) + Convert.ToDecimal(UltraMskPriceNerkhForoshandeEjare.Text)
         If txtNerkhForoshande.Tag IsNot Nothing Then
             Me.SelectNextControl(CType(sender, Windows.Forms.Control), True, True, True, True)
         End If
@@ -274,6 +278,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             Dim TotalNerkh As Decimal = 0
             Dim Find As Boolean = False
             Dim NerkhSaveItem As New SaveItem.PublicNerkhSaveItem
+            Dim NerkhMatch As SaveItem.PublicNerkhSaveItem = Nothing
             ' This loop only leaves NerkhSaveItem holding the last row of the table; nothing is
             ' summed here.
             For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
@@ -293,6 +298,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                         ' 100 to 200 at rate 3 with a price of 150 adds (150 - 100) * 3 / 100 =
                         ' 1.5.
                         TotalNerkh = TotalNerkh + (((Price - NerkhSaveItem.PriceAz) * Convert.ToDecimal(NerkhSaveItem.Name)) / 100)
+                        If NerkhMatch Is Nothing Then NerkhMatch = NerkhSaveItem
                         Find = True
                     Else
                         ' A band lying wholly below the price adds its own commission, PriceNerkh,
@@ -303,18 +309,20 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                     End If
                 End If
             Next
-            ' After the loop NerkhSaveItem is the last row of the table, not the band the price
-            ' fell in, so that row's name and object are what get stored.
+            ' The band the price fell in is what gets stored, or the last row of the table when
+            ' none did.
+            If NerkhMatch IsNot Nothing Then NerkhSaveItem = NerkhMatch
             Me.txtNerkhForoshande.Text = NerkhSaveItem.Name 'نام نرخ فروشنده ثبت میشود 
             Me.UltraMskPriceNerkhForoshande.Text = TotalNerkh 'کارمزد نرخ فروشنده ثبت میشود 
             Me.txtNerkhForoshande.Tag = NerkhSaveItem 'ابجکت نرخ شناسه فروشنده ثبت میشود
+            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text) + Convert.ToDecimal(UltraMskPriceNerkhForoshandeEjare.Text)
 
             If Me.txtNerkhKarshenas.Tag IsNot Nothing Then
                 ' The appraiser fee is its rate percent of the seller and buyer totals added
                 ' together. Rate 10 with totals 1,000,000 and 500,000 gives 150,000.
                 UltraMskPriceNerkhKarshenas.Text = (Convert.ToDecimal(Me.txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text))) / 100
-                ' This runs before the caller refreshes UltraMskPriceKolForoshande, so it uses the
-                ' seller total as it stood before this pick.
+                ' UltraMskPriceKolForoshande is refreshed just above, so this uses the seller
+                ' total from this pick.
                 UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
             End If
             If Find = False Then
@@ -353,6 +361,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             Dim TotalNerkh As Decimal = 0
             Dim Find As Boolean = False
             Dim NerkhSaveItem As New SaveItem.PublicNerkhSaveItem
+            Dim NerkhMatch As SaveItem.PublicNerkhSaveItem = Nothing
             For I As Integer = 0 To ArrayOfListViewKharidar.Count - 1
                 NerkhSaveItem = ArrayOfListViewKharidar.Item(I)
             Next
@@ -365,6 +374,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                 If Price >= NerkhSaveItem.PriceAz Then
                     If Price <= NerkhSaveItem.PriceTa Then
                         TotalNerkh = TotalNerkh + (((Price - NerkhSaveItem.PriceAz) * Convert.ToDecimal(NerkhSaveItem.Name)) / 100)
+                        If NerkhMatch Is Nothing Then NerkhMatch = NerkhSaveItem
                         Find = True
                     Else
                         TotalNerkh = TotalNerkh + NerkhSaveItem.PriceNerkh
@@ -372,9 +382,11 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                     End If
                 End If
             Next
+            If NerkhMatch IsNot Nothing Then NerkhSaveItem = NerkhMatch
             Me.txtNerkhKharidar.Text = NerkhSaveItem.Name 'نام نرخ خریدار ثبت میشود 
             Me.UltraMskPriceNerkhKharidar.Text = TotalNerkh 'کارمزد نرخ خریدار ثبت میشود 
             Me.txtNerkhKharidar.Tag = NerkhSaveItem 'ابجکت نرخ شناسه خریدار ثبت میشود
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text) + Convert.ToDecimal(UltraMskPriceNerkhKharidarEjare.Text)
 
             If Me.txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = (Convert.ToDecimal(Me.txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text))) / 100
@@ -389,7 +401,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     Private Sub BtnNerkhKharidar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnNerkhKharidar.Click
         ClickBtnNerkhKharidar()
 
-        UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
+        UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text) + Convert.ToDecimal(UltraMskPriceNerkhKharidarEjare.Text)
         If txtNerkhKharidar.Tag IsNot Nothing Then
             Me.SelectNextControl(CType(sender, Windows.Forms.Control), True, True, True, True)
         End If
