@@ -123,7 +123,8 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
 
         If Frm.Tag IsNot Nothing Then
 
-            Dim tl As Decimal = CDec(UltraMskPriceKolKarshenas.Text)
+            Dim tl As Decimal
+            Decimal.TryParse(UltraMskPriceKolKarshenas.Text, tl)
             Dim Lst As Windows.Forms.ListView.SelectedListViewItemCollection = Frm.Tag
             If Lst.Count > 0 Then
                 Dim SV = CType(Lst(0).Tag, RequireClass.SaveItem.PublicNerkhKarshenasSaveItem)
@@ -205,7 +206,11 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         ClickBtnKarshenas()
     End Sub
     Private Sub txtNerkhKarshenas_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
-        ClickBtnNerkhKarshenas()
+        e.Handled = True
+        Try
+            BtnNerkhkarshenas_Click(sender, System.EventArgs.Empty)
+        Catch ex As Exception
+        End Try
 
     End Sub
 
@@ -312,15 +317,15 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
                                   & "مبلغ كميسيون رهن:" & UltraMskPriceNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup _
                                   & "نرخ كميسيون اجاره:" & txtNerkhForoshandeEjare.Text & Seperator.SeperatorForTafsilyGroup _
                                   & "مبلغ كميسيون اجاره:" & UltraMskPriceNerkhForoshandeEjare.Text & Seperator.SeperatorForTafsilyGroup _
-                                  & "كميسيون ثابت:" & UltraMskSabetForooshande.Text & "كل كميسيون مالك:" & UltraMskPriceKolForoshande.Text & vbCrLf _
+                                  & "كميسيون ثابت:" & UltraMskSabetForooshande.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون مالك:" & UltraMskPriceKolForoshande.Text & vbCrLf _
                                   & "نرخ كميسيون رهن مستاجر:" & txtNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                   & "مبلغ كميسيون رهن:" & UltraMskPriceNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                   & "نرخ كميسيون اجاره:" & txtNerkhKharidarEjare.Text & Seperator.SeperatorForTafsilyGroup _
                                 & "مبلغ كميسيون اجاره:" & UltraMskPriceNerkhKharidarEjare.Text & Seperator.SeperatorForTafsilyGroup _
-                                & "كميسيون ثابت:" & UltraMskSabetKharidar.Text & "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & vbCrLf _
+                                & "كميسيون ثابت:" & UltraMskSabetKharidar.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & vbCrLf _
                                 & "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                 & "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
-                                & "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & vbCrLf
+                                & "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & vbCrLf
 
                     ' Extra appraisers are appended one line each, and only those whose AllowUC is
                     ' set.
@@ -330,7 +335,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
 
                                 .Text &= "نرخ كميسيون كارشناس:" & Tmpc.txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                                       & "مبلغ كميسيون:" & Tmpc.UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
-                                                      & "كميسيون ثابت:" & Tmpc.UltraMskSabetKarshenas.Text & "كل كميسيون كارشناس:" & Tmpc.UltraMskPriceKolKarshenas.Text & vbCrLf
+                                                      & "كميسيون ثابت:" & Tmpc.UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & Tmpc.UltraMskPriceKolKarshenas.Text & vbCrLf
 
                             End With
                         End If
@@ -446,9 +451,9 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         Else
             UltraMskSabetForooshande.Enabled = False
             UltraMskSabetForooshande.Text = 0
-            ' Owner total here is the rate amount plus the fixed amount. It has to be updated
-            ' before the appraiser amount, which is computed from it.
-            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
+            ' Owner total here is the rate amount plus the fixed amount plus the rent rate amount.
+            ' It has to be updated before the appraiser amount, which is computed from it.
+            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text) + Convert.ToDecimal(UltraMskPriceNerkhForoshandeEjare.Text)
 
             ' The appraiser amount depends on both parties' totals, so it is refreshed only when
             ' an appraiser rate is set. Then the appraiser total is rebuilt from that amount.
@@ -478,7 +483,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             ' A Nothing Tag marks "no rate chosen" for the rest of the form.
             txtNerkhForoshande.Tag = Nothing
             ArrayOfListViewForoshande.Clear()
-            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
+            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text) + Convert.ToDecimal(UltraMskPriceNerkhForoshandeEjare.Text)
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text)) / 100
                 UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
@@ -503,9 +508,9 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
             txtNerkhKharidar.Text = ""
             txtNerkhKharidar.Tag = Nothing
             ArrayOfListViewKharidar.Clear()
-            ' Tenant total here is rebuilt from the mortgage rate amount and the fixed amount
-            ' only.
-            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
+            ' Tenant total here is rebuilt from the mortgage rate amount, the fixed amount and the
+            ' rent rate amount.
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text) + Convert.ToDecimal(UltraMskPriceNerkhKharidarEjare.Text)
 
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text)) / 100
@@ -526,7 +531,7 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
         Else
             UltraMskSabetKharidar.Enabled = False
             UltraMskSabetKharidar.Text = 0
-            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text) + Convert.ToDecimal(UltraMskPriceNerkhKharidarEjare.Text)
 
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text)) / 100
