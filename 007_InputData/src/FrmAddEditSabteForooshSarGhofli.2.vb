@@ -91,19 +91,19 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             ' In edit mode the title shows the row number, and the fields are filled from
             ' GetSetProperties, which must already be set.
             Me.Text = "ويرايش اطلاعات ثبت فروش سرقفلي مربوط به رديف " & Radif
-            LoadData(GetSetProperties)
+            Dim ResultLoad As RequireClass.ResultBack.PublicResultBack = LoadData(GetSetProperties)
             Dim RetResu As RequireClass.ResultBack.PublicResultBackProfessional = LoadAllUc(GetSetProperties)
             Dim ArrOfSVKarshenasCalc As Collections.ObjectModel.Collection(Of PublicSVKarshenasCalc)
             ' If the saved calculator values cannot be read, the calculators are still built, just
             ' without previous values, so the form stays usable.
-            If RetResu.Result = True And RetResu.ResultError = False Then
+            If RetResu.Result = True And RetResu.ResultError = False AndAlso TypeOf RetResu.Obj Is Collections.ObjectModel.Collection(Of PublicSVKarshenasCalc) Then
                 ArrOfSVKarshenasCalc = CType(RetResu.Obj, Collections.ObjectModel.Collection(Of PublicSVKarshenasCalc))
                 RetResu = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, ArrOfSVKarshenasCalc, ConnStr)
             Else
                 RetResu = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Nothing, ConnStr)
 
             End If
-            If RetResu.Result And RetResu.ResultError = False Then
+            If RetResu.Result And RetResu.ResultError = False And ResultLoad.Result Then
                 ArrOfUcKarshenasCalc = CType(RetResu.Obj, Collections.ObjectModel.Collection(Of UcKarshenasCalc))
                 ' The editing user is only recorded once the calculators were built successfully.
                 UpdateUserEditorForSabteSarGhofli(CStr(GetSetProperties.Id), GetSetUserName)
