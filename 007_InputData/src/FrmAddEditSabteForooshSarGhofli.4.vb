@@ -65,11 +65,11 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             ' the procedure must declare each of them.
             Dim K As Integer = 2
 
-            ' The totals start from the main appraiser's boxes, whatever the check boxes say. The
-            ' loop then adds each extra appraiser, so 100 + 20 + 30 gives 150. CDec throws on
-            ' empty text.
-            Dim SumAllPriceNerkhKarshenas As Decimal = CDec(UltraMskPriceNerkhKarshenas.Text)
-            Dim SumAllPriceNerkhSabetKarshenas As Decimal = CDec(UltraMskSabetKarshenas.Text)
+            ' The totals start from the main appraiser's boxes when their check boxes are on, else
+            ' from 0. The loop then adds each extra appraiser, so 100 + 20 + 30 gives 150. CDec
+            ' throws on empty text.
+            Dim SumAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim SumAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
 
             For Each item As RequireClass.SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 Cmd.Parameters.Add("@IdKarshenas" & K, SqlDbType.Decimal).Value = item.IdKarshenas
