@@ -21,6 +21,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             MyItem.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             MyItem.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             MyItem.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            MyItem.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
             MyItem.Foroshande.Address = Sv1.Address
 
 
@@ -32,6 +33,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             MyItem.Kharidar.TelNumber1 = Sv2.TelNumber1
             MyItem.Kharidar.TelNumber2 = Sv2.TelNumber2
             MyItem.Kharidar.FaxNumber = Sv2.FaxNumber
+            MyItem.Kharidar.Mobil = Sv2.Mobil
 
             MyItem.Karshenas.Id = Sv3.Id
             MyItem.Karshenas.Name = Sv3.Name
@@ -174,7 +176,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
