@@ -61,11 +61,12 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             ' @IdNerkhKarshenas and price parameters. Each collection item adds a numbered set, so
             ' three items produce suffixes 2, 3 and 4.
             Dim indexNob As Integer = 2
-            ' The totals start from the first appraiser's amounts in the masked boxes, then add
-            ' each item's amounts. For example, 100 plus items of 50 and 30 gives 180. Text that
-            ' is not a number throws here, and the Catch below reports it.
-            Dim SumAllPriceNerkhKarshenas As Decimal = UltraMskPriceNerkhKarshenas.Text
-            Dim SumAllPriceNerkhSabetKarshenas As Decimal = UltraMskSabetKarshenas.Text
+            ' The totals start from the first appraiser's amounts in the masked boxes whose check
+            ' boxes are ticked (0 otherwise), then add each item's amounts. For example, 100 plus
+            ' items of 50 and 30 gives 180. Text in a ticked box that is not a number throws here,
+            ' and the Catch below reports it.
+            Dim SumAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim SumAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
 
             For Each item As SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 CmdAddEdit.Parameters.Add("@IdKarshenas" & indexNob, SqlDbType.Decimal).Value = item.IdKarshenas
