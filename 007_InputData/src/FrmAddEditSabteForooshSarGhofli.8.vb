@@ -248,14 +248,15 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             ' Tiered commission. Each tier at or below the amount either adds its part up to the
             ' amount, or adds its PriceNerkh when the amount passes it. For example, take tiers
             ' 0–100 at rate 2 with PriceNerkh 2, then 100–500 at rate 1. An amount of 300 gives
-            ' 2 + (300-100)*1/100 = 4. An amount that sits on a shared boundary takes the
-            ' in-range branch in both tiers, and the upper tier adds 0.
+            ' 2 + (300-100)*1/100 = 4. An amount that sits on a shared boundary counts in the
+            ' lower tier, where the loop stops.
             For I As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                 ValueSV = CType(ArrayOfListViewForoshande(I), SaveItem.PublicNerkhSaveItem)
                 If Mablagh >= ValueSV.PriceAz Then
                     If Mablagh <= ValueSV.PriceTa Then
                         MablaghHastPasAzAnjamKole += ((Mablagh - ValueSV.PriceAz) * Convert.ToDecimal(ValueSV.Name)) / 100
                         Exists = True
+                        Exit For
                     Else
                         MablaghHastPasAzAnjamKole += ValueSV.PriceNerkh
                         Exists = True
@@ -264,11 +265,12 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
 
                 End If
             Next
-            ' After the loop ValueSV is always the last tier of the group, so that tier's rate is
-            ' shown and its record is kept in the tag.
+            ' After the loop ValueSV is the tier holding the amount (the last tier when none does),
+            ' so that tier's rate is shown and its record is kept in the tag.
             txtNerkhForoshande.Text = CStr(ValueSV.Name)
             UltraMskPriceNerkhForoshande.Text = MablaghHastPasAzAnjamKole
             txtNerkhForoshande.Tag = ValueSV
+            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 ' The expert commission is a percentage of the seller and buyer totals combined,
                 ' so it is refreshed here whenever one side changes. For example, rate 10 on 4 + 6
@@ -330,6 +332,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                     If Mablagh <= ValueSV.PriceTa Then
                         MablaghHastPasAzAnjamKole += ((Mablagh - ValueSV.PriceAz) * Convert.ToDecimal(ValueSV.Name)) / 100
                         Exists = True
+                        Exit For
                     Else
                         MablaghHastPasAzAnjamKole += ValueSV.PriceNerkh
                         Exists = True
@@ -341,6 +344,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             txtNerkhKharidar.Text = CStr(ValueSV.Name)
             UltraMskPriceNerkhKharidar.Text = MablaghHastPasAzAnjamKole
             txtNerkhKharidar.Tag = ValueSV
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = (Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text))) / 100
                 UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
@@ -464,15 +468,18 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
     ''' </summary>
     Private Sub txtNerkhForoshande_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhForoshande.KeyPress
         ClickBtnNerkhForoshande()
+        UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
     End Sub
     Private Sub txtNerkhKharidar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKharidar.KeyPress
         ClickBtnNerkhKharidar()
+        UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
     End Sub
     Private Sub txtKarshenas_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtKarshenas.KeyPress
         ClickBtnKarshenas()
     End Sub
     Private Sub txtNerkhKarshenas_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
         ClickBtnNerkhKarshenas()
+        UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
     End Sub
 
     Private Sub txtDesc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDesc.KeyPress
