@@ -88,7 +88,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                                     "آدرس مالك:" & TxtAddressForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
                                     "تلفن:" & TxtForoshandePhone.Text & Seperator.SeperatorForTafsilyGroup & _
                                     "موبايل:" & txtForoshandeMobil.Text & Seperator.SeperatorForTafsilyGroup & _
-                                    "فاكس:" & vbNewLine & vbNewLine & _
+                                    "فاكس:" & txtForoshandeFax.Text & vbNewLine & vbNewLine & _
                                     "نام خريدار:" & txtKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                                     "آدرس خريدار:" & TxtAddressKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                                     "تلفن:" & TxtKharidarPhone.Text & Seperator.SeperatorForTafsilyGroup & _
@@ -100,15 +100,15 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                                      "توضيحات:" & txtDesc.Text & vbNewLine & vbNewLine & _
                                      "نرخ كميسيون فروشنده:" & txtNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetForooshande.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetForooshande.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & vbNewLine & _
                                      "نرخ كميسيون خريدار:" & txtNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetKharidar.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetKharidar.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & vbNewLine & _
                                       "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                                      "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & vbNewLine
 
                     ' Each additional appraiser control adds a line only when its AllowUC flag is
@@ -117,7 +117,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
                         If itm.AllowUC Then
                             TxtDesAll.Text &= "نرخ كميسيون كارشناس:" & itm.txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                                "مبلغ كميسيون:" & itm.UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
-                               "كميسيون ثابت:" & itm.UltraMskSabetKarshenas.Text & _
+                               "كميسيون ثابت:" & itm.UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup & _
                                "كل كميسيون كارشناس:" & itm.UltraMskPriceKolKarshenas.Text & vbNewLine
                         End If
 
@@ -470,7 +470,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
 
         Catch ex As Exception
-
+            DialogDescription.Show.InfoMsgBox(ex.Message)
         End Try
     End Sub
 
