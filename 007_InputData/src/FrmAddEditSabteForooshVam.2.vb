@@ -107,18 +107,18 @@ Partial Public Class FrmAddEditSabteForooshVam
         Else
             ' Radif is only used in the caption; the record itself comes from GetSetProperties.
             Text = "ويرايش اطلاعات ثبت فروش وام مربوط به رديف " & Radif
-            LoadData(GetSetProperties)
+            Dim StatusLoad As PublicResultBack = LoadData(GetSetProperties)
             ' If reading the saved fee values fails, the panels are still built (with Nothing)
             ' rather than the form aborting.
             Dim StatusResultFill As PublicResultBackProfessional = LoadAllUc(GetSetProperties)
             Dim StatusResult As PublicResultBackProfessional
-            If StatusResultFill.Result And Not StatusResultFill.ResultError Then
+            If StatusResultFill.Result And Not StatusResultFill.ResultError AndAlso TypeOf StatusResultFill.Obj Is Collection(Of PublicSVKarshenasCalc) Then
                 Dim MyLStSabtVam As Collection(Of PublicSVKarshenasCalc) = StatusResultFill.Obj
                 StatusResult = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, MyLStSabtVam, ConnStr)
             Else
                 StatusResult = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Nothing, ConnStr)
             End If
-            If StatusResult.Result And Not StatusResult.ResultError Then
+            If StatusResult.Result And Not StatusResult.ResultError And StatusLoad.Result Then
                 ArrOfUcKarshenasCalc = StatusResult.Obj
                 BtnNext.Enabled = True
                 ' The editing user is recorded only once the panels are built, so a failed load
