@@ -77,11 +77,11 @@ Partial Public Class FrmAddEditSabteForooshVam
             ' @IdKarshenas2, @IdKarshenas3 and so on. These names must match what UpdateSabteVam
             ' declares.
             Dim Index As Integer = 2
-            ' The totals start from the first expert's text boxes whether or not its checkboxes
-            ' are ticked. Text that is not a number, including empty text, throws here and ends in
-            ' the Catch.
-            Dim PriceNerkhKarshenas As Decimal = CType(UltraMskPriceNerkhKarshenas.Text, Decimal)
-            Dim PriceNerkhSabetKarshenas As Decimal = CType(UltraMskSabetKarshenas.Text, Decimal)
+            ' The totals start from the first expert's text boxes when its checkboxes are ticked,
+            ' and from 0 otherwise. Text that is not a number, including empty text, throws here
+            ' for a ticked box and ends in the Catch.
+            Dim PriceNerkhKarshenas As Decimal = If(Me.CheckKarshenasNerkh.Checked, CType(UltraMskPriceNerkhKarshenas.Text, Decimal), 0D)
+            Dim PriceNerkhSabetKarshenas As Decimal = If(Me.CheckKarshenasSabet.Checked, CType(UltraMskSabetKarshenas.Text, Decimal), 0D)
             For Each vr As RequireClass.SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
 
 
