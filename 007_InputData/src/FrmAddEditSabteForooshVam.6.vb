@@ -76,11 +76,11 @@ Partial Public Class FrmAddEditSabteForooshVam
             ' from 2. With three extra appraisers the names end in 2, 3 and 4, and the procedure
             ' must declare every suffix that can be sent.
             Dim j As Integer = 2
-            ' The totals start from the main appraiser's field text and then add each extra
-            ' appraiser. For example, 100 plus extras of 50 and 30 gives 180. An empty field
-            ' cannot convert to Decimal and fails into the Catch.
-            Dim SUMAllPriceNerkhKarshenas As Decimal = UltraMskPriceNerkhKarshenas.Text
-            Dim SUMAllPriceNerkhSabetKarshenas As Decimal = UltraMskSabetKarshenas.Text
+            ' The totals start from the main appraiser's amounts as sent, 0 when the box is
+            ' unchecked, and then add each extra appraiser. For example, 100 plus extras of 50
+            ' and 30 gives 180. An empty field fails into the Catch only when its box is checked.
+            Dim SUMAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, Convert.ToDecimal(Trim(UltraMskPriceNerkhKarshenas.Text)), 0D)
+            Dim SUMAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, Convert.ToDecimal(Trim(UltraMskSabetKarshenas.Text)), 0D)
 
             For Each sv04 As PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
 
