@@ -34,6 +34,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             SaveItem.Foroshande.Persons.Address = Sv1.Persons.Address
             SaveItem.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             SaveItem.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
+            SaveItem.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
             SaveItem.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
 
             SaveItem.Foroshande.PriceVam = Sv1.PriceVam
@@ -46,6 +47,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             SaveItem.Kharidar.Address = Sv2.Address
             SaveItem.Kharidar.TelNumber1 = Sv2.TelNumber1
             SaveItem.Kharidar.TelNumber2 = Sv2.TelNumber2
+            SaveItem.Kharidar.Mobil = Sv2.Mobil
             SaveItem.Kharidar.FaxNumber = Sv2.FaxNumber
 
 
