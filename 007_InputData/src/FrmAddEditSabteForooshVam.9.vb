@@ -85,7 +85,7 @@ Partial Public Class FrmAddEditSabteForooshVam
                                      & "آدرس مالك:" & TxtAddressForoshande.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "تلفن:" & TxtForoshandePhone.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "موبايل:" & txtForoshandeMobil.Text & Seperator.SeperatorForTafsilyGroup _
-                                     & "فاكس:" & vbNewLine & vbNewLine _
+                                     & "فاكس:" & txtForoshandeFax.Text & vbNewLine & vbNewLine _
                                      & "نام خريدار:" & txtKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "آدرس خريدار:" & TxtAddressKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "تلفن:" & TxtKharidarPhone.Text & Seperator.SeperatorForTafsilyGroup _
@@ -97,22 +97,22 @@ Partial Public Class FrmAddEditSabteForooshVam
                                      & "توضيحات:" & txtDesc.Text & vbNewLine & vbNewLine _
                                      & "نرخ كميسيون فروشنده:" & txtNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "مبلغ نرخ كميسيون:" & UltraMskPriceNerkhForoshande.Text & Seperator.SeperatorForTafsilyGroup _
-                                     & "كميسيون ثابت:" & UltraMskSabetForooshande.Text _
+                                     & "كميسيون ثابت:" & UltraMskSabetForooshande.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & vbNewLine _
                                      & "نرخ كميسيون خريدار:" & txtNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "مبلغ نرخ كميسيون:" & UltraMskPriceNerkhKharidar.Text & Seperator.SeperatorForTafsilyGroup _
-                                     & "كميسيون ثابت:" & UltraMskSabetKharidar.Text _
+                                     & "كميسيون ثابت:" & UltraMskSabetKharidar.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & vbNewLine _
                                      & "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
-                                     & "كميسيون ثابت:" & UltraMskSabetKarshenas.Text _
+                                     & "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                      & "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & vbNewLine
                     ' Each extra expert row adds its own commission line only when AllowUC is set.
                     For Each VARIABLE In ArrOfUcKarshenasCalc
                         If VARIABLE.AllowUC Then
                             TxtDesAll.Text = TxtDesAll.Text & "نرخ كميسيون كارشناس:" & VARIABLE.txtNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                          & "مبلغ كميسيون:" & VARIABLE.UltraMskPriceNerkhKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
-                                         & "كميسيون ثابت:" & VARIABLE.UltraMskSabetKarshenas.Text _
+                                         & "كميسيون ثابت:" & VARIABLE.UltraMskSabetKarshenas.Text & Seperator.SeperatorForTafsilyGroup _
                                          & "كل كميسيون كارشناس:" & VARIABLE.UltraMskPriceKolKarshenas.Text & vbNewLine
                         End If
                     Next
@@ -438,7 +438,7 @@ Partial Public Class FrmAddEditSabteForooshVam
 
             End If
         Catch ex As Exception
-
+            DialogDescription.Show.InfoMsgBox(ex.Message)
         End Try
 
     End Sub
