@@ -103,7 +103,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
             End If
         Else
             Dim PrResulUcKarshs As RequireClass.ResultBack.PublicResultBackProfessional
-            LoadData(GetSetProperties)
+            Dim PrResulLoad As RequireClass.ResultBack.PublicResultBack
+            PrResulLoad = LoadData(GetSetProperties)
             ' The stored calculation rows are read separately from the record fields that LoadData
             ' fills.
             PrResulUcKarshs = LoadAllUc(GetSetProperties)
@@ -117,7 +118,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             Else
                 PrResulUcKarshs = UcKarshenasCalc.ExecAllUc(UltraGroupBoxKarshenas, GetSetUserName, GetSetNewSalId, UltraMskPriceKolForoshande, UltraMskPriceKolKharidar, Nothing, ConnStr)
             End If
-            If PrResulUcKarshs.Result = True And PrResulUcKarshs.ResultError = False Then
+            If PrResulUcKarshs.Result = True And PrResulUcKarshs.ResultError = False AndAlso PrResulLoad.Result = True Then
                 ArrOfUcKarshenasCalc = CType(PrResulUcKarshs.Obj, Collection(Of UcKarshenasCalc))
                 ' The editing user is recorded only after the panels were built without error.
                 UpdateUserEditorForSabtePishForoosh(GetSetProperties.Id, GetSetUserName)
@@ -133,7 +134,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
 
     ''' <summary>
     ''' Reads the record's row by Id and converts its first row into saved calculation items. When
-    ''' no row matches, the query result is returned as it came from FillDtVIEW_SabtePishForoosh.
+    ''' no row matches, the query result from FillDtVIEW_SabtePishForoosh is returned with Result set to False.
     ''' </summary>
     Public Function LoadAllUc(ByVal LdI As RequireClass.SaveItem.PublicSabtePishForooshSaveItem) As RequireClass.ResultBack.PublicResultBackProfessional
         Dim PrResul As RequireClass.ResultBack.PublicResultBackProfessional
@@ -144,6 +145,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
             Dim Dt As DataTable = CType(PrResul.Obj, DataTable)
             If Dt.Rows.Count > 0 Then
                 PrResul = RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
+            Else
+                PrResul.Result = False
             End If
         End If
         Return PrResul
