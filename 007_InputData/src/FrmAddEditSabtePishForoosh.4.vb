@@ -79,12 +79,12 @@ Partial Public Class FrmAddEditSabtePishForoosh
             ' parameters. The first extra appraiser gets @IdKarshenas2, the next @IdKarshenas3,
             ' and so on.
             Dim I As Integer = 2
-            ' The totals start from the main appraiser's fields whether or not their check boxes
-            ' are ticked. For example, main rate 1000 plus extra appraisers at 200 and 300 gives
-            ' 1500. CDec throws on empty or non-numeric text, and the Catch then reports the
-            ' failure and returns False.
-            Dim SumAllPriceNerkhKarshenas As Decimal = CDec(UltraMskPriceNerkhKarshenas.Text)
-            Dim SumAllPriceNerkhSabetKarshenas As Decimal = CDec(UltraMskSabetKarshenas.Text)
+            ' The totals start from the main appraiser's fields when their check boxes are
+            ' ticked, and from zero otherwise. For example, main rate 1000 plus extra appraisers
+            ' at 200 and 300 gives 1500. CDec throws on empty or non-numeric text in a ticked
+            ' field, and the Catch then reports the failure and returns False.
+            Dim SumAllPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim SumAllPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
             ' With an empty collection no numbered parameters are added, and the totals equal the
             ' main appraiser's fields.
             For Each ThisItem In ArrOfSVKarshenasCalc2
