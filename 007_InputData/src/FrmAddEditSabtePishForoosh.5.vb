@@ -25,6 +25,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             SabtePishForooshSave.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             SabtePishForooshSave.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             SabtePishForooshSave.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            SabtePishForooshSave.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
             SabtePishForooshSave.Kharidar.Id = Sv2.Id
             SabtePishForooshSave.Kharidar.Name = Sv2.Name
             SabtePishForooshSave.Kharidar.Family = Sv2.Family
@@ -33,6 +34,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             SabtePishForooshSave.Kharidar.TelNumber1 = Sv2.TelNumber1
             SabtePishForooshSave.Kharidar.TelNumber2 = Sv2.TelNumber2
             SabtePishForooshSave.Kharidar.FaxNumber = Sv2.FaxNumber
+            SabtePishForooshSave.Kharidar.Mobil = Sv2.Mobil
             SabtePishForooshSave.Karshenas.Id = Sv3.Id
             SabtePishForooshSave.Karshenas.Name = Sv3.Name
             SabtePishForooshSave.Karshenas.Family = Sv3.Family
@@ -164,7 +166,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             End If
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
     ''' <summary>
