@@ -71,11 +71,11 @@ Partial Public Class FrmAddEditSabtePishForoosh
             ' The main appraiser uses the unsuffixed parameters, so extra appraisers are numbered
             ' from 2. Two extras give @IdKarshenas2 and @IdKarshenas3.
             Dim count As Integer = 2
-            ' The totals start from the main appraiser's boxes whatever the check boxes say. Boxes
-            ' of 1,000,000 plus extras of 500,000 and 250,000 give 1,750,000. CDec fails on empty
-            ' or non-numeric text, which ends in the Catch.
-            Dim SumPriceNerkhKarshenas As Decimal = CDec(UltraMskPriceNerkhKarshenas.Text)
-            Dim SumPriceNerkhSabetKarshenas As Decimal = CDec(UltraMskSabetKarshenas.Text)
+            ' The totals start from the main appraiser's boxes when their check boxes are ticked,
+            ' and from 0 otherwise. Boxes of 1,000,000 plus extras of 500,000 and 250,000 give
+            ' 1,750,000. CDec fails on empty or non-numeric text in a ticked box, which ends in the Catch.
+            Dim SumPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim SumPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
             For Each SvKarshenas As SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 cmd.Parameters.Add("@IdKarshenas" & count, SqlDbType.Decimal).Value = SvKarshenas.IdKarshenas
                 cmd.Parameters.Add("@IdNerkhKarshenas" & count, SqlDbType.Decimal).Value = SvKarshenas.IdNerkhKarshenas
