@@ -325,8 +325,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             For i As Integer = 0 To ArrayOfListViewForoshande.Count - 1
                 MySaveItem = CType(ArrayOfListViewForoshande(i), PublicNerkhSaveItem)
                 ' At a shared boundary, Price equal to one tier's PriceTa and the next tier's
-                ' PriceAz, both tiers take the inner branch. The upper tier then adds (Price -
-                ' PriceAz) = 0, so the boundary is not counted twice.
+                ' PriceAz, the lower tier takes the inner branch and the loop stops there.
                 If Price >= MySaveItem.PriceAz Then
                     If Price <= MySaveItem.PriceTa Then
                         ' check price from the begining until the end of the group.
@@ -336,16 +335,19 @@ Partial Public Class FrmAddEditSabtePishForoosh
                         TotalPriceAfterCalc = TotalPriceAfterCalc + (((Price - MySaveItem.PriceAz) * Convert.ToDecimal(MySaveItem.Name)) /
                                                                      100)
                         Bool_if_Was_Applied_Any_Nerkh = True
+                        Exit For
                     Else
                         TotalPriceAfterCalc = TotalPriceAfterCalc + MySaveItem.PriceNerkh
                         Bool_if_Was_Applied_Any_Nerkh = True
                     End If
                 End If
             Next
-            ' MySaveItem is the last row after the loop, so the text shows that row's rate and the
-            ' Tag holds that row, whichever tier Price fell in.
+            ' MySaveItem is the tier Price fell in after the loop (the last row when none holds
+            ' it), so the text shows that tier's rate and the Tag holds that row.
             txtNerkhForoshande.Text = MySaveItem.Name
             UltraMskPriceNerkhForoshande.Text = TotalPriceAfterCalc
+            UltraMskPriceKolForoshande.Text =
+                Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
             txtNerkhForoshande.Tag = MySaveItem
             'here if exist any Nerkh of Karshenas will Reset or not apply new calc
             If txtNerkhKarshenas.Tag IsNot Nothing Then
@@ -441,6 +443,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                         TotalPriceAfterCalc = TotalPriceAfterCalc + (((Price - MySaveItem.PriceAz) * Convert.ToDecimal(MySaveItem.Name)) /
                                                                      100)
                         Bool_if_Was_Applied_Any_Nerkh = True
+                        Exit For
                     Else
                         TotalPriceAfterCalc = TotalPriceAfterCalc + MySaveItem.PriceNerkh
                         Bool_if_Was_Applied_Any_Nerkh = True
@@ -449,6 +452,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
             Next
             txtNerkhKharidar.Text = MySaveItem.Name
             UltraMskPriceNerkhKharidar.Text = TotalPriceAfterCalc
+            UltraMskPriceKolKharidar.Text =
+                Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
             txtNerkhKharidar.Tag = MySaveItem
             'here if exist any Nerkh of Karshenas will Reset or not apply new calc
             If txtNerkhKarshenas.Tag IsNot Nothing Then
@@ -515,7 +520,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
 
     Private Sub BtnNerkhkarshenas_Click(sender As Object, e As EventArgs) Handles BtnNerkhkarshenas.Click
         ClickBtnNerkhKarshenas()
-        ' Expert total = fee + fixed amount. This is refreshed only on this button path.
+        ' Expert total = fee + fixed amount.
         UltraMskPriceKolKarshenas.Text =
             Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
 
@@ -543,8 +548,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
                 SaveItem = CType(LvwItems.Item(0).Tag, PublicNerkhKarshenasSaveItem)
                 txtNerkhKarshenas.Text = SaveItem.Name
 
-                ' Only the fee is set here. UltraMskPriceKolKarshenas is recomputed by
-                ' BtnNerkhkarshenas_Click, not by the key-press path.
+                ' Only the fee is set here. UltraMskPriceKolKarshenas is recomputed by the
+                ' callers, BtnNerkhkarshenas_Click and the key-press path.
                 UltraMskPriceNerkhKarshenas.Text =
                     (Convert.ToDecimal(SaveItem.Name)*
                      (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) +
@@ -605,6 +610,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
 
     Private Sub txtNerkhKarshenas_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
         ClickBtnNerkhKarshenas()
+        UltraMskPriceKolKarshenas.Text =
+            Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
     End Sub
 
     Private Sub txtDesc_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDesc.KeyPress
