@@ -94,7 +94,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                                      "آدرس مالك:" & TxtAddressForoshande.Text & SeperatorForTafsilyGroup & _
                                      "تلفن:" & TxtForoshandePhone.Text & SeperatorForTafsilyGroup & _
                                      "موبايل:" & txtForoshandeMobil.Text & SeperatorForTafsilyGroup & _
-                                     "فاكس:" & vbNewLine & vbNewLine & _
+                                     "فاكس:" & txtForoshandeFax.Text & vbNewLine & vbNewLine & _
                                      "نام خريدار:" & txtKharidar.Text & SeperatorForTafsilyGroup & _
                                      "آدرس خريدار:" & TxtAddressKharidar.Text & SeperatorForTafsilyGroup & _
                                      "تلفن:" & TxtKharidarPhone.Text & SeperatorForTafsilyGroup & _
@@ -107,15 +107,15 @@ Partial Public Class FrmAddEditSabtePishForoosh
                                      "توضيحات:" & txtDesc.Text & vbNewLine & vbNewLine & _
                                      "نرخ كميسيون فروشنده:" & txtNerkhForoshande.Text & SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhForoshande.Text & SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetForooshande.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetForooshande.Text & SeperatorForTafsilyGroup & _
                                      "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & vbNewLine & _
                                      "نرخ كميسيون خريدار:" & txtNerkhKharidar.Text & SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhKharidar.Text & SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetKharidar.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetKharidar.Text & SeperatorForTafsilyGroup & _
                                      "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & vbNewLine & _
                                      "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
                                      "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
-                                     "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & _
+                                     "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & SeperatorForTafsilyGroup & _
                                      "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & vbNewLine
 
                     ' Extra expert rows are appended only for controls whose AllowUC is True.
@@ -123,7 +123,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                         If KarshenasCalc.AllowUC = True Then
                             TxtDesAll.Text = TxtDesAll.Text & "نرخ كميسيون كارشناس:" & KarshenasCalc.txtNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
                                 "مبلغ كميسيون:" & KarshenasCalc.UltraMskPriceNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
-                                "كميسيون ثابت:" & KarshenasCalc.UltraMskSabetKarshenas.Text & _
+                                "كميسيون ثابت:" & KarshenasCalc.UltraMskSabetKarshenas.Text & SeperatorForTafsilyGroup & _
                                 "كل كميسيون كارشناس:" & KarshenasCalc.UltraMskPriceKolKarshenas.Text & vbNewLine
                         End If
                     Next
@@ -452,7 +452,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             ElseIf AmadeSaziOrKhaali = False And AmadeSazi = False Then
             End If
         Catch ex As Exception
-
+            InfoMsgBox(ex.Message)
         End Try
     End Sub
 #End Region
