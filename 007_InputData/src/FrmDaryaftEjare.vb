@@ -149,9 +149,11 @@ Public Class FrmDaryaftEjare
                 Con.Close()
                 Return ds
             Else
-                Call DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                Call DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                Return Nothing
             End If
         Catch ex As Exception
+            Call DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If Con.State = ConnectionState.Open Then
@@ -247,6 +249,7 @@ Public Class FrmDaryaftEjare
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -272,11 +275,16 @@ Public Class FrmDaryaftEjare
                 If reccreator = True Then
                     Call DialogDescription.Show.InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & "پرداخت اجاره صورت گرفته است و امكان ويرايش اطلاعات وجود ندارد.")
                 Else
-                    If ActiveUserEditor(CStr(LVData.SelectedItems(i).Tag.Id), Me.GetSetUserName) = True Then
-                        Lo.ShowDialog()
-                    Else
-                        Call DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
-                    End If
+                    Try
+                        If ActiveUserEditor(CStr(LVData.SelectedItems(i).Tag.Id), Me.GetSetUserName) = True Then
+                            Lo.ShowDialog()
+                            Lo.Dispose()
+                        Else
+                            Call DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
+                        End If
+                    Catch ex As Exception
+                        Call DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
+                    End Try
                 End If
             Else
                 Call DialogDescription.Show.InfoMsgBox("كليه عملياتها تا تاريخ" & DateGhati & "قطعي شده اند.")
@@ -403,7 +411,7 @@ Public Class FrmDaryaftEjare
                 Return False
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
