@@ -143,9 +143,10 @@ Public Class FrmDaryaftKomisiyoun
                 ConnScript.Close()
                 Return DS
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If ConnScript.State = ConnectionState.Open Then
@@ -288,6 +289,7 @@ Public Class FrmDaryaftKomisiyoun
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -416,7 +418,7 @@ Public Class FrmDaryaftKomisiyoun
             End If
             Return False
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
