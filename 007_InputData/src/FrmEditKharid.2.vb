@@ -168,6 +168,7 @@ Partial Public Class FrmEditKharid
 
             Next
 
+            rbk.Result = True
         Catch ex As Exception
             rbk.Result = False
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در بار گذاري اطلاعات.")
