@@ -84,7 +84,6 @@ Partial Public Class FrmEditKharid
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت اطلاعات مربوط به فروش ملك با موفقيت صورت پذيرفت اما ثبت اطلاعات مربوط به امكانات ملك با شكست روبه رو گرديد. به منظور ثبت امكانات اطلاعات مربوط به اين ملك را ويرايش كنيد.")
             complate = False
         Finally
-            complate = True
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
         Return complate
@@ -106,11 +105,11 @@ Partial Public Class FrmEditKharid
             cm.Parameters.Add("@IdKharidFacilityHome", SqlDbType.Decimal)
             cm.Parameters("@IdKharidFacilityHome").Value = IdKharidFacilityHome
             cm.ExecuteNonQuery()
+            DeleteDataMantaghe = True
         Catch ex As Exception
             DeleteDataMantaghe = False
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "حذف اطلاعات مربوط به منطقه براي خريد در به روز رساني با شكست مواجه گرديد.")
         Finally
-            DeleteDataMantaghe = True
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Function
@@ -146,7 +145,6 @@ Partial Public Class FrmEditKharid
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت اطلاعات مربوط به منطقه براي خريد ملك با شكست روبه رو گرديد.لطفاآن را ويرايش نمائيد")
             EditDataMantaghe = False
         Finally
-            EditDataMantaghe = True
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
@@ -168,12 +166,12 @@ Partial Public Class FrmEditKharid
             cm.Parameters.Add("@IdKharidFacilityHome", SqlDbType.Decimal)
             cm.Parameters("@IdKharidFacilityHome").Value = IdKharidFacilityHome
             cm.ExecuteNonQuery()
+            DeleteDataMelkType = True
         Catch ex As Exception
 
             DeleteDataMelkType = False
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "حذف اطلاعات مربوط به نوع ملك براي خريد در به روز رساني با شكست مواجه گرديد.")
         Finally
-            DeleteDataMelkType = True
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
@@ -208,7 +206,6 @@ Partial Public Class FrmEditKharid
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت اطلاعات مربوط به نوع ملك براي خريد ملك با شكست روبه رو گرديد.لطفاآن را ويرايش نمائيد")
             EditDataMelkType = False
         Finally
-            EditDataMelkType = True
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
@@ -315,7 +312,7 @@ Partial Public Class FrmEditKharid
             Next
             UpdateDirectItem = True
         Catch ex As Exception
-            UpdateDirectItem = True
+            UpdateDirectItem = False
         End Try
     End Function
 
