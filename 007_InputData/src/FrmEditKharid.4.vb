@@ -46,6 +46,9 @@ Partial Public Class FrmEditKharid
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
         ' Old controls are removed before the facility lists are rebuilt so new lists don't stack
         ' on the previous ones.
+        For i As Integer = Panel2.Controls.Count - 1 To 0 Step -1
+            Panel2.Controls(i).Dispose()
+        Next
         Panel2.Controls.Clear()
         RefreshDataDynamicListViewFacility()
     End Sub
@@ -169,6 +172,7 @@ Partial Public Class FrmEditKharid
             txtPersonsFax.Text = ""
             txtPersons.Tag = Nothing
         End If
+        Frm.Dispose()
     End Sub
 
     Private Sub ClickBtnMantaghe()
@@ -241,6 +245,7 @@ Partial Public Class FrmEditKharid
             FrmPerview.GetSetRow = lvSender.SelectedItems(i).Text
             FrmPerview.GetSetUserName = Trim(Me.GetSetUserName)
             FrmPerview.ShowDialog()
+            FrmPerview.Dispose()
         Next
     End Function
 
