@@ -83,14 +83,14 @@ vd.MinYearMD & " و " & vd.MaxYearMD & " ميباشد.")
                 txtDate.Focus()
                 BlnReturnValue = False
 
-            ElseIf Not IsNumeric(UltraMskPriceMin.Text) = True Or UltraMskPriceMin.Text = 0 Then
+            ElseIf Not IsNumeric(UltraMskPriceMin.Text) = True OrElse UltraMskPriceMin.Text = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا  حداقل توان خريد را به طور صحيح انتخاب كنيد.")
                 Me.UltraTabControl1.ActiveTab = Me.UltraTabControl1.Tabs(1)
                 Me.UltraTabControl1.PerformAction(UltraTabControlAction.RestoreTabContent)
                 UltraMskPriceMin.Focus()
                 BlnReturnValue = False
 
-            ElseIf Not IsNumeric(UltraMskPriceMax.Text) = True Or UltraMskPriceMax.Text = 0 Then
+            ElseIf Not IsNumeric(UltraMskPriceMax.Text) = True OrElse UltraMskPriceMax.Text = 0 Then
                 DialogDescription.Show.ErrorMsgBox("", False, "لطفا حداكثر توان خريد را به طور صحيح انتخاب كنيد.")
                 Me.UltraTabControl1.ActiveTab = Me.UltraTabControl1.Tabs(1)
                 Me.UltraTabControl1.PerformAction(UltraTabControlAction.RestoreTabContent)
