@@ -175,7 +175,7 @@ Partial Public Class FrmEditKharidSarGhofli
     ''' used. If nothing is chosen, the fields keep their values.
     ''' </summary>
     Private Sub ClickBtnPerson()
-        Dim FPer As New BasicData.FrmPersons
+        Using FPer As New BasicData.FrmPersons
         FPer.ISDoubleClickOrEnter = True
         FPer.GetSetUserName = GetSetUserName
 
@@ -204,6 +204,7 @@ Partial Public Class FrmEditKharidSarGhofli
         Else
             Exit Sub
         End If
+        End Using
     End Sub
     Private Sub ClickBtnMantaghe()
         Dim FStr As New BasicData.FrmStreet
