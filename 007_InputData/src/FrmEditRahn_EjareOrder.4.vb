@@ -53,7 +53,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت اطلاعات مربوط به منطقه براي متقاضي رهن و اجاره با شكست روبه رو گرديد.لطفاآن را ويرايش نمائيد")
             EditDataMantaghe = False
         Finally
-            EditDataMantaghe = True
             ' If Open() threw, the connection is still closed, so Close is skipped.
             If scn.State = ConnectionState.Open Then
                 scn.Close()
@@ -77,11 +76,11 @@ Partial Public Class FrmEditRahn_EjareOrder
             cmd.Parameters.Add("@IdRahnEjareForOrderFacilityHome", SqlDbType.Decimal)
             cmd.Parameters("@IdRahnEjareForOrderFacilityHome").Value = IdRahnEjareForOrderFacilityHome
             cmd.ExecuteNonQuery()
+            DeleteDataMelkType = True
         Catch ex As Exception
             DeleteDataMelkType = False
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "حذف اطلاعات مربوط به نوع ملك براي خريد در به روز رساني با شكست مواجه گرديد.")
         Finally
-            DeleteDataMelkType = True
             If scn.State = ConnectionState.Open Then
                 scn.Close()
             End If
@@ -125,7 +124,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت اطلاعات مربوط به نوع ملك براي متقاضي رهن و اجاره با شكست روبه رو گرديد.لطفاآن را ويرايش نمائيد")
             EditDataMelkType = False
         Finally
-            EditDataMelkType = True
             If scn.State = ConnectionState.Open Then
                 scn.Close()
             End If
