@@ -250,6 +250,7 @@ Public Class FrmForosh
             Cnn.Close()
             Return Ds
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If Cnn.State = ConnectionState.Open Then
@@ -446,6 +447,7 @@ Public Class FrmForosh
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(J).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            frm.Dispose()
         Next
     End Sub
 
@@ -521,6 +523,7 @@ Public Class FrmForosh
                             End If
                         Next
                     Else
+                        Exit Sub
                     End If
                 Else
                     DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(J).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
@@ -604,6 +607,9 @@ Public Class FrmForosh
                 ActiveUserEditor = False
             End If
         Catch ex As Exception
+            Svitem.UserEditor = DBNull.Value
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
+            ActiveUserEditor = False
 
         End Try
     End Function
@@ -669,7 +675,7 @@ Public Class FrmForosh
 
                 Dim FacilityHomeAddress As New RequireClass.SaveItem.PublicDataTypeForColumn
                 .Columns.Add("2", "آدرس ملك", 200)
-                FacilityHomeAddress.ColumnName = "AddressPersons"
+                FacilityHomeAddress.ColumnName = "Address"
                 FacilityHomeAddress.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.String
                 .Columns("2").Tag = FacilityHomeAddress
 
@@ -1057,7 +1063,7 @@ Public Class FrmForosh
             Cmd.Parameters("@Sanad").Value = Trim(Sv.Sanad)
             Cmd.Parameters("@Service").Value = Trim(Sv.Service)
             Cmd.Parameters("@Description").Value = Trim(Sv.Desc)
-            Cmd.Parameters("@DateForosh").Value = New RequireClass.ClassDateTime().miladi(Sv.DateForosh)
+            Cmd.Parameters("@DateForosh").Value = Sv.DateForosh
             Cmd.Parameters("@MetrPrice").Value = Trim(Sv.MetrPrice)
             Cmd.Parameters("@MetrMinPrice").Value = Trim(Sv.MetrMinPrice)
             Cmd.Parameters("@Price").Value = Trim(Sv.Price)
