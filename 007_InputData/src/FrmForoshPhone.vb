@@ -198,6 +198,7 @@ Public Class FrmForoshPhone
             Con.Close()
             Return Ds
         Catch Ex As Exception
+            DialogDescription.Show.ErrorMsgBox(Ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If Con.State = ConnectionState.Open Then Con.Close()
@@ -325,6 +326,7 @@ Public Class FrmForoshPhone
                 FEditPhone95.ShowDialog()
             Else : DialogDescription.Show.InfoMsgBox(" ركورد رديف " + LVData.SelectedItems(i).Text + " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            FEditPhone95.Dispose()
         Next
     End Sub
 
@@ -372,18 +374,20 @@ Public Class FrmForoshPhone
             Dim i As Integer
             Dim ResultBac As ResultBack.PublicResultBackProfessional
             Dim S As SaveItem.PublicPhoneSaveItem
+            Dim CopyFailed As Boolean = False
             For i = 0 To LVData.SelectedItems.Count - 1
                 If ActiveUserEditor(CStr(LVData.SelectedItems(i).Tag.Id), GetSetUserName) Then
                     S = CType(LVData.SelectedItems(i).Tag, SaveItem.PublicPhoneSaveItem)
                     ResultBac = AddDataStatic_Copy(S, GetSetUserName)
                     If ResultBac.Result = True And ResultBac.ResultError = False Then
                     Else
+                        CopyFailed = True
                     End If
                 Else : DialogDescription.Show.InfoMsgBox(" ركورد رديف " + LVData.SelectedItems(i).Text + " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ") : Exit Sub
                 End If
             Next
             RefreshData(GetSetStrSearch, GetSetStrSearch2)
-            DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
+            If Not CopyFailed Then DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
         End If
     End Sub
 
@@ -453,6 +457,8 @@ Public Class FrmForoshPhone
             Else : Return False
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
+            Return False
         End Try
     End Function
 
@@ -623,7 +629,7 @@ Public Class FrmForoshPhone
             Com.Parameters("@IdPersons").Value = Trim(Sv.Persons.Id)
             Com.Parameters("@IdStreet").Value = Trim(Sv.Street.Id)
             Com.Parameters("@TelNumber").Value = Trim(Sv.TelNumber)
-            Com.Parameters("@DateOperation").Value = (New ClassDateTime).miladi(Sv.DateOperation)
+            Com.Parameters("@DateOperation").Value = Sv.DateOperation
             Com.Parameters("@Description").Value = Trim(Sv.Description)
             Com.Parameters("@PriceMin").Value = Trim(Sv.PriceMin)
             Com.Parameters("@PriceMax").Value = Trim(Sv.PriceMax)
