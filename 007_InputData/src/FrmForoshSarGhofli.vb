@@ -175,6 +175,7 @@ Public Class FrmForoshSarGhofli
             ConnFn.Close()
             Return DsFn
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If ConnFn.State = ConnectionState.Open Then ConnFn.Close()
@@ -291,6 +292,7 @@ Public Class FrmForoshSarGhofli
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            EditSalForm.Dispose()
         Next
     End Sub
 
@@ -344,6 +346,10 @@ Public Class FrmForoshSarGhofli
                     Dim Sargfl As RequireClass.SaveItem.PublicSarGhofliSaveItem = LVData.SelectedItems.Item(i).Tag
                     Dim DataResult As RequireClass.ResultBack.PublicResultBackProfessional
                     DataResult = AddDataStatic_Copy(Sargfl, GetSetUserName)
+                    If DataResult.Result = False Then
+                        RefreshData(GetSetStrSearch, GetSetStrSearch2)
+                        Exit Sub
+                    End If
                 Else
                     DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     Exit Sub
@@ -569,7 +575,7 @@ Public Class FrmForoshSarGhofli
 
             Cmd.Parameters("@IdPersons").Value = Trim(Sv.Persons.Id)
             Cmd.Parameters("@IdStreet").Value = Trim(Sv.Street.Id)
-            Cmd.Parameters("@DateOperation").Value = (New RequireClass.ClassDateTime).miladi(Sv.DateOperation)
+            Cmd.Parameters("@DateOperation").Value = Sv.DateOperation
             Cmd.Parameters("@Address").Value = Trim(Sv.Address)
             Cmd.Parameters("@Area").Value = Trim(Sv.Area)
 
