@@ -185,6 +185,7 @@ Public Class FrmForoshVam
 
             Return Ds
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
 
@@ -304,6 +305,7 @@ Public Class FrmForoshVam
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(i).Text & " توسط كاربر " & Me.Svitem.UserEditor & " درحال ويرايش است ")
 
             End If
+            Frm.Dispose()
         Next
 
     End Sub
@@ -346,13 +348,14 @@ Public Class FrmForoshVam
     End Sub
     Private Sub ToolStripMenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
         If DialogDescription.Show.QuestionMsgBox("آيا قصد كپي برداري از اطلاعات را داريد؟", False) = Windows.Forms.DialogResult.OK Then
+            Dim BlnCopyError As Boolean = False
             For i As Integer = 0 To LVData.SelectedItems.Count - 1
                 If ActiveUserEditor(LVData.SelectedItems.Item(i).Tag.Id, GetSetUserName) = True Then
                     Dim Sv As RequireClass.SaveItem.PublicVamSaveItem = LVData.SelectedItems.Item(i).Tag
                     Dim NewSave As RequireClass.ResultBack.PublicResultBackProfessional = AddDataStatic_Copy(Sv, GetSetUserName)
                     If NewSave.Result = True And NewSave.ResultError = False Then
                     Else
-
+                        BlnCopyError = True
                     End If
                 Else
 
@@ -362,7 +365,9 @@ Public Class FrmForoshVam
                 End If
             Next
             RefreshData(Me.GetSetStrSearch, Me.GetSetStrSearch2)
-            DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
+            If BlnCopyError = False Then
+                DialogDescription.Show.InfoMsgBox("ثبت اطلاعات با موفقيت صورت گرفت.")
+            End If
         End If
 
     End Sub
@@ -628,7 +633,7 @@ Public Class FrmForoshVam
             Cmd.Parameters("@PriceGhest").Value = Trim(CStr(Sv.PriceGhest))
             Cmd.Parameters("@KolMahGhest").Value = Trim(CStr(Sv.KolMahGhest))
             Cmd.Parameters("@TypeVam").Value = Trim(CStr(Sv.TypeVam))
-            Cmd.Parameters("@DateOperation").Value = New RequireClass.ClassDateTime().miladi(Sv.DateOperation)
+            Cmd.Parameters("@DateOperation").Value = Sv.DateOperation
             Cmd.Parameters("@Description").Value = Trim(Sv.Description)
             Cmd.Parameters("@PriceMin").Value = Trim(CStr(Sv.PriceMin))
             Cmd.Parameters("@PriceMax").Value = Trim(CStr(Sv.PriceMax))
