@@ -106,7 +106,7 @@ Public Class FrmJabejaea_Sandogh
 
         End Try
         If StrMain = "" Then
-            StrMain = "()"
+            StrMain = "1 = 0"
         End If
         Return StrMain
     End Function
@@ -129,9 +129,9 @@ Public Class FrmJabejaea_Sandogh
                 StrSalId = " SanadDate >= '" & New RequireClass.ClassDateTime().miladi(SalItem.StartDay) & "' And " & _
                                   "SanadDate <='" & New RequireClass.ClassDateTime().miladi(SalItem.EndDay) & "'"
                 If StrSe = "" Then
-                    CmdMain.CommandText = "Select * from VIEW_JabejaeaVajheSandogh Where (" & StrSalId & ") "
+                    CmdMain.CommandText = "Select * from VIEW_JabejaeaVajheSandogh Where (" & StrSalId & ") Order By Id, Bedehkar Desc "
                 Else
-                    CmdMain.CommandText = "Select * from VIEW_JabejaeaVajheSandogh Where (" & StrSe & ") And (" & StrSalId & ") "
+                    CmdMain.CommandText = "Select * from VIEW_JabejaeaVajheSandogh Where (" & StrSe & ") And (" & StrSalId & ") Order By Id, Bedehkar Desc "
                 End If
                 DsMain.Tables.Add(DtJabejaeaVajheSandogh)
                 AdapterMain.SelectCommand = CmdMain
@@ -141,9 +141,10 @@ Public Class FrmJabejaea_Sandogh
                 ConnMain.Close()
                 Return DsMain
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If ConnMain.State = ConnectionState.Open Then
@@ -172,9 +173,10 @@ Public Class FrmJabejaea_Sandogh
                     TmpJabejaeaSandoghSaveItem.UserEditor = ds.Tables(1).Rows(CountRows)("UserEditor")
                 End If
 
-                If IdUnice = Convert.ToDecimal(ds.Tables(1).Rows(CountRows + 1)("Id")) Then
+                If CountRows + 1 < ds.Tables(1).Rows.Count AndAlso IdUnice = Convert.ToDecimal(ds.Tables(1).Rows(CountRows + 1)("Id")) Then
                     TmpJabejaeaSandoghSaveItem.CashierP.Id = ds.Tables(1).Rows(CountRows + 1)("IdCashier")
                     TmpJabejaeaSandoghSaveItem.CashierP.FN_LN = ds.Tables(1).Rows(CountRows + 1)("Cashier")
+                    CountRows = CountRows + 1
                 End If
                 '---------------------------------------------------------------------------
                 Dim LVItem As New ListViewItem
@@ -201,7 +203,6 @@ Public Class FrmJabejaea_Sandogh
                         GetSelect = True
                     End If
                 End If
-                CountRows = CountRows + 1
                 Counter = Counter + 1
             Next
             If GetSelect = False Then
@@ -211,6 +212,7 @@ Public Class FrmJabejaea_Sandogh
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -235,6 +237,7 @@ Public Class FrmJabejaea_Sandogh
             If GhatiDate < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(indx).Tag.DateSabt) Then
                 If ActiveUserEditor(LVData.SelectedItems(indx).Tag.Id, GetSetUserName) Then
                     EditJabejaeaVajheSandogh.ShowDialog()
+                    EditJabejaeaVajheSandogh.Dispose()
                 Else
                     DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(indx).Text & " توسط كاربر " & Svitem.UserEditor & _
                                             " درحال ويرايش است ")
@@ -362,6 +365,8 @@ Public Class FrmJabejaea_Sandogh
                 Return False
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
+            Return False
         End Try
     End Function
     Public Property ReadOnlyForm() As Boolean
