@@ -188,6 +188,7 @@ Public Class FrmKharid
             Conn.Close()
             Return Ds
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
@@ -321,6 +322,7 @@ Public Class FrmKharid
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            FrmEditF.Dispose()
         Next
     End Sub
 #End Region
@@ -482,6 +484,7 @@ Public Class FrmKharid
             End If
         Catch ex As Exception
 
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
         End Try
     End Function
 #End Region
@@ -665,7 +668,7 @@ Public Class FrmKharid
             CmdType.Parameters("@BedRooms").Value = Trim(Sv.BedRooms)
             CmdType.Parameters("@PriceMin").Value = Trim(Sv.PriceMin)
             CmdType.Parameters("@PriceMax").Value = Trim(Sv.PriceMax)
-            CmdType.Parameters("@DateKharid").Value = New ClassDateTime().miladi(Sv.DateKharid)
+            CmdType.Parameters("@DateKharid").Value = Sv.DateKharid
             CmdType.Parameters("@Description").Value = Trim(Sv.Desc)
             CmdType.Parameters("@MDate").Value = Trim(Date.Now.ToShortDateString)
             CmdType.Parameters("@SDate").Value = New ClassDateTime().GetshamsiHistory(CmdType.Parameters("@MDate").Value)
