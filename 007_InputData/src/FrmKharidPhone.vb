@@ -249,6 +249,7 @@ Public Class FrmKharidPhone
             Return ds
 
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If cn.State = ConnectionState.Open Then
@@ -411,6 +412,7 @@ Public Class FrmKharidPhone
                 InfoMsgBox(Msg)
 
             End If
+            FrmEditKharidPhone1.Dispose()
 
         Next
 
@@ -635,7 +637,8 @@ Public Class FrmKharidPhone
             End If
 
         Catch ex As Exception
-
+            ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش گر ركورد با شكست روبه رو گرديد.")
+            Return False
         End Try
 
     End Function
@@ -832,7 +835,7 @@ Public Class FrmKharidPhone
 
 
             cmd.Parameters("@IdPersons").Value = Trim(Sv.Persons.Id)
-            cmd.Parameters("@DateOperation").Value = New ClassDateTime().miladi(Sv.DateOperation)
+            cmd.Parameters("@DateOperation").Value = Sv.DateOperation
             cmd.Parameters("@Description").Value = Trim(Sv.Description)
             cmd.Parameters("@PriceMin").Value = Trim(Sv.PriceMin)
             cmd.Parameters("@PriceMax").Value = Trim(Sv.PriceMax)
