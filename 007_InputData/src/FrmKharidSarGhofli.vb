@@ -233,7 +233,7 @@ Public Class FrmKharidSarGhofli
             Conn.Close()
             Return DS
         Catch ex As Exception
-
+            ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
@@ -376,6 +376,7 @@ Public Class FrmKharidSarGhofli
             Else
                 InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            FrmE.Dispose()
         Next
     End Sub
 
@@ -461,7 +462,7 @@ Public Class FrmKharidSarGhofli
                             Exit Sub
                         End If
                     Else
-
+                        Exit Sub
                     End If
                 Else
                     InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
@@ -735,7 +736,7 @@ Public Class FrmKharidSarGhofli
             Cmd.Parameters.Add("@UserEditor", SqlDbType.VarChar, 50)
 
             Cmd.Parameters("@IdPersons").Value = Trim(Sv.Persons.Id)
-            Cmd.Parameters("@DateOperation").Value = New ClassDateTime().miladi(Sv.DateOperation)
+            Cmd.Parameters("@DateOperation").Value = Sv.DateOperation
             Cmd.Parameters("@AreaMin").Value = Trim(Sv.AreaMin)
             Cmd.Parameters("@AreaMax").Value = Trim(Sv.AreaMax)
             Cmd.Parameters("@Description").Value = Trim(Sv.Description)
