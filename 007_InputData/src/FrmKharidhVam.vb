@@ -173,6 +173,7 @@ Public Class FrmKharidhVam
             SqlConn.Close()
             Return Ds_Temp
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If SqlConn.State = ConnectionState.Open Then SqlConn.Close()
@@ -302,6 +303,7 @@ Public Class FrmKharidhVam
             Else
                 InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(X).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            FrmEditKharid.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -352,6 +354,10 @@ Public Class FrmKharidhVam
                 If ActiveUserEditor(LVData.SelectedItems(Radif).Tag.Id, GetSetUserName) Then
                     Dim SV As PublicKharidVamSaveItem = LVData.SelectedItems(Radif).Tag
                     Dim Rs As PublicResultBackProfessional = AddDataStatic_Copy(SV, GetSetUserName)
+                    If Rs.Result = False Then
+                        RefreshData(GetSetStrSearch, Me.GetSetStrSearch2)
+                        Exit Sub
+                    End If
                 Else
                     InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(Radif).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     Exit Sub
@@ -427,7 +433,9 @@ Public Class FrmKharidhVam
                 ActiveUserEditor = False
             End If
         Catch ex As Exception
-
+            Svitem.UserEditor = DBNull.Value
+            ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
+            ActiveUserEditor = False
         End Try
     End Function
     Private RDOF As Boolean = False
@@ -571,7 +579,7 @@ Public Class FrmKharidhVam
             SqlComm.Parameters("@PriceMax").Value = Trim(Sv.PriceMax)
             SqlComm.Parameters("@PriceVamMin").Value = Trim(Sv.PriceVamMin)
             SqlComm.Parameters("@PriceVamMax").Value = Trim(Sv.PriceVamMax)
-            SqlComm.Parameters("@DateOperation").Value = New ClassDateTime().miladi(Sv.DateOperation)
+            SqlComm.Parameters("@DateOperation").Value = Sv.DateOperation
             SqlComm.Parameters("@Description").Value = Trim(Sv.Description)
             SqlComm.Parameters("@IdSaleStatus").Value = 7
             SqlComm.Parameters("@MDate").Value = Trim(Date.Now.ToShortDateString)
