@@ -33,7 +33,7 @@ Public Class FrmNewConditions
 
 
         ' A zero amount is rejected as well as a non-numeric one.
-        If Not IsNumeric(UltraMskPrice.Text) = True Or UltraMskPrice.Text = 0 Then
+        If Not IsNumeric(UltraMskPrice.Text) = True OrElse UltraMskPrice.Text = 0 Then
             DialogDescription.Show.ErrorMsgBox("", False, "لطفا  مبلغ را به طور صحيح انتخاب كنيد.")
             UltraMskPrice.Focus()
             DataValidation = False
