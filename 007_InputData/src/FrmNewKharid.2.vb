@@ -137,6 +137,7 @@ Partial Public Class FrmNewKharid
             ObjFacility.Persons.TelNumber1 = Sv1.TelNumber1
             ObjFacility.Persons.TelNumber2 = Sv1.TelNumber2
             ObjFacility.Persons.FaxNumber = Sv1.FaxNumber
+            ObjFacility.Persons.Mobil = Sv1.Mobil
             Str = ""
             ' With no regions selected Str stays "" and the list cell is blank. The same holds for
             ' the types below.
@@ -162,8 +163,8 @@ Partial Public Class FrmNewKharid
             ObjFacility.Desc = Trim(txtDesc.Text)
             ObjFacility.InfrastructureMin = Trim(UltraMskInfrastructureMin.Text)
             ObjFacility.InfrastructureMax = Trim(UltraMskInfrastructureMax.Text)
-            ObjFacility.PriceMin = Trim(UltraMskPriceMax.Text)
-            ObjFacility.PriceMax = Trim(UltraMskPriceMin.Text)
+            ObjFacility.PriceMin = Trim(UltraMskPriceMin.Text)
+            ObjFacility.PriceMax = Trim(UltraMskPriceMax.Text)
             ObjFacility.DateKharid = New ClassDateTime().miladi(Trim(txtDate.Text))
             ' If one phone is empty the other is shown alone, and both together appear as
             ' "111,222". If both are empty Tel ends up "".
@@ -187,8 +188,8 @@ Partial Public Class FrmNewKharid
             ItemSave.SubItems.Add(ObjFacility.Persons.Family)
             ItemSave.SubItems.Add(ObjFacility.Mantaghe)
             ItemSave.SubItems.Add(ObjFacility.MelkType)
-            ItemSave.SubItems.Add(ObjFacility.PriceMax)
             ItemSave.SubItems.Add(ObjFacility.PriceMin)
+            ItemSave.SubItems.Add(ObjFacility.PriceMax)
             ItemSave.SubItems.Add(ObjFacility.InfrastructureMin)
             ItemSave.SubItems.Add(ObjFacility.InfrastructureMax)
             ItemSave.SubItems.Add(ObjFacility.BedRooms)
@@ -319,6 +320,7 @@ Partial Public Class FrmNewKharid
     Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
         ToolStripMenuItem7.Enabled = False
         Panel3.Visible = True
+        Panel2.Visible = True
         Panel4.Visible = True
         Panel6.Visible = True
         Panel2.Dock = DockStyle.Fill
