@@ -380,6 +380,8 @@ Partial Public Class FrmNewKharid
                     Flag = False
                 ElseIf Convert.ToDecimal(UltraMskPriceMax.Text) < Convert.ToDecimal(UltraMskPriceMin.Text) Then
                     DialogDescription.Show.ErrorMsgBox("", False, "حداكثر مبلغ خريد از حداقل مبلغ خريد كمتر مي باشد.لطفا بررسي شود.")
+                    Me.UltraTabControl1.ActiveTab = UltraTabControl1.Tabs(1)
+                    Me.UltraTabControl1.PerformAction(CType(17, Infragistics.Win.UltraWinTabControl.UltraTabControlAction))
                     UltraMskPriceMax.Focus()
                     Flag = False
                 Else
