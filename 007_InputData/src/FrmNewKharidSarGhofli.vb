@@ -218,6 +218,7 @@ Public Class FrmNewKharidSarGhofli
             Sv.Persons.TelNumber1 = Sv1.TelNumber1
             Sv.Persons.TelNumber2 = Sv1.TelNumber2
             Sv.Persons.FaxNumber = Sv1.FaxNumber
+            Sv.Persons.Mobil = Sv1.Mobil
 
             Str = ""
             ' Every street except the last is followed by SeperatorForFormatMoney, and the last
@@ -326,7 +327,10 @@ Public Class FrmNewKharidSarGhofli
         TxtPersonsPhone.Clear()
         TxtAddressPersons.Clear()
         txtMantaghe.Clear()
+        txtMantaghe.Tag = Nothing
+        ArrayOfMantaghe.Clear()
         UltraMskAreaMin.Text = "0.00"
+        UltraMskAreaMax.Text = "0.00"
         txtDate.Text = New ClassDateTime().GetshamsiHistory(DateTime.Now.ToShortDateString)
         UltraMskPriceMax.Text = "0.00"
         UltraMskPriceMin.Text = "0.00"
