@@ -175,6 +175,7 @@ Public Class FrmNewKharidVam
             Sv.Persons.TelNumber1 = Sv1.TelNumber1
             Sv.Persons.TelNumber2 = Sv1.TelNumber2
             Sv.Persons.FaxNumber = Sv1.FaxNumber
+            Sv.Persons.Mobil = Sv1.Mobil
 
             Sv.PriceMin = Trim(UltraMskPriceMin.Text)
             Sv.PriceMax = Trim(UltraMskPriceMax.Text)
@@ -254,12 +255,11 @@ Public Class FrmNewKharidVam
         ObjFrm.GetSetSV = txtPersons.Tag
         ObjFrm.ShowDialog()
         If Not ObjFrm.Tag Is Nothing Then
-            ' Inputs are enabled as soon as the picker returns a Tag, before the selection count
-            ' is checked.
-            Active()
+            ' Inputs are enabled only when the picker returns a selected row.
             ' The picker hands back its selected items in Tag, and only the first one is used.
             Dim ListSelectCollection As ListView.SelectedListViewItemCollection = ObjFrm.Tag
             If ListSelectCollection.Count > 0 Then
+                Active()
                 Dim FilterSave As RequireClass.SaveItem.PublicPersonsSaveItem = ListSelectCollection(0).Tag
                 txtPersons.Text = FilterSave.FN_LN
                 txtPersonsMobil.Text = FilterSave.Mobil
