@@ -168,6 +168,7 @@ Partial Public Class FrmNewRahn_EjareOrder
             Save.Persons.TelNumber1 = Sv1.TelNumber1
             Save.Persons.TelNumber2 = Sv1.TelNumber2
             Save.Persons.FaxNumber = Sv1.FaxNumber
+            Save.Persons.Mobil = Sv1.Mobil
             ' Str is a form field shared by both joins, so it must be reset before each one.
             Str = ""
             If ArrayOfMantaghe.Count > 0 Then
