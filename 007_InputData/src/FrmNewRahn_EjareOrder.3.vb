@@ -71,6 +71,7 @@ Partial Public Class FrmNewRahn_EjareOrder
         Panel3.Visible = False
         Panel4.Visible = False
         Panel6.Visible = False
+        Panel2.Visible = True
         Panel2.Dock = DockStyle.Fill
 
     End Sub
