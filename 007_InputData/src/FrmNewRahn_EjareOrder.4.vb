@@ -79,6 +79,8 @@ Partial Public Class FrmNewRahn_EjareOrder
                 StaticDataValidation = False
             ElseIf Convert.ToDecimal(UltraMskPriceEjareMax.Text) < Convert.ToDecimal(UltraMskPriceEjareMin.Text) Then
                 DialogDescription.Show.ErrorMsgBox("", False, "حداكثر مبلغ اجاره از حداقل مبلغ اجاره كمتر مي باشد.لطفا بررسي شود.")
+                Me.UltraTabControl1.ActiveTab = UltraTabControl1.Tabs(1)
+                Me.UltraTabControl1.PerformAction(Infragistics.Win.UltraWinTabControl.UltraTabControlAction.ActivateActiveTab)
                 UltraMskPriceEjareMax.Focus()
                 StaticDataValidation = False
             ElseIf (Not IsNumeric(UltraMskPriceRahnMin.Text)) OrElse UltraMskPriceRahnMin.Text = 0 Then
@@ -95,6 +97,8 @@ Partial Public Class FrmNewRahn_EjareOrder
                 StaticDataValidation = False
             ElseIf Convert.ToDecimal(UltraMskPriceRahnMax.Text) < Convert.ToDecimal(UltraMskPriceRahnMin.Text) Then
                 DialogDescription.Show.ErrorMsgBox("", False, "حداكثر مبلغ رهن از حداقل مبلغ رهن كمتر مي باشد.لطفا بررسي شود.")
+                Me.UltraTabControl1.ActiveTab = UltraTabControl1.Tabs(1)
+                Me.UltraTabControl1.PerformAction(Infragistics.Win.UltraWinTabControl.UltraTabControlAction.ActivateActiveTab)
                 UltraMskPriceRahnMax.Focus()
                 StaticDataValidation = False
             End If
