@@ -169,10 +169,11 @@ Public Class FrmPardakhtEjare
                 ConnSql.Close()
                 Return ds
             Else
-                Call DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                Call DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
 
         Catch ex As Exception
+            Call DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If ConnSql.State = ConnectionState.Open Then
@@ -272,6 +273,7 @@ Public Class FrmPardakhtEjare
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
 
@@ -336,6 +338,9 @@ Public Class FrmPardakhtEjare
             Dim ResultBackProfessional As ResultBack.PublicResultBackProfessional = New FindItem().FindUserEditorForDateGhati(ConnStr)
             If ResultBackProfessional.Result = True And ResultBackProfessional.ResultError = False Then
                 DateGhati = ResultBackProfessional.Obj.DateGhati
+            Else
+                StrMessage = StrMessage & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(i).Text & " وجود ندارد." & vbCrLf
+                Continue For
             End If
             If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim ResultBackTerminal As ResultBack.PublicResultBack = Me.ExcuteDelData(LVData.SelectedItems(i).Tag.Id)
@@ -404,7 +409,7 @@ Public Class FrmPardakhtEjare
                 Return False
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     '*****************************************************************************************************
