@@ -145,6 +145,7 @@ Public Class FrmPardakhtKarshenas
             End If
 
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If Connection.State = ConnectionState.Open Then
@@ -282,6 +283,9 @@ Public Class FrmPardakhtKarshenas
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then
+                ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
+            End If
             Return False
         End Try
     End Function
@@ -420,7 +424,7 @@ Public Class FrmPardakhtKarshenas
                 End If
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
