@@ -259,6 +259,7 @@ Handles LVData.MouseDoubleClick
             Sc.Close()
             FillDs = Ds
         Catch ex As Exception
+            Call ErrorMsgBox(ex.Message, True, "دريافت اطلاعات با شكست روبه رو گرديد.")
             FillDs = Nothing
         Finally
             If Sc.State = ConnectionState.Open Then
@@ -443,6 +444,7 @@ Handles LVData.MouseDoubleClick
                 Call InfoMsgBox(" ركورد رديف " & Me.LVData.SelectedItems(i).Text & " توسط كاربر " & _
                 Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            F.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -587,6 +589,7 @@ Handles LVData.MouseDoubleClick
                 ActiveUserEditor = False
             End If
         Catch ex As Exception
+            Call ErrorMsgBox(ex.Message, True, "دريافت اطلاعات ويرايش گر با شكست روبه رو گرديد.")
 
         End Try
     End Function
@@ -664,7 +667,7 @@ Handles LVData.MouseDoubleClick
             Me.LVData.Columns.Add("2", "آدرس ملك", 200)
             Dim x As SaveItem.PublicDataTypeForColumn
             x = New SaveItem.PublicDataTypeForColumn
-            x.ColumnName = "AddressPersons"
+            x.ColumnName = "Address"
             x.DataType = CssEnum.ShareCssEnum.DataType.tChar
             Me.LVData.Columns("2").Tag = x
             Me.LVData.Columns.Add("3", "منطقه", 100)
@@ -682,25 +685,25 @@ Handles LVData.MouseDoubleClick
             Me.LVData.Columns.Add("5", "مبلغ اجاره", 100)
             Dim c As SaveItem.PublicDataTypeForColumn
             c = New SaveItem.PublicDataTypeForColumn
-            c.ColumnName = "MetrPrice"
+            c.ColumnName = "PriceEjare"
             c.DataType = CssEnum.ShareCssEnum.DataType.tNumeric
             Me.LVData.Columns("5").Tag = c
             Me.LVData.Columns.Add("6", "حداقل اجاره", 100)
             Dim cm As SaveItem.PublicDataTypeForColumn
             cm = New SaveItem.PublicDataTypeForColumn
-            cm.ColumnName = "Price"
+            cm.ColumnName = "PriceMinEjare"
             cm.DataType = CssEnum.ShareCssEnum.DataType.tNumeric
             Me.LVData.Columns("6").Tag = cm
             Me.LVData.Columns.Add("7", "مبلغ رهن", 150)
             Dim ce As SaveItem.PublicDataTypeForColumn
             ce = New SaveItem.PublicDataTypeForColumn
-            ce.ColumnName = "MetrMinPrice"
+            ce.ColumnName = "PriceRahn"
             ce.DataType = CssEnum.ShareCssEnum.DataType.tNumeric
             Me.LVData.Columns("7").Tag = ce
             Me.LVData.Columns.Add("8", "حداقل رهن", 120)
             Dim ck As SaveItem.PublicDataTypeForColumn
             ck = New SaveItem.PublicDataTypeForColumn
-            ck.ColumnName = "PriceMin"
+            ck.ColumnName = "PriceMinRahn"
             ck.DataType = CssEnum.ShareCssEnum.DataType.tNumeric
             Me.LVData.Columns("8").Tag = ck
             Me.LVData.Columns.Add("9", "تعداد طبقات", 75)
@@ -900,7 +903,7 @@ Handles LVData.MouseDoubleClick
             Me.LVData.Columns.Add("39", "وضعيت", 100)
             Dim r5 As SaveItem.PublicDataTypeForColumn
             r5 = New SaveItem.PublicDataTypeForColumn
-            r5.ColumnName = "Salestatus"
+            r5.ColumnName = "RahnEjareStatus"
             r5.DataType = CssEnum.ShareCssEnum.DataType.tChar
             Me.LVData.Columns("39").Tag = r5
             Me.LVData.Columns.Add("40", "ويرايش گر", 100)
@@ -1013,7 +1016,7 @@ Handles LVData.MouseDoubleClick
             Sq.Parameters("@Sanad").Value = Trim(Sv.Sanad)
             Sq.Parameters("@Service").Value = Trim(Sv.Service)
             Sq.Parameters("@Description").Value = Trim(Sv.Desc)
-            Sq.Parameters("@DateForosh").Value = New ClassDateTime().miladi(Sv.DateForosh)
+            Sq.Parameters("@DateForosh").Value = Sv.DateForosh
             Sq.Parameters("@PriceEjare").Value = Trim(Sv.PriceEjare)
             Sq.Parameters("@PriceMinEjare").Value = Trim(Sv.PriceMinEjare)
             Sq.Parameters("@PriceRahn").Value = Trim(Sv.PriceRahn)
