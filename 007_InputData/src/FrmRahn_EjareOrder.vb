@@ -193,6 +193,7 @@ Public Class FrmRahn_EjareOrder
             Cn.Close()
             Return Ds
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If (Cn.State = ConnectionState.Open) Then
@@ -349,6 +350,7 @@ Public Class FrmRahn_EjareOrder
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " + LVData.SelectedItems(i).Text + " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            Frm.Dispose()
         Next
     End Sub
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
@@ -426,6 +428,7 @@ Public Class FrmRahn_EjareOrder
                          
 
                     Else
+                        Exit Sub
                     End If
                 Else
                     DialogDescription.Show.InfoMsgBox(" ركورد رديف " + LVData.SelectedItems(i).Text + " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
@@ -512,6 +515,9 @@ Public Class FrmRahn_EjareOrder
                 Return False
             End If
         Catch ex As Exception
+            Svitem.UserEditor = ""
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
+            Return False
         End Try
     End Function
 #End Region
@@ -731,7 +737,7 @@ Public Class FrmRahn_EjareOrder
             Cmd.Parameters("@PriceRahnMin").Value = Trim(Sv.PriceRahnMin)
             Cmd.Parameters("@PriceRahnMax").Value = Trim(Sv.PriceRahnMax)
 
-            Cmd.Parameters("@DateRahnEjare").Value = New RequireClass.ClassDateTime().miladi(Sv.DateRahnEjare)
+            Cmd.Parameters("@DateRahnEjare").Value = Sv.DateRahnEjare
             Cmd.Parameters("@Description").Value = Trim(Sv.Description)
 
             Cmd.Parameters("@MDate").Value = Trim(Date.Now.ToShortDateString())
