@@ -153,9 +153,10 @@ Public Class FrmSabteChangeMelk
                 Cnn.Close()
                 Return Ds
             Else
-                ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
 
         Finally
@@ -399,6 +400,7 @@ Public Class FrmSabteChangeMelk
 
             Return True
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
 
@@ -434,6 +436,7 @@ Public Class FrmSabteChangeMelk
                 Else
                     If ActiveUserEditor(LVData.SelectedItems(i).Tag.Id, GetSetUserName) Then
                         Frm.ShowDialog()
+                        Frm.Dispose()
                     Else
                         InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     End If
@@ -596,7 +599,8 @@ Public Class FrmSabteChangeMelk
             End If
 
         Catch ex As Exception
-
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
+            Return False
         End Try
 
     End Function
