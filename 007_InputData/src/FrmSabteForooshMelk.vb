@@ -157,10 +157,11 @@ Public Class FrmSabteForooshMelk
                 My_Conn.Close()
                 Return MyDs
             Else
-                ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
 
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If My_Conn.State = ConnectionState.Open Then
@@ -377,6 +378,7 @@ Public Class FrmSabteForooshMelk
 
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
 
@@ -413,6 +415,7 @@ Public Class FrmSabteForooshMelk
                 Else
                     If ActiveUserEditor(CType(LVData.SelectedItems.Item(i).Tag, RequireClass.SaveItem.PublicSabteMelkSaveItem).Id, GetSetUserName) Then
                         newForm.ShowDialog()
+                        newForm.Dispose()
                     Else
                         InfoMsgBox(" ركورد رديف" & " " & LVData.SelectedItems.Item(i).Text & " " & "توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     End If
@@ -588,7 +591,7 @@ Public Class FrmSabteForooshMelk
                 Return False
             End If
         Catch ex As Exception
-
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
         End Try
     End Function
 
