@@ -141,10 +141,11 @@ Public Class FrmSabteForooshPhone
                 Conn.Close()
                 Return Ds
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.") : Return Nothing
+                DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.") : Return Nothing
             End If
 
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If Conn.State = ConnectionState.Open Then
@@ -332,6 +333,7 @@ Public Class FrmSabteForooshPhone
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -365,6 +367,7 @@ Public Class FrmSabteForooshPhone
                 End If
                 If ActiveUserEditor(CStr(LVData.SelectedItems(I).Tag.Id), GetSetUserName) Then
                     FrmAddEdit.ShowDialog()
+                    FrmAddEdit.Dispose()
                 Else
                     DialogDescription.Show.InfoMsgBox( _
                     " ركورد رديف " & LVData.SelectedItems(I).Text & _
@@ -503,6 +506,8 @@ Public Class FrmSabteForooshPhone
             End If
             Return False
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
+            Return False
         End Try
     End Function
 #End Region
@@ -551,7 +556,7 @@ Public Class FrmSabteForooshPhone
             LVData.Columns.Add("0", "رديف", 60) : LVData.Columns("0").Tag = Nothing
             LVData.Columns.Add("0_1", "شماره سند", 100) : Dim IdSanad_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : IdSanad_PublicDataTypeForColumn.ColumnName = "IdSanad" : IdSanad_PublicDataTypeForColumn.DataType = DataType.CDecimal : LVData.Columns("0_1").Tag = IdSanad_PublicDataTypeForColumn
             LVData.Columns.Add("7", "تاريخ قرارداد", 100) : Dim DtSabt_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : DtSabt_PublicDataTypeForColumn.ColumnName = "DateSabt" : DtSabt_PublicDataTypeForColumn.DataType = DataType.CDate : LVData.Columns("7").Tag = DtSabt_PublicDataTypeForColumn
-            LVData.Columns.Add("1", "كد تقاضاي فروش", 100) : Dim IdForoshande_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : IdForoshande_PublicDataTypeForColumn.ColumnName = "IdPersonsForoshande" : IdForoshande_PublicDataTypeForColumn.DataType = DataType.CDecimal : LVData.Columns("1").Tag = IdForoshande_PublicDataTypeForColumn
+            LVData.Columns.Add("1", "كد تقاضاي فروش", 100) : Dim IdForoshande_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : IdForoshande_PublicDataTypeForColumn.ColumnName = "IdPhone" : IdForoshande_PublicDataTypeForColumn.DataType = DataType.CDecimal : LVData.Columns("1").Tag = IdForoshande_PublicDataTypeForColumn
             LVData.Columns.Add("2", "نام فروشنده", 150) : Dim NameForoshande_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : NameForoshande_PublicDataTypeForColumn.ColumnName = "NameForoshande" : NameForoshande_PublicDataTypeForColumn.DataType = DataType.CStr : LVData.Columns("2").Tag = NameForoshande_PublicDataTypeForColumn
             LVData.Columns.Add("3", "نام خانوادگي فروشنده", 150) : Dim FamilyForoshande_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : FamilyForoshande_PublicDataTypeForColumn.ColumnName = "FamilyForoshande" : FamilyForoshande_PublicDataTypeForColumn.DataType = DataType.CStr : LVData.Columns("3").Tag = FamilyForoshande_PublicDataTypeForColumn
             LVData.Columns.Add("4", "شماره تلفن", 250) : Dim ShenaseNameForoshande_PublicDataTypeForColumn As New RequireClass.SaveItem.PublicDataTypeForColumn : ShenaseNameForoshande_PublicDataTypeForColumn.ColumnName = "TelNumber" : ShenaseNameForoshande_PublicDataTypeForColumn.DataType = DataType.CStr : LVData.Columns("4").Tag = ShenaseNameForoshande_PublicDataTypeForColumn
