@@ -146,10 +146,11 @@ Public Class FrmSabteForooshRahnEjare
                 Sqlconn.Close()
                 Return Ds
             Else
-                Call ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                Call ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
 
         Catch ex As Exception
+            Call ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If Sqlconn.State = ConnectionState.Open Then
@@ -397,6 +398,7 @@ Public Class FrmSabteForooshRahnEjare
             End If
             Return True
         Catch ex As Exception
+            Call ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -430,7 +432,8 @@ Public Class FrmSabteForooshRahnEjare
                 Else
                     If ActiveUserEditor(LVData.SelectedItems(i).Tag.Id, GetSetUserName) = True Then
                         FNewForm.ShowDialog()
-                    Else
+                        FNewForm.Dispose()
+                    ElseIf Svitem.UserEditor IsNot Nothing Then
                         InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     End If
                 End If
@@ -582,6 +585,8 @@ Public Class FrmSabteForooshRahnEjare
                 End If
             End If
         Catch ex As Exception
+            Svitem.UserEditor = Nothing
+            Call ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام خواندن اطلاعات ويرايش گر.")
             Return False
         End Try
     End Function
