@@ -149,9 +149,11 @@ Public Class FrmSabteForooshSarGhofli
                 sqlcn.Close()
                 Return DsLocal
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                DialogDescription.Show.ErrorMsgBox("SalId: " & Me.GetSetNewSalId, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                Return Nothing
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If sqlcn.State = ConnectionState.Open Then
@@ -161,6 +163,7 @@ Public Class FrmSabteForooshSarGhofli
     End Function
     Private Function FillLst(ByVal ds As DataSet) As Boolean
         Try
+            If ds Is Nothing Then Return False
             Dim ItemLst As ListViewItem
             Dim ItemSv As PublicSabteSarGhofliSaveItem
             Me.LVData.Items.Clear()
@@ -341,6 +344,7 @@ Public Class FrmSabteForooshSarGhofli
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -373,6 +377,7 @@ Public Class FrmSabteForooshSarGhofli
                 Else
                     If ActiveUserEditor(CType(Me.LVData.SelectedItems(i).Tag.Id, String), GetSetUserName) Then
                         frm.ShowDialog()
+                        frm.Dispose()
                     Else
                         DialogDescription.Show.InfoMsgBox(" ركورد رديف " & Me.LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     End If
@@ -512,6 +517,7 @@ Public Class FrmSabteForooshSarGhofli
             End If
             Return False
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
             Exit Function
         End Try
     End Function
