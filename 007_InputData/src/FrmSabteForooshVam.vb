@@ -147,9 +147,10 @@ Public Class FrmSabteForooshVam
                 Cn.Close()
                 Return Ds
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                DialogDescription.Show.ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If Cn.State = ConnectionState.Open Then
@@ -177,7 +178,7 @@ Public Class FrmSabteForooshVam
                 SaveItem.Foroshande.Persons.Mobil = ds.Tables(1).Rows(i).Item("MobilForoshande")
                 SaveItem.Foroshande.Persons.Address = ds.Tables(1).Rows(i).Item("AddressForoshande")
                 SaveItem.Foroshande.Persons.FN_LN = SaveItem.Foroshande.Persons.Name & " " & SaveItem.Foroshande.Persons.Family
-                SaveItem.Foroshande.PriceVam = ds.Tables(1).Rows(i).Item("PriceVam")
+                SaveItem.Foroshande.PriceVam = NzText(ds.Tables(1).Rows(i).Item("PriceVam"))
                 SaveItem.Kharidar.Id = ds.Tables(1).Rows(i).Item("IdPersonsKharidar")
                 SaveItem.Kharidar.Name = ds.Tables(1).Rows(i).Item("NameKharidar")
                 SaveItem.Kharidar.Family = ds.Tables(1).Rows(i).Item("FamilyKharidar")
@@ -361,6 +362,7 @@ Public Class FrmSabteForooshVam
             End If
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -402,6 +404,7 @@ Public Class FrmSabteForooshVam
             Else
                 DialogDescription.Show.InfoMsgBox("كليه عملياتها تا تاريخ" & DateGhatiNo & "قطعي شده اند.")
             End If
+            FrmA.Dispose()
         Next
     End Sub
 
@@ -559,6 +562,7 @@ Public Class FrmSabteForooshVam
                 Return False
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
             Return False
         End Try
     End Function
