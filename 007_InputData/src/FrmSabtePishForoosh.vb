@@ -129,9 +129,10 @@ Public Class FrmSabtePishForoosh
                 cn.Close()
                 Return ds
             Else
-                ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If cn.State = ConnectionState.Open Then
@@ -339,6 +340,7 @@ Public Class FrmSabtePishForoosh
             End If
             Return True
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
@@ -377,6 +379,7 @@ Public Class FrmSabtePishForoosh
                 Else
                     If ActiveUserEditor(LVData.SelectedItems(r).Tag.Id, GetSetUserName) = True Then
                         FP.ShowDialog()
+                        FP.Dispose()
                     Else
                         InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(r).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                     End If
@@ -523,6 +526,8 @@ Public Class FrmSabtePishForoosh
                 Return False
             End If
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بررسي ويرايش گر ركورد.")
+            Return False
 
         End Try
     End Function
