@@ -175,11 +175,12 @@ Public Class FrmSanad_DaryaftPardakhtEjare
                 Cn.Close()
                 Return ds
             Else
-                ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
-            ' Any query error yields Nothing instead of a DataSet. The Finally block still closes
-            ' the connection.
+            ' Any query error shows a message and yields Nothing instead of a DataSet. The Finally
+            ' block still closes the connection.
+            ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبرو گرديد.")
             Return Nothing
         Finally
             If Cn.State = ConnectionState.Open Then
@@ -192,8 +193,8 @@ Public Class FrmSanad_DaryaftPardakhtEjare
             LVData.Items.Clear()
             Dim NextPrevious As Boolean = False
             Dim PosIDStr As String = 0
-            ' If ds is Nothing, or a cell cannot be assigned, the exception ends the loop and the
-            ' function returns False. Rows already added stay in the list.
+            ' If ds is Nothing, or a cell cannot be assigned (this one is shown), the exception ends
+            ' the loop and the function returns False. Rows already added stay in the list.
             For i As Integer = 0 To ds.Tables(1).Rows.Count - 1
                 Dim FSItem As New RequireClass.SaveItem.PublicSanad_DaryaftPardakhtEjareSaveItem
                 FSItem.Bes = ds.Tables(1).Rows(i)("Bes")
@@ -237,6 +238,7 @@ Public Class FrmSanad_DaryaftPardakhtEjare
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
