@@ -198,11 +198,13 @@ Public Class frmSanad_Moameleh
 
                 Return Ds
             Else
-                DialogDescription.Show.ErrorMsgBox(Err.Number & ":" & Err.Description, False, _
+                DialogDescription.Show.ErrorMsgBox("", False, _
                                                 "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
-            ' Any query error is swallowed here, and the caller only sees Nothing.
+            ' Any query error is reported to the user here, and the caller only sees Nothing.
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, _
+                                    "بارگذاري اطلاعات با شكست روبرو گرديد.")
             Return Nothing
         Finally
             ' This runs on both the success path and the exception path, so the connection is
@@ -341,6 +343,7 @@ Public Class frmSanad_Moameleh
             End If
             Return True
         Catch ex As Exception
+            If ds IsNot Nothing Then DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return False
         End Try
     End Function
