@@ -156,9 +156,10 @@ Public Class FrmSanad_PardakhtKarshenas
                 cn.Close()
                 Return ds
             Else
-                ErrorMsgBox(Err.Number & ":" & Err.Description, False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
+                ErrorMsgBox("", False, "بروز خطادرهنگام گرد آوري اطلاعات مربوط به سال جاري.")
             End If
         Catch ex As Exception
+            ErrorMsgBox(ex.Message, True, "بروز خطا درهنگام گرد آوري اطلاعات.")
             Return Nothing
         Finally
             If cn.State = ConnectionState.Open Then
@@ -289,6 +290,7 @@ Public Class FrmSanad_PardakhtKarshenas
 
             Return (True)
         Catch ex As Exception
+            If ds IsNot Nothing Then ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام نمايش اطلاعات.")
             Return (False)
         End Try
     End Function
