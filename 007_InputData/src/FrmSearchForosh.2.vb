@@ -96,7 +96,7 @@ Partial Public Class FrmSearchForosh
             Next
 
         Catch ex As Exception
-
+            DialogDescription.Show.ErrorMsgBox((Err.Number & " : " & Err.Description), True, "بروز خطا در هنگام انجام عمليات .")
         End Try
     End Function
 
@@ -233,6 +233,9 @@ Partial Public Class FrmSearchForosh
     ''' Panel2.
     ''' </summary>
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+        For i = Panel2.Controls.Count - 1 To 0 Step -1
+            Panel2.Controls(i).Dispose()
+        Next
         Panel2.Controls.Clear()
         RefreshDataDynamicListViewFacility()
     End Sub
@@ -500,6 +503,8 @@ Partial Public Class FrmSearchForosh
                             mRet_Sof = cls.RetSof(savePic.FileType)
 
                             Dim MRes As RequireClass.ResultBack.PublicResultBackProfessional = RequireClass.ShellExecuted.RunOnForms(TmpPicPath, Me, sender)
+                        Else
+                            ClickOnPerview(sender)
                         End If
 
                     End If
