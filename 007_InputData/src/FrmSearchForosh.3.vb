@@ -232,6 +232,8 @@ Partial Public Class FrmSearchForosh
                 End If
             End If
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox("Error: " & ex.Message, True, "بروز خطا در هنگام تكميل عمليات.")
+            result = False
         End Try
 
         Return result

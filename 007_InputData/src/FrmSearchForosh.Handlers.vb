@@ -21,6 +21,7 @@ Partial Public Class FrmSearchForosh
         ConnStr = New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
         RefreshDataDynamicListViewFacility()
         RefreshDataDynamicListView()
+        FillComboBox()
     End Sub
 
     Private Function RefreshDataDynamicListViewFacility() As Boolean
