@@ -147,7 +147,7 @@ Partial Public Class FrmSearchForosh
             ' 100 and 250 this gives "(( Area >= 100 ) and ( Area <= 250 ))". Convert.ToDecimal
             ' parses with the current culture.
             If (Me.UltraMskArea1.Text <> "") And (Me.UltraMskArea2.Text <> "") Then
-                QueryArea = "(( " & Area & " >= " & Convert.ToDecimal(Me.UltraMskArea1.Text) & " ) and ( " & Area & " <= " & Convert.ToDecimal(Me.UltraMskArea2.Text) & " ))"
+                QueryArea = "(( " & Area & " >= " & Convert.ToDecimal(Me.UltraMskArea1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Area & " <= " & Convert.ToDecimal(Me.UltraMskArea2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 QueryArea = ""
             End If
@@ -207,7 +207,7 @@ Partial Public Class FrmSearchForosh
             End If
 
             If (Me.UltraMskInfrastructure1.Text <> "") And (Me.UltraMskInfrastructure2.Text <> "") Then
-                QueryInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(Me.UltraMskInfrastructure1.Text) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(Me.UltraMskInfrastructure2.Text) & " ))"
+                QueryInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(Me.UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(Me.UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 QueryInfrastructure = ""
             End If
@@ -279,7 +279,7 @@ Partial Public Class FrmSearchForosh
 
             ' The combo index sets the operator: 0 gives "<=", 1 gives ">=" and 2 gives an
             ' inclusive range that needs both boxes. An empty box makes Convert.ToDecimal throw,
-            ' and the catch then returns only the clauses built before this one.
+            ' and the exception is passed on to the caller.
             If Me.CmbVam.SelectedItem = CmbVam.Items(0) Then
                 QueryVam = "( " & Vam & " <= " & Convert.ToDecimal(Me.UltraVam1.Text) & " )"
             ElseIf Me.CmbVam.SelectedItem = CmbVam.Items(1) Then
@@ -300,10 +300,10 @@ Partial Public Class FrmSearchForosh
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
-        ' An exception in any step ends building, and the clauses collected before it are
-        ' returned.
+        ' An exception in any step ends building and is passed on to the caller, so no
+        ' partial filter is returned.
         Return CreateQuery
     End Function
 
