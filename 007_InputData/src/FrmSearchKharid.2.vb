@@ -198,6 +198,7 @@ Partial Class FrmSearchKharid
                 ArryOfListView.Add(lst)
             Next
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(CStr(Err.Number) & " : " & Err.Description, True, "بروز خطا در هنگام انجام عمليات .")
         End Try
 
     End Function
@@ -409,6 +410,9 @@ Partial Class FrmSearchKharid
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         ' The old labels and lists are removed before rebuilding. Otherwise the new controls would
         ' be laid out over them at the same positions.
+        For k As Integer = Me.Panel2.Controls.Count - 1 To 0 Step -1
+            Me.Panel2.Controls(k).Dispose()
+        Next
         Me.Panel2.Controls.Clear()
         Me.RefreshDataDynamicListViewFacility()
     End Sub
