@@ -182,7 +182,7 @@ Partial Public Class FrmSearchKharid
                 ' Matches when either the stored max or the stored min lies inside the entered
                 ' range. For example, an entered 100 to 150 matches a request of 80 to 120 through
                 ' its max.
-                StrInfrastructure = "(((" + " " + InfrastructureMax + " >= " + CStr(Convert.ToDecimal(UltraMskInfrastructure1.Text)) + " ) and ( " + InfrastructureMax + " <= " + CStr(Convert.ToDecimal(UltraMskInfrastructure2.Text)) + " )) " + "Or (" + "(" + InfrastructureMin + " >= " + CStr(Convert.ToDecimal(UltraMskInfrastructure1.Text)) + " ) and ( " + InfrastructureMin + " <= " + CStr(Convert.ToDecimal(UltraMskInfrastructure2.Text)) + " )))"
+                StrInfrastructure = "(((" + " " + InfrastructureMax + " >= " + Convert.ToDecimal(UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) and ( " + InfrastructureMax + " <= " + Convert.ToDecimal(UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " )) " + "Or (" + "(" + InfrastructureMin + " >= " + Convert.ToDecimal(UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " ) and ( " + InfrastructureMin + " <= " + Convert.ToDecimal(UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) + " )))"
             Else
                 StrInfrastructure = ""
             End If
@@ -231,7 +231,7 @@ Partial Public Class FrmSearchKharid
                 End If
             End If
         Catch ex As Exception
-
+            Throw
         End Try
         Return StrAll
     End Function
