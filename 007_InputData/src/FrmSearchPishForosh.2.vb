@@ -310,6 +310,8 @@ Partial Public Class FrmSearchPishForosh
             End If
 
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox("Error: " + ex.Message, True, "بروز خطا در هنگام تكميل عمليات.")
+            StaticDataValidation = False
         End Try
         Return StaticDataValidation
     End Function

@@ -22,6 +22,7 @@ Partial Public Class FrmSearchPishForosh
         ConnStr = New WinAppXml.ProjectSecurity.ConfigConnection().GetSettings().AppSettings.ConnectionString.Value
         RefreshDataDynamicListViewFacility()
         RefreshDataDynamicListView()
+        FillComboBox()
     End Sub
 
     Private Function RefreshDataDynamicListViewFacility() As Boolean
