@@ -95,8 +95,7 @@ Partial Public Class FrmSearchPishForosh
         Dim StreetCreate As String = ""
         Dim MelkTypeCreate As String = ""
         ' An exception at any step is swallowed and only the criteria built before it are
-        ' returned. A non-numeric range box or an empty loan box makes Convert.ToDecimal throw
-        ' here.
+        ' returned. A non-numeric range box makes Convert.ToDecimal throw here.
         Try
             ' A set Tag is taken to mean ArrayOfMantaghe has items, because the last element is
             ' read without a count check.
@@ -168,7 +167,7 @@ Partial Public Class FrmSearchPishForosh
             ' A range applies only when both bounds are filled in; a single bound is ignored
             ' rather than treated as open-ended.
             If UltraMskArea1.Text <> "" And UltraMskArea2.Text <> "" Then
-                AreaCreate = "(" & "( " & Area & " >= " & Convert.ToDecimal(UltraMskArea1.Text) & " ) and ( " & Area & " <= " & Convert.ToDecimal(UltraMskArea2.Text) & " ))"
+                AreaCreate = "(" & "( " & Area & " >= " & Convert.ToDecimal(UltraMskArea1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Area & " <= " & Convert.ToDecimal(UltraMskArea2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 AreaCreate = ""
             End If
@@ -224,7 +223,7 @@ Partial Public Class FrmSearchPishForosh
             End If
 
             If UltraMskInfrastructure1.Text <> "" And UltraMskInfrastructure2.Text <> "" Then
-                InfrastructureCreate = "(" & "( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text) & " ))"
+                InfrastructureCreate = "(" & "( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 InfrastructureCreate = ""
             End If
@@ -252,14 +251,17 @@ Partial Public Class FrmSearchPishForosh
             End If
 
             ' The loan mode is matched by position: 0 means at most, 1 means at least and 2 means
-            ' between. This must stay in step with FillComboBox. With nothing selected no loan
-            ' condition is added.
-            If CmbVam.SelectedItem = CmbVam.Items(0) Then
-                LoanCreate = "( " & Vam & " <= " & Convert.ToDecimal(UltraVam1.Text) & " )"
+            ' between. This must stay in step with FillComboBox. With nothing selected, or without
+            ' a valid amount, no loan condition is added.
+            Dim VamMin As Decimal, VamMax As Decimal
+            If Not Decimal.TryParse(UltraVam1.Text, VamMin) Then
+                LoanCreate = ""
+            ElseIf CmbVam.SelectedItem = CmbVam.Items(0) Then
+                LoanCreate = "( " & Vam & " <= " & VamMin & " )"
             ElseIf CmbVam.SelectedItem = CmbVam.Items(1) Then
-                LoanCreate = "( " & Vam & " >= " & Convert.ToDecimal(UltraVam1.Text) & " )"
-            ElseIf CmbVam.SelectedItem = CmbVam.Items(2) Then
-                LoanCreate = "(" & "( " & Vam & " >= " & Convert.ToDecimal(UltraVam1.Text) & " ) and ( " & Vam & " <= " & Convert.ToDecimal(UltraVam2.Text) & " ))"
+                LoanCreate = "( " & Vam & " >= " & VamMin & " )"
+            ElseIf CmbVam.SelectedItem = CmbVam.Items(2) AndAlso Decimal.TryParse(UltraVam2.Text, VamMax) Then
+                LoanCreate = "(" & "( " & Vam & " >= " & VamMin & " ) and ( " & Vam & " <= " & VamMax & " ))"
             End If
             Temp = LoanCreate
             If Temp <> "" Then
@@ -270,7 +272,7 @@ Partial Public Class FrmSearchPishForosh
                 End If
             End If
 
-            If DateRahnEjare1.Text <> "" And DateRahnEjare2.Text <> "" Then
+            If DateRahnEjare1.Text <> "    /  /" And DateRahnEjare2.Text <> "    /  /" Then
                 ' Both entered dates are passed through miladi and then quoted as text literals in
                 ' the condition.
                 DateForooshCreate = "((" & DateForosh & " >= '" & New ClassDateTime().miladi(DateRahnEjare1.Text) & "') and (" & DateForosh & " <= '" & New ClassDateTime().miladi(DateRahnEjare2.Text) & "'))"
@@ -286,7 +288,7 @@ Partial Public Class FrmSearchPishForosh
                 End If
             End If
 
-            If DateTahvil1.Text <> "" And DateTahvil2.Text <> "" Then
+            If DateTahvil1.Text <> "    /  /" And DateTahvil2.Text <> "    /  /" Then
                 DateTahvilCreate = "((" & DateTahvil & " >= '" & New ClassDateTime().miladi(DateTahvil1.Text) & "' ) and ( " & DateTahvil & " <= '" & New ClassDateTime().miladi(DateTahvil2.Text) & "'))"
             Else
                 DateTahvilCreate = ""
