@@ -123,9 +123,9 @@ Partial Public Class FrmSearchRahn_Ejare
 
             '_____________________________________Area
             If UltraMskArea1.Text <> "" And UltraMskArea2.Text <> "" Then
-                ' The decimals are turned back into text by string concatenation, so the number
-                ' format follows the current culture.
-                StaticSearchArea = "(( " & Area & " >= " & Convert.ToDecimal(UltraMskArea1.Text) & " ) and ( " & Area & " <= " & Convert.ToDecimal(UltraMskArea2.Text) & " ))"
+                ' The decimals are turned back into text with the invariant culture, so the
+                ' decimal separator is always a dot.
+                StaticSearchArea = "(( " & Area & " >= " & Convert.ToDecimal(UltraMskArea1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Area & " <= " & Convert.ToDecimal(UltraMskArea2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 StaticSearchArea = ""
             End If
@@ -191,7 +191,7 @@ Partial Public Class FrmSearchRahn_Ejare
 
             '_____________________________________Infrastructure
             If UltraMskInfrastructure1.Text <> "" And UltraMskInfrastructure2.Text <> "" Then
-                StaticSearchInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text) & " ))"
+                StaticSearchInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 StaticSearchInfrastructure = ""
             End If
