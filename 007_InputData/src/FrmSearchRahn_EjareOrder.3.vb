@@ -35,7 +35,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
             '*** Motaghe
             If txtMantaghe.Tag Is Nothing = False Then
                 ' A set Tag with an empty list skips this block, but indexing at Count - 1 then
-                ' throws, and the Catch returns only the filters joined before this one.
+                ' throws, and the Catch passes the error on to the caller.
                 If ArrayOfMantaghe.Count > 0 Then
                     ' The loop stops one short of the end so that only the last item is appended
                     ' without a trailing "Or". For ids 3 and 7 this gives "((IdStreet = 3)
@@ -124,7 +124,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
 
             '*** Infrastructure
             If UltraMskInfrastructure1.Text <> "" And UltraMskInfrastructure2.Text <> "" Then
-                StrInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text) & " ))"
+                StrInfrastructure = "(( " & Infrastructure & " >= " & Convert.ToDecimal(UltraMskInfrastructure1.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ) and ( " & Infrastructure & " <= " & Convert.ToDecimal(UltraMskInfrastructure2.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & " ))"
             Else
                 StrInfrastructure = ""
             End If
@@ -139,10 +139,10 @@ Partial Public Class FrmSearchRahn_EjareOrder
 
             '*** Price Ejare
             If UltraMskPriceEjareMin.Text <> "" And UltraMskPriceEjareMax.Text <> "" Then
-                ' A request matches when its own maximum or minimum rent falls inside the entered
-                ' range. For an entry of 100 to 200, a request of 150 to 300 matches through its
-                ' minimum, while a request of 50 to 500 matches on neither side.
-                StrPriceEjare = "((( " & PriceEjareMax & " >= " & Convert.ToDecimal(UltraMskPriceEjareMin.Text) & " ) and ( " & PriceEjareMax & " <= " & Convert.ToDecimal(UltraMskPriceEjareMax.Text) & " )) Or ((" & PriceEjareMin & " >= " & Convert.ToDecimal(UltraMskPriceEjareMin.Text) & " ) and ( " & PriceEjareMin & " <= " & Convert.ToDecimal(UltraMskPriceEjareMax.Text) & " )))"
+                ' A request matches when its own rent range overlaps the entered range. For an
+                ' entry of 100 to 200, a request of 150 to 300 matches, and so does a request of
+                ' 50 to 500.
+                StrPriceEjare = "((( " & PriceEjareMin & " <= " & Convert.ToDecimal(UltraMskPriceEjareMax.Text) & " ) and ( " & PriceEjareMax & " >= " & Convert.ToDecimal(UltraMskPriceEjareMin.Text) & " )))"
             Else
                 StrPriceEjare = ""
             End If
@@ -157,9 +157,9 @@ Partial Public Class FrmSearchRahn_EjareOrder
 
             '*** Price Rahn
             If UltraMskPriceRahnMin.Text <> "" And UltraMskPriceRahnMax.Text <> "" Then
-                ' Deposit uses the same rule as rent: the request's maximum or minimum deposit
-                ' must lie inside the entered range.
-                StrPriceRahn = "((( " & PriceRahnMax & " >= " & Convert.ToDecimal(UltraMskPriceRahnMin.Text) & " ) and ( " & PriceRahnMax & " <= " & Convert.ToDecimal(UltraMskPriceRahnMax.Text) & " )) Or ((" & PriceRahnMin & " >= " & Convert.ToDecimal(UltraMskPriceRahnMin.Text) & " ) and ( " & PriceRahnMin & " <= " & Convert.ToDecimal(UltraMskPriceRahnMax.Text) & " )))"
+                ' Deposit uses the same rule as rent: the request's deposit range must overlap
+                ' the entered range.
+                StrPriceRahn = "((( " & PriceRahnMin & " <= " & Convert.ToDecimal(UltraMskPriceRahnMax.Text) & " ) and ( " & PriceRahnMax & " >= " & Convert.ToDecimal(UltraMskPriceRahnMin.Text) & " )))"
             Else
                 StrPriceRahn = ""
             End If
@@ -190,6 +190,7 @@ Partial Public Class FrmSearchRahn_EjareOrder
             End If
 
         Catch ex As Exception
+            Throw
         End Try
 
         ' An empty string means nothing was chosen and no filter applies.
