@@ -27,6 +27,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
             Sv.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             Sv.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             Sv.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            Sv.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
 
             Sv.Kharidar.Id = Sv2.Id
             Sv.Kharidar.Name = Sv2.Name
@@ -36,6 +37,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
             Sv.Kharidar.TelNumber1 = Sv2.TelNumber1
             Sv.Kharidar.TelNumber2 = Sv2.TelNumber2
             Sv.Kharidar.FaxNumber = Sv2.FaxNumber
+            Sv.Kharidar.Mobil = Sv2.Mobil
 
             Sv.Karshenas.Id = Sv3.Id
             Sv.Karshenas.Name = Sv3.Name
