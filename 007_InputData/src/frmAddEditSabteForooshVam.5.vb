@@ -31,6 +31,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             SaveItem.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             SaveItem.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             SaveItem.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            SaveItem.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
             SaveItem.Foroshande.PriceVam = Sv1.PriceVam
 
             SaveItem.Kharidar.Id = Sv2.Id
@@ -41,6 +42,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             SaveItem.Kharidar.TelNumber1 = Sv2.TelNumber1
             SaveItem.Kharidar.TelNumber2 = Sv2.TelNumber2
             SaveItem.Kharidar.FaxNumber = Sv2.FaxNumber
+            SaveItem.Kharidar.Mobil = Sv2.Mobil
 
             SaveItem.Karshenas.Id = Sv3.Id
             SaveItem.Karshenas.Name = Sv3.Name
@@ -166,7 +168,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             End If
             Return True
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
