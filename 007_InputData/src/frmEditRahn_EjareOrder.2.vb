@@ -207,8 +207,8 @@ Partial Public Class FrmEditRahn_EjareOrder
             Next
 
             If dsLst.Tables(1).Rows.Count > 0 Then
-                If ListView1.Items.Count > 0 Then
-                    ListView1.Items(0).Selected = True
+                If Lst.Items.Count > 0 Then
+                    Lst.Items(0).Selected = True
                 End If
             End If
             Return True
