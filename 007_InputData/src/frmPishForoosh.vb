@@ -200,6 +200,7 @@ Public Class FrmPishForoosh
             Sqlcon.Close()
             Return Ds
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بارگذاري اطلاعات با شكست روبه رو گرديد.")
             Return Nothing
         Finally
             If Sqlcon.State = ConnectionState.Open Then
@@ -364,6 +365,7 @@ Public Class FrmPishForoosh
 
             Return True
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "نمايش اطلاعات با شكست روبه رو گرديد.")
             Return False
         End Try
     End Function
@@ -387,6 +389,7 @@ Public Class FrmPishForoosh
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(I).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
+            frmEditPishForoosh.Dispose()
         Next
     End Sub
 
@@ -618,7 +621,7 @@ Public Class FrmPishForoosh
 
             LVData.Columns.Add("3", "آدرس ملك", 200)
             Dim Data3 As New RequireClass.SaveItem.PublicDataTypeForColumn
-            Data3.ColumnName = "AddressPersons"
+            Data3.ColumnName = "Address"
             Data3.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.String
             LVData.Columns.Item("3").Tag = Data3
 
