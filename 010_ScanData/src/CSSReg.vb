@@ -68,12 +68,16 @@ Public Class CSSReg
         Try
             ' A missing key gives Nothing and throws, so unknown extensions end in the Catch and
             ' return "".
-            If Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("." & Trim(FormatName)).GetValueNames.Length > 0 Then
-                txt = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("." & Trim(FormatName)).GetValue("")
+            Using extKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("." & Trim(FormatName))
+            If extKey.GetValueNames.Length > 0 Then
+                txt = extKey.GetValue("")
                 ' The extension key's default value names a file type, and that type's
                 ' Shell\Open\Command default value holds the command line that opens it.
-                txt = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(txt).OpenSubKey("Shell").OpenSubKey("Open").OpenSubKey("Command").GetValue("")
-                If New String(txt.Trim.ToCharArray(txt.Length - 2, 2)) = "%1" Then txt = New String(txt.Trim.ToCharArray(0, txt.Length - 2))
+                Using typeKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(txt), shellKey As Microsoft.Win32.RegistryKey = typeKey.OpenSubKey("Shell"), openKey As Microsoft.Win32.RegistryKey = shellKey.OpenSubKey("Open"), cmdKey As Microsoft.Win32.RegistryKey = openKey.OpenSubKey("Command")
+                    txt = cmdKey.GetValue("")
+                End Using
+                txt = txt.Trim
+                If New String(txt.ToCharArray(txt.Length - 2, 2)) = "%1" Then txt = New String(txt.ToCharArray(0, txt.Length - 2))
                 For i = 0 To txt.Length - 1
                     ' A quote followed by % opens an argument such as "%1", so everything from
                     ' that quote on is cut.
@@ -92,6 +96,7 @@ Public Class CSSReg
                     End If
                 Next
             End If
+            End Using
 CheckSofEnd:
             RetSof = Trim(txt)
         Catch ex As Exception
