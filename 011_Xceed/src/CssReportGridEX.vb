@@ -49,6 +49,7 @@ Public Class CssReportGridEX
         MyFrm.ReportDesc2 = ReportDesc2
         ' ShowDialog blocks, so Run returns only after the grid window closes.
         MyFrm.ShowDialog()
+        MyFrm.Dispose()
     End Sub
 
 
