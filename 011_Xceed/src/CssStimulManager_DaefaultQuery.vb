@@ -250,7 +250,7 @@ Public Class CssStimulManager_DaefaultQuery
                     End If
                     ' The RDown columns are written, not added, so the table from FillDtMain must
                     ' already contain them.
-                    If GetSetShowDownPageByAcc = True Then
+                    If GetSetShowDownPageByAcc = True AndAlso DT.Rows.Count > 0 Then
                         Dim mEdtValue As RequireClass.SaveItem.PublicCustomizeSaveItem = New DesignClass().LoadEditableData(ConnStr)
                         Dim Main_DT As DataRow = DT.Rows(0)
                         Main_DT("RDownCenter") = mEdtValue.RDownCenter
@@ -268,6 +268,9 @@ Public Class CssStimulManager_DaefaultQuery
                 ErrorMsgBox(ResultBack.Obj, True, "بروز خطا در هنگام بازسازي گزارش .")
             End If
         Catch ex As Exception
+            ResultBack.Result = False
+            ResultBack.ResultError = True
+            ResultBack.Obj = ex.Message
             ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام بازسازي گزارش .")
         End Try
         Return ResultBack
@@ -334,7 +337,7 @@ Public Class CssStimulManager_DaefaultQuery
                 End If
             Catch ex As Exception
                 ResultBack.Result = False
-                ResultBack.ResultError = False
+                ResultBack.ResultError = True
                 ResultBack.Obj = ex.Message
                 ResultBack.Obj_Other = "بروز خطا در هنگام بارگزاري اطلاعات ."
             End Try
