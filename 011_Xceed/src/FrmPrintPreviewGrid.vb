@@ -169,7 +169,7 @@ Public Class FrmPrintPreviewGrid
                 Me.printPreviewControl1.Zoom = CType(printPreviewControl1.Width / m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double)
             End If
         Catch ex As Exception
-
+            InfoMsgBox(ex.Message)
         End Try
         Cursor = System.Windows.Forms.Cursors.Default
     End Sub
@@ -199,7 +199,7 @@ Public Class FrmPrintPreviewGrid
                     ShowPageOption()
             End Select
         Catch ex As Exception
-
+            InfoMsgBox(ex.Message)
         End Try
     End Sub
 
