@@ -342,7 +342,10 @@ Public Class FrmReportGridEX
 
                 ' Rows are copied before binding, so the grid reads a full table on
                 ' RetrieveStructure.
-                FillLst(DTData, DTT)
+                If Not FillLst(DTData, DTT) Then
+                    DialogDescription.Show.ErrorMsgBox("بروز خطا در هنگام بازيابي اطلاعات از بانك اطلاعاتي .", True, "بروز خطا در هنگام انجام عمليات .")
+                    Return False
+                End If
                 WinGridEX1.DataSource = DS
                 WinGridEX1.DataMember = DTT.TableName
                 WinGridEX1.ParentObject = Me
@@ -472,6 +475,7 @@ Public Class FrmReportGridEX
             FPPG.WinGrideEx = WinGridEX1
             FPPG.ShowDialog()
         Catch ex As Exception
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام انجام عمليات .")
         End Try
     End Sub
 
