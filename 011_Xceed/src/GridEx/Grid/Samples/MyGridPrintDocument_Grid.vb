@@ -80,6 +80,7 @@ Namespace GridEx.Grid.Samples
             ' OnPrintPage reads txtDynamic and TxtStatic from ShowStr on every page, so the dialog
             ' must leave a header item in Tag.
             ShowStr = frm.Tag
+            frm.Dispose()
 
         End Sub
 
@@ -260,6 +261,13 @@ Namespace GridEx.Grid.Samples
             ' Only incremented here. Use PageCounter to reset it before the document is printed
             ' again.
             CounterPage = CounterPage + 1
+
+            frmF.Dispose()
+            frmFHead.Dispose()
+            PageDateFont.Dispose()
+            DateFont.Dispose()
+            PageNumberFont.Dispose()
+            FooterFont.Dispose()
 
         End Sub
 
