@@ -70,6 +70,7 @@ Namespace Xceed.Grid.Samples
             frm.ShowDialog()
             ' OnPrintPage dereferences ShowStr, so the dialog must leave a header item in Tag.
             ShowStr = frm.Tag
+            frm.Dispose()
 
         End Sub
 
@@ -221,6 +222,13 @@ Namespace Xceed.Grid.Samples
             e.Graphics.DrawString(ShowStrDown, FooterFont, FooterBrush, LeftTextPaddingValue, YIsr)
             e.Graphics.DrawString(ShowStrDownCenter, FooterFont, FooterBrush, StrDCenter, YIsr)
             e.Graphics.DrawString(ShowStrDownRight, FooterFont, FooterBrush, StrDRight, YIsr)
+
+            frmF.Dispose()
+            frmFHead.Dispose()
+            PageDateFont.Dispose()
+            DateFont.Dispose()
+            PageNumberFont.Dispose()
+            FooterFont.Dispose()
 
             ' When the base has cancelled the page, the extra elements are skipped.
             If Not e.Cancel Then
