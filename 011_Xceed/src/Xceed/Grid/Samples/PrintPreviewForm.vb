@@ -61,7 +61,8 @@ Namespace Xceed.Grid.Samples
 				If printDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 					Me.printPreviewControl1.Document.Print()
 				End If
-			Catch
+			Catch ex As Exception
+				System.Windows.Forms.MessageBox.Show(ex.Message)
 			End Try
 		End Sub
 
@@ -106,7 +107,9 @@ Namespace Xceed.Grid.Samples
 			' no digits and fall through to the Select Case.
 			Dim tmpstr As String = Regex.Replace(comboBox1.Text, "[^1234567890.]", String.Empty)
 			If tmpstr <> String.Empty Then
-				Dim s As Double = CType(Double.Parse(tmpstr) / 100, Double)
+				Dim s As Double
+				If Not Double.TryParse(tmpstr, s) Then Exit Sub
+				s = s / 100
 				' Typed values at or below 2% clamp to 0.02, e.g. "1%" gives 0.02.
 				If (s > MINIMUM_ZOOM_FACTOR) Then
 					Me.printPreviewControl1.Zoom = s
@@ -177,6 +180,7 @@ Namespace Xceed.Grid.Samples
 						ShowPageOption()
 				End Select
 			Catch ex As Exception
+				System.Windows.Forms.MessageBox.Show(ex.Message)
 			End Try
 		End Sub
 
