@@ -240,7 +240,7 @@ Public Class FrmGozareshDaramad
     End Function
 
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
     Private Sub ShowReportDaramad(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -260,6 +260,8 @@ Public Class FrmGozareshDaramad
                     Next
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn(), RetReportDesc1(), RetReportDesc2())
                 End If
+            ElseIf PRB.ResultError = True Then
+                ErrorMsgBox(CStr(PRB.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -469,6 +471,8 @@ Public Class FrmGozareshDaramad
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
