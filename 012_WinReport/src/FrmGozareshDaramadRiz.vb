@@ -240,9 +240,8 @@ Public Class FrmGozareshDaramadRiz
         Return RetStrReportDescing1
     End Function
     Private Function RetReportDesc2() As String
-        ' The subtitle uses NewSalId, the year the form was opened with. The query uses the year
-        ' chosen in CmbSal.
-        Dim RetStrReportDescing2 As String = GetDateForReport(NewSalId)
+        ' The subtitle uses the year chosen in CmbSal, the same year the query uses.
+        Dim RetStrReportDescing2 As String = GetDateForReport(CmbSal.SelectedItem.Id)
         Return RetStrReportDescing2
     End Function
     Private Sub ShowReportDaramad(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -282,7 +281,7 @@ Public Class FrmGozareshDaramadRiz
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
             Else
-                DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
+                DialogDescription.Show.ErrorMsgBox(CStr(ResualtBack.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             End If
 
 
@@ -552,8 +551,8 @@ Public Class FrmGozareshDaramadRiz
 
         If RDDate.Checked = True Then
             ' Trim of an empty "0000/00/00" mask leaves only the literals "/  /", so this test
-            ' means "nothing typed". In single-date mode an empty field returns False without a
-            ' message, and the preview does nothing.
+            ' means "nothing typed". In single-date mode an empty field shows a message, takes
+            ' focus and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim VData As New ValidationData
                 If VData.ValidData(txtDate.Text) Then
@@ -570,6 +569,8 @@ Public Class FrmGozareshDaramadRiz
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
