@@ -20,8 +20,7 @@ Public Class FrmGozareshEjare
 #Region "Declare New Variable"
 
     ''' <summary>
-    ''' Set this through GetSetNewSalId before the form loads. Load uses it for the defaults and the
-    ''' report uses it for the period text.
+    ''' Set this through GetSetNewSalId before the form loads. Load uses it for the defaults.
     ''' </summary>
     Private NewSalId As String = "" 'سال كاري
 
@@ -295,7 +294,7 @@ Public Class FrmGozareshEjare
     End Function
 
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
     Private Sub ShowReportMalek(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -307,8 +306,8 @@ Public Class FrmGozareshEjare
             ' Ordering by the seller moein code keeps each landlord's tenant rows together in the
             ' report.
             Dim FillDt As RequireClass.ResultBack.PublicResultBackProfessional = Me.FillDt(StrSearch, ConnStr, " ORDER BY IdPersonForoshandeMoein")
-            ' A query that runs but finds no rows still opens an empty report. Only a failed query
-            ' reaches the "no data" message.
+            ' A query that runs but finds no rows still opens an empty report. A failed query
+            ' shows its error text.
             If FillDt.Result And Not FillDt.ResultError Then
                 Dt = CType(FillDt.Obj, DataTable)
                 If Not Dt Is Nothing Then
@@ -337,7 +336,7 @@ Public Class FrmGozareshEjare
                     Me.ShowReport(ConnStr, IdSal, Dt, Me.CreateColumn(), RetReportDesc1(), RetReportDesc2())
                 End If
             Else
-                DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
+                DialogDescription.Show.ErrorMsgBox(CStr(FillDt.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             End If
         Catch ex As Exception
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام دريافت اطلاعات.")
@@ -426,7 +425,7 @@ Public Class FrmGozareshEjare
 
     ''' <summary>
     ''' Builds the period line of the report header, and must follow the same branches as
-    ''' CreatePublicSearch. It uses NewSalId, not the year chosen in CmbSal. RdSal and RdAllMah
+    ''' CreatePublicSearch. It uses the year chosen in CmbSal. RdSal and RdAllMah
     ''' produce the same text.
     ''' </summary>
     Private Function GetDateForReport(ByVal IdSal As String) As String
@@ -602,7 +601,7 @@ Public Class FrmGozareshEjare
         Dim flag As Boolean = True
         If RDDate.Checked Then
             ' An untouched mask "0000/00/00" trims to "/  /", so this test means "nothing typed".
-            ' For a single date, an empty box returns False with no message.
+            ' For a single date, an empty box shows a message, takes focus and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim MD As New RequireClass.ValidationData
                 If MD.ValidData(txtDate.Text) Then
@@ -618,6 +617,8 @@ Public Class FrmGozareshEjare
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
