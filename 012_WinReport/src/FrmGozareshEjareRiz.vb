@@ -308,7 +308,7 @@ Public Class FrmGozareshEjareRiz
     End Function
 
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
 
     End Function
 
@@ -441,8 +441,8 @@ Public Class FrmGozareshEjareRiz
     End Function
 
     ''' <summary>
-    ''' RdSal and RdAllMah produce the same text. IdSal comes from NewSalId, while the query filter
-    ''' uses the year selected in CmbSal.
+    ''' RdSal and RdAllMah produce the same text. IdSal comes from the year selected in CmbSal,
+    ''' as the query filter does.
     ''' </summary>
     Private Function GetDateForReport(ByVal IdSal As String) As String
         Dim ClassDateTime As New RequireClass.ClassDateTime
@@ -627,8 +627,8 @@ Public Class FrmGozareshEjareRiz
     Public Function ValidationPublicData(ByVal IdSal As String, ByVal ConnStr As String) As Boolean
 
         If RDDate.Checked = True Then
-            ' An untouched mask trims to "/  /". In this mode an empty box returns False with no
-            ' message and no focus change.
+            ' An untouched mask trims to "/  /". In this mode an empty box shows a message, takes
+            ' focus and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim ValidData01 As New RequireClass.ValidationData
                 If ValidData01.ValidData(Me.txtDate.Text) = True Then
@@ -646,6 +646,8 @@ Public Class FrmGozareshEjareRiz
                     Return False
                 End If
             Else
+                Me.txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
