@@ -266,7 +266,7 @@ Public Class FrmGozareshHazine
         Return Me.Text
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(GetSetNewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
     Private Sub ShowReportHazine(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
         Dim Result As PublicResultBackProfessional
@@ -289,9 +289,11 @@ Public Class FrmGozareshHazine
                     Next
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
+            ElseIf Result.ResultError Then
+                ' FillDt reports errors through ResultError instead of throwing, with the message
+                ' in Obj.
+                ErrorMsgBox(CStr(Result.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
-                ' Also reached when FillDt failed, because it reports errors through ResultError
-                ' instead of throwing.
                 InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
         Catch ex As Exception
@@ -541,8 +543,8 @@ Public Class FrmGozareshHazine
         Dim Ar(4) As String
         Ar(0) = "محدوده تاريخ بايد مابين "
         If RDDate.Checked = True Then
-            ' A trimmed "/  /" is treated as an empty date. An empty single date returns False
-            ' without a message, so the preview does nothing.
+            ' A trimmed "/  /" is treated as an empty date. An empty single date shows a message,
+            ' takes focus and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 ValidForm = New ValidationData
                 If ValidForm.ValidData(txtDate.Text) Then
@@ -565,6 +567,8 @@ Public Class FrmGozareshHazine
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
