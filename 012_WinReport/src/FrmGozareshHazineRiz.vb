@@ -279,7 +279,7 @@ Public Class FrmGozareshHazineRiz
         Return Me.Text
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(GetSetNewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
     Private Sub ShowReportHazine(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -307,6 +307,8 @@ Public Class FrmGozareshHazineRiz
                     ' the not-found message.
                     ShowReport(ConnStr, IdSal, dt, CreateColumn, RetReportDesc1(), RetReportDesc2())
                 End If
+            ElseIf Result.ResultError Then
+                ErrorMsgBox(CStr(Result.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -529,8 +531,8 @@ Public Class FrmGozareshHazineRiz
         Dim IsValid As Boolean = True
 
         If RDDate.Checked Then
-            ' An empty masked box reads as "/  /" once trimmed. Here an empty single date returns
-            ' False without a message.
+            ' An empty masked box reads as "/  /" once trimmed. Here an empty single date shows a
+            ' message, takes focus and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim Valid As ValidationData
                 Valid = New ValidationData
@@ -548,6 +550,8 @@ Public Class FrmGozareshHazineRiz
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
