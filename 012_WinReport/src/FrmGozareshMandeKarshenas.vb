@@ -234,7 +234,7 @@ Public Class FrmGozareshMandeKarshenas
         Return Text
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
     Private Sub ShowReportPersons(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
         Progress.Value = 0
@@ -261,6 +261,8 @@ Public Class FrmGozareshMandeKarshenas
                     Next
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
+            ElseIf ResultBackData.ResultError = True Then
+                DialogDescription.Show.ErrorMsgBox(CStr(ResultBackData.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -476,6 +478,8 @@ Public Class FrmGozareshMandeKarshenas
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
