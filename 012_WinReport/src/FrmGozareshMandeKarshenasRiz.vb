@@ -262,8 +262,8 @@ Public Class FrmGozareshMandeKarshenasRiz
     End Function
 
     Private Function RetReportDesc2() As String
-        ' The heading uses NewSalId, not the year picked in CmbSal.
-        Return GetDateForReport(NewSalId)
+        ' The heading uses the year picked in CmbSal, the same year the filter uses.
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
     Private Sub ShowReportPersons(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -275,7 +275,7 @@ Public Class FrmGozareshMandeKarshenasRiz
             ' Sorting by IdKarshenas keeps each expert's entries together in the grid.
             Result = FillDt(StrSearch, ConnStr, " ORDER BY IdKarshenas")
             ' FillDt catches its own exceptions, so a query failure arrives here as ResultError
-            ' and takes the not-found branch. An empty but successful result still opens the
+            ' and its message is shown as an error. An empty but successful result still opens the
             ' report.
             If Result.Result = True And Result.ResultError = False Then
                 Dim Dt As DataTable
@@ -291,6 +291,8 @@ Public Class FrmGozareshMandeKarshenasRiz
                     Next
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
+            ElseIf Result.ResultError = True Then
+                DialogDescription.Show.ErrorMsgBox(CStr(Result.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
