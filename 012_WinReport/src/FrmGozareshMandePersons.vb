@@ -257,7 +257,7 @@ Public Class FrmGozareshMandePersons
 
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CStr(CmbSal.SelectedItem.Id))
 
     End Function
     Private Sub ShowReportPersons(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -296,6 +296,8 @@ Public Class FrmGozareshMandePersons
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1(), RetReportDesc2())
                 End If
 
+            ElseIf FillDtFunc.ResultError = True Then
+                ErrorMsgBox(CStr(FillDtFunc.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
