@@ -99,4 +99,43 @@ Public Class PicPreviewTests
             Directory.Delete(Dir, True)
         End Try
     End Sub
+
+    ' The user's program for a customer's file is Viewer: frmPerviewOnlyImageOfCustomer opens the file with it; the form is closed once its worker has finished.
+    Private Shared Sub ViewWith(ByVal Viewer As String)
+        Dim User As String = UniqueName("pic")
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Temp"))
+        Scalar("INSERT INTO tblPathSoftware (Name, Path, UserName) VALUES ('viewer', @p, @u)", "@p", Viewer, "@u", User)
+        Dim Frm As New frmPerviewOnlyImageOfCustomer With {.GetSetFile = New Byte() {1, 2, 3}, .GetSetRow = "1", .GetSetUserName = User}
+        Dim Worker As ComponentModel.BackgroundWorker = CType(GetType(frmPerviewOnlyImageOfCustomer).GetProperty("BackgroundWorker1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm), ComponentModel.BackgroundWorker)
+        Dim Clicked As Boolean = False, Done As Boolean = False
+        AddHandler Worker.RunWorkerCompleted, Sub() Done = True
+        Try
+            Driving(Sub() Frm.ShowDialog(), Sub()
+                                                If Not Clicked Then
+                                                    CType(Find(Frm, "CmbSoftware"), ComboBox).SelectedIndex = 0
+                                                    Clicked = True
+                                                    ClickLater(Frm, "btnEdit")
+                                                ElseIf Done Then
+                                                    Frm.Close()
+                                                End If
+                                            End Sub)
+        Finally
+            Scalar("DELETE FROM tblPathSoftware WHERE UserName = @u", "@u", User)
+        End Try
+    End Sub
+
+    ' The file written for the user's program (Temp\ViewFile.POU) is deleted once the program has closed.
+    <Fact>
+    Public Sub CustomersFileIsDeletedAfterItsProgramCloses()
+        ViewWith("/bin/true")
+        NoErrors()
+        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Temp", "ViewFile.POU")))
+    End Sub
+
+    ' A program that cannot be started (its file is gone) is reported to the user.
+    <Fact>
+    Public Sub ProgramThatCannotStartIsReported()
+        ViewWith(Path.Combine(Path.GetTempPath(), UniqueName("gone"), "viewer.sh"))
+        Assert.Contains(Messages, Function(M) M.StartsWith(DialogDescription.Resources.CaptionError))
+    End Sub
 End Class
