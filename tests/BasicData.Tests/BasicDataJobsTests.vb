@@ -161,6 +161,40 @@ Public Class BasicDataJobsTests
         End Try
     End Sub
 
+    ' A boulevard moved to another region and then renamed stays in the region it was moved to.
+    <Fact>
+    Public Sub BoulevardMovedThenRenamedKeepsItsNewRegion()
+        Dim Mantaghe2 As String = UniqueName("منطقه")
+        Dim Name As String = UniqueName("بلوار")
+        Dim IdOstan As Long = AddRow("tblOstan", "Name", UniqueName("استان"))
+        Dim IdShahr As Long = AddRow("tblShahr", "IdOstan, Name", IdOstan, UniqueName("شهر"))
+        Dim IdMantaghe1 As Long = AddRow("tblMantaghe", "IdShahr, Name", IdShahr, UniqueName("منطقه"))
+        Dim IdMantaghe2 As Long = AddRow("tblMantaghe", "IdShahr, Name", IdShahr, Mantaghe2)
+        Dim IdBolvar As Long = AddRow("tblBolvar", "IdMantaghe, Name", IdMantaghe1, Name)
+        Dim List As FrmBolvar = Open(New FrmBolvar With {.GetSetUserName = "admin"})
+        Try
+            SelectOnly(Lv(List), Row(Lv(List), 4, Name))
+            ClickMenu(List, "ToolStripMenuItem3", OnForm("FrmEditBolvar", Sub(F)
+                                                                             Press(F, "BtnMantaghe")
+                                                                             Press(F, "BtnAccept")
+                                                                         End Sub), Job.Pick("FrmMantaghe", 3, Mantaghe2))
+            SelectOnly(Lv(List), Row(Lv(List), 4, Name))
+            ClickMenu(List, "ToolStripMenuItem3", OnForm("FrmEditBolvar", Sub(F)
+                                                                             SetText(F, "txtname", UniqueName("بلوار"))
+                                                                             Press(F, "BtnAccept")
+                                                                         End Sub))
+            NoErrors()
+            Assert.Equal(IdMantaghe2, CLng(Scalar("SELECT IdMantaghe FROM tblBolvar WHERE Id = @id", "@id", IdBolvar)))
+        Finally
+            List.Close()
+            DeleteRow("tblBolvar", IdBolvar)
+            DeleteRow("tblMantaghe", IdMantaghe1)
+            DeleteRow("tblMantaghe", IdMantaghe2)
+            DeleteRow("tblShahr", IdShahr)
+            DeleteRow("tblOstan", IdOstan)
+        End Try
+    End Sub
+
     ' MenuItem0135 streets: the boulevard is picked in FrmBolvar.
     <Fact>
     Public Sub Streets()
