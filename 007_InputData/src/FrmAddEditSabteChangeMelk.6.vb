@@ -262,7 +262,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
             com.Parameters.Add("@PriceNerkhKarshenas", SqlDbType.Decimal).Value = If(CheckKarshenasNerkh.Checked, Convert.ToDecimal(Trim(UltraMskPriceNerkhKarshenas.Text)), 0D)
             com.Parameters.Add("@PriceNerkhSabetKarshenas", SqlDbType.Decimal).Value = If(CheckKarshenasSabet.Checked, Convert.ToDecimal(Trim(UltraMskSabetKarshenas.Text)), 0D)
             com.Parameters.Add("@Description", SqlDbType.VarChar, 200).Value = Trim(txtDesc.Text)
-            Dim Gharardad As String = "قرارداد " & TxtShomare.Text & " مورخه " & txtDate.Text & " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv1.Persons.FN_LN & " فروشنده " & sv2.Persons.FN_LN
+            Dim Gharardad As String = "قرارداد " & TxtShomare.Text & " مورخه " & txtDate.Text & " و كد رهگيري " & TxtIdRahgiri.Text & " خريدار " & sv2.Persons.FN_LN & " فروشنده " & sv1.Persons.FN_LN
             com.Parameters.Add("@Description1", SqlDbType.VarChar, 200).Value = "خريد از " & sv1.Persons.FN_LN & " طي قرارداد شماره " & TxtShomare.Text & " مورخه " & txtDate.Text & " و كد رهگيري " & TxtIdRahgiri.Text
             com.Parameters.Add("@Description2", SqlDbType.VarChar, 200).Value = "فروش به " & sv2.Persons.FN_LN & " طي قرارداد شماره " & TxtShomare.Text & " مورخه " & txtDate.Text & " و كد رهگيري " & TxtIdRahgiri.Text
             com.Parameters.Add("@Description3", SqlDbType.VarChar, 200).Value = Gharardad & " كارشناس " & txtKarshenas.Text
@@ -277,8 +277,8 @@ Partial Public Class FrmAddEditSabteChangeMelk
 
             ' Extra experts as in AddData: numbered from 2, their shares summed with the main expert's.
             Dim cnt As Integer = 2
-            Dim sumPriceNerkhKarshenas As Decimal = CDec(UltraMskPriceNerkhKarshenas.Text)
-            Dim sumPriceNerkhSabetKarshenas As Decimal = CDec(UltraMskSabetKarshenas.Text)
+            Dim sumPriceNerkhKarshenas As Decimal = If(CheckKarshenasNerkh.Checked, CDec(UltraMskPriceNerkhKarshenas.Text), 0D)
+            Dim sumPriceNerkhSabetKarshenas As Decimal = If(CheckKarshenasSabet.Checked, CDec(UltraMskSabetKarshenas.Text), 0D)
             For Each v As SaveItem.PublicSVKarshenasCalc In ArrOfSVKarshenasCalc2
                 com.Parameters.Add("@IdKarshenas" & cnt, SqlDbType.Decimal).Value = v.IdKarshenas
                 com.Parameters.Add("@IdNerkhKarshenas" & cnt, SqlDbType.Decimal).Value = v.IdNerkhKarshenas
