@@ -178,15 +178,15 @@ Partial Public Class FrmAddEditSabteChangeMelk
                     vbCrLf & _
                     "نرخ كميسيون فروشنده:" & txtNerkhForoshande.Text & SeperatorForTafsilyGroup & _
                     "مبلغ نرخ كميسيون:" & UltraMskPriceNerkhForoshande.Text & SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetForooshande.Text & "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetForooshande.Text & SeperatorForTafsilyGroup & "كل كميسيون فروشنده:" & UltraMskPriceKolForoshande.Text & _
                     vbCrLf & _
                        "نرخ كميسيون خريدار:" & txtNerkhKharidar.Text & SeperatorForTafsilyGroup & _
                     "مبلغ نرخ كميسيون:" & UltraMskPriceNerkhKharidar.Text & SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetKharidar.Text & "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetKharidar.Text & SeperatorForTafsilyGroup & "كل كميسيون خريدار:" & UltraMskPriceKolKharidar.Text & _
                     vbCrLf & _
                      "نرخ كميسيون كارشناس:" & txtNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
                     "مبلغ كميسيون:" & UltraMskPriceNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
-                    "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & _
+                    "كميسيون ثابت:" & UltraMskSabetKarshenas.Text & SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & UltraMskPriceKolKarshenas.Text & _
                     vbCrLf
 
                     ' Only the extra appraiser controls with AllowUC set add a line, and each
@@ -195,7 +195,7 @@ Partial Public Class FrmAddEditSabteChangeMelk
                         If oU.AllowUC Then
                             TxtDescAll.Text &= "نرخ كميسيون كارشناس:" & oU.txtNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
                    "مبلغ كميسيون:" & oU.UltraMskPriceNerkhKarshenas.Text & SeperatorForTafsilyGroup & _
-                   "كميسيون ثابت:" & oU.UltraMskSabetKarshenas.Text & "كل كميسيون كارشناس:" & oU.UltraMskPriceKolKarshenas.Text & _
+                   "كميسيون ثابت:" & oU.UltraMskSabetKarshenas.Text & SeperatorForTafsilyGroup & "كل كميسيون كارشناس:" & oU.UltraMskPriceKolKarshenas.Text & _
                    vbCrLf
                         End If
 
