@@ -22,6 +22,10 @@ Partial Public Class FrmAddEditSabteChangeMelk
         If ResultBackDate.Result And Not ResultBackDate.ResultError Then
             MaxDateEslahiGhati = CStr(ResultBackDate.Obj.DateGhati)
         End If
+        If ResultBackDate.ResultError Then
+            DialogDescription.Show.ErrorMsgBox("", False, "بروز خطا در هنگام دريافت تاريخ قطعي از بانك اطلاعاتي. مجددا تلاش نماييد.")
+            Exit Sub
+        End If
         If Not MaxDateEslahiGhati < txtDate.Text Then
             DialogDescription.Show.InfoMsgBox("كليه عملياتها تا تاريخ" & MaxDateEslahiGhati & "قطعي شده اند.")
             Exit Sub
