@@ -219,20 +219,21 @@ Partial Public Class FrmAddEditSabteForooshVam
                         ' it is not numeric.
                         PriceNerkh += (((PriceKol - PublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(PublicNerkhSaveItem.Name)) / 100)
                         IsEnter = True
+                        Exit For
                     Else
                         PriceNerkh += PublicNerkhSaveItem.PriceNerkh
                         IsEnter = True
                     End If
                 End If
             Next
-            ' After the loop this is the last tier. The rate text and the Tag shown are that
-            ' tier's, whichever tier the price fell in.
+            ' After the loop this is the tier the price fell in (the last tier when none holds
+            ' it). The rate text and the Tag shown are that tier's.
             txtNerkhForoshande.Text = PublicNerkhSaveItem.Name
             UltraMskPriceNerkhForoshande.Text = PriceNerkh
             txtNerkhForoshande.Tag = PublicNerkhSaveItem
+            UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
             ' The expert fee depends on both parties' totals, so it is recomputed whenever a
-            ' party's rate changes. It reads UltraMskPriceKolForoshande as it stands before
-            ' BtnNerkhForoshande_Click adds the fixed fee to the new rate fee.
+            ' party's rate changes, from the seller total just refreshed above.
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text)) / 100
                 UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
@@ -285,6 +286,7 @@ Partial Public Class FrmAddEditSabteForooshVam
                     If PriceKol <= PublicNerkhSaveItem.PriceTa Then
                         PriceNerkh += (((PriceKol - PublicNerkhSaveItem.PriceAz) * Convert.ToDecimal(PublicNerkhSaveItem.Name)) / 100)
                         IsEnter = True
+                        Exit For
                     Else
                         PriceNerkh += PublicNerkhSaveItem.PriceNerkh
                         IsEnter = True
@@ -294,8 +296,7 @@ Partial Public Class FrmAddEditSabteForooshVam
             txtNerkhKharidar.Text = PublicNerkhSaveItem.Name
             UltraMskPriceNerkhKharidar.Text = PriceNerkh
             txtNerkhKharidar.Tag = PublicNerkhSaveItem
-            ' The same reading order applies here: UltraMskPriceKolKharidar still holds the buyer
-            ' total from before BtnNerkhKharidar_Click refreshes it.
+            UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
             If txtNerkhKarshenas.Tag IsNot Nothing Then
                 UltraMskPriceNerkhKarshenas.Text = Convert.ToDecimal(txtNerkhKarshenas.Text) * (Convert.ToDecimal(UltraMskPriceKolForoshande.Text) + Convert.ToDecimal(UltraMskPriceKolKharidar.Text)) / 100
                 UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
@@ -413,6 +414,7 @@ Partial Public Class FrmAddEditSabteForooshVam
 
     Private Sub txtNerkhKarshenas_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNerkhKarshenas.KeyPress
         ClickBtnNerkhKarshenas()
+        UltraMskPriceKolKarshenas.Text = Convert.ToDecimal(UltraMskPriceNerkhKarshenas.Text) + Convert.ToDecimal(UltraMskSabetKarshenas.Text)
     End Sub
 
     Private Sub txtDesc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDesc.KeyPress
