@@ -25,6 +25,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             MyDI.Foroshande.Persons.TelNumber1 = Sv1.Persons.TelNumber1
             MyDI.Foroshande.Persons.TelNumber2 = Sv1.Persons.TelNumber2
             MyDI.Foroshande.Persons.FaxNumber = Sv1.Persons.FaxNumber
+            MyDI.Foroshande.Persons.Mobil = Sv1.Persons.Mobil
             MyDI.Foroshande.Address = Sv1.Address
             MyDI.Kharidar.Id = Sv2.Id
             MyDI.Kharidar.Name = Sv2.Name
@@ -34,6 +35,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             MyDI.Kharidar.TelNumber1 = Sv2.TelNumber1
             MyDI.Kharidar.TelNumber2 = Sv2.TelNumber2
             MyDI.Kharidar.FaxNumber = Sv2.FaxNumber
+            MyDI.Kharidar.Mobil = Sv2.Mobil
             MyDI.Karshenas.Id = Sv3.Id
             MyDI.Karshenas.Name = Sv3.Name
             MyDI.Karshenas.Family = Sv3.Family
