@@ -136,6 +136,34 @@ Public Class DealFaultTests
         End Try
     End Sub
 
+    ' Issue 38: a rate button of the other deals takes the band that holds the price, not the
+    ' table's last band, and an expert rate chosen before works its share out from the new total.
+    <Theory>
+    <InlineData("FrmAddEditSabteForooshVam")>
+    <InlineData("FrmAddEditSabteForooshPhone")>
+    <InlineData("FrmAddEditSabteForooshSarGhofli")>
+    <InlineData("FrmAddEditSabtePishForoosh")>
+    Public Sub ARateButtonTakesThePricesBandAndTheExpertShareFollows(ByVal Name As String)
+        Dim IdGroup As Decimal = ThreeBands()
+        Dim Frm As Form = CType(Activator.CreateInstance(GetType(UcKarshenasCalc).Assembly.GetType("InputData." & Name)), Form)
+        CallByName(Frm, "GetSetUserName", CallType.Let, "admin")
+        CallByName(Frm, "GetSetNewSalId", CallType.Let, SalId)
+        Try
+            Open(Frm)
+            Check(Frm, "CheckKarshenasNerkh", True)
+            SetPicked(Frm, "txtNerkhKarshenas", "10", New PublicNerkhKarshenasSaveItem With {.Id = 1, .Name = 10})
+            SetText(Frm, "UltraMskPriceKol", "3000000")
+            Check(Frm, "CheckForoshandeNerkh", True)
+            PickGroup(Frm, "BtnNerkhForoshande_Click", IdGroup)
+            ' 10,000 for the band passed, 2,000,000 x 2 / 100 in the band holding the price; the expert 10% of it.
+            Assert.Equal(2D, CDec(Find(Frm, "txtNerkhForoshande").Text))
+            Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceKolForoshande").Text))
+            Assert.Equal(5000D, CDec(Find(Frm, "UltraMskPriceNerkhKarshenas").Text))
+        Finally
+            Frm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ExchangeFormTakesASecondExchangeAfterASave()
         Dim Rate As PublicNerkhKarshenasSaveItem = NewNerkhKarshenas(10)
