@@ -131,4 +131,32 @@ Public Class ForoshTests
                 Assert.Null(RowWith(Lv(List), Seed.FacilityDetail))
             End Sub)
     End Sub
+
+    ''' <summary>Copying a listing loaded from the database keeps its sale date (it is a Gregorian date already).</summary>
+    <Fact>
+    Public Sub CopyOfPropertyForSale()
+        Dim B As New Seed
+        Dim Desc As String = UniqueName("كپي")
+        Dim List As FrmForosh = Open(New FrmForosh With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetStrSearch = Mine(B)})
+        Try
+            Dim NewFrm As Form = Open(New FrmNewForosh With {.GetSetUserName = "admin", .GetSetNewSalId = "1405", .GetSetLst = Lv(List)})
+            SetTag(NewFrm, "txtPersons", B.Person)
+            SetTag(NewFrm, "txtStreet", B.Street)
+            SetText(NewFrm, "txtAddress", "خيابان بهار پلاك 2")
+            SetText(NewFrm, "txtArea", "90")
+            SetText(NewFrm, "txtPrice", "4000000000")
+            SetText(NewFrm, "txtDescription", Desc)
+            ClickAnswering(NewFrm, "BtnAccept")
+            NewFrm.Close()
+            NoErrors()
+            Assert.True(List.RefreshData(ConnStr, List.GetSetStrSearch, List.GetSetStrSearch2))
+            SelectOnly(Lv(List), RowWith(Lv(List), Desc))
+            ClickMenu(List, "ToolStripMenuItem8")
+            NoErrors()
+            Assert.Equal(2, Count("tblFacilityHome", "Description", Desc))
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(DISTINCT DateForosh) FROM tblFacilityHome WHERE Description = @d", "@d", Desc)))
+        Finally
+            List.Close()
+        End Try
+    End Sub
 End Class
