@@ -2,7 +2,7 @@ Imports Xunit
 Imports InputData
 Imports RequireClass.SaveItem
 
-' The property-sale deals' list (MenuItem0311) shows each value of a row under its own heading.
+' The deal lists (the property sales' MenuItem0311, the phone-line and loan sales') show each value of a row under its own heading.
 Public Class ListColumnTests
     <Fact>
     Public Sub PropertySaleRowShowsEachValueUnderItsHeading()
@@ -25,6 +25,36 @@ Public Class ListColumnTests
         Finally
             List.Close()
             Scalar("DELETE FROM tblSabteMelk WHERE Id = @i", "@i", Id)
+        End Try
+    End Sub
+
+    ''' <summary>The phone-line deals' list searched on its sale-request code column (the phone line's code it shows) finds that deal.</summary>
+    <Fact>
+    Public Sub PhoneSaleSearchOnTheRequestCodeFindsTheDeal()
+        Dim Deal As DataRow = OtherDealTests.SaveDeal(New FrmAddEditSabteForooshPhone With {.GetSetUserName = "admin", .GetSetNewSalId = SalId}, "tblPhone", New PublicPhoneSaveItem, "tblSabtePhone", "IdPhone")
+        Dim List As FrmSabteForooshPhone = Open(New FrmSabteForooshPhone With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Try
+            Dim Col As ColumnHeader = Lv(List).Columns.Cast(Of ColumnHeader)().First(Function(C) C.Text = "كد تقاضاي فروش")
+            Assert.True(List.RefreshData(ConnStr, " ( " & CType(Col.Tag, PublicDataTypeForColumn).ColumnName & " = " & CDec(Deal("IdPhone")) & " )"))
+            Assert.Contains(Lv(List).Items.Cast(Of ListViewItem)(), Function(Itm) CDec(CType(Itm.Tag, PublicSabtePhoneSaveItem).Id) = CDec(Deal("Id")))
+            For Each Itm As ListViewItem In Lv(List).Items
+                Assert.Equal(CStr(Deal("IdPhone")), Cell(Itm, "كد تقاضاي فروش"))
+            Next
+        Finally
+            List.Close()
+        End Try
+    End Sub
+
+    ''' <summary>The loan deals' list shows a saved loan sale, also one whose loan has no amount stored.</summary>
+    <Fact>
+    Public Sub LoanSaleListShowsTheDeal()
+        Dim Deal As DataRow = OtherDealTests.SaveDeal(New FrmAddEditSabteForooshVam With {.GetSetUserName = "admin", .GetSetNewSalId = SalId}, "tblVam", New PublicVamSaveItem, "tblSabteVam", "IdVam")
+        Dim List As FrmSabteForooshVam = Open(New FrmSabteForooshVam With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
+        Try
+            NoErrors()
+            Assert.Contains(Lv(List).Items.Cast(Of ListViewItem)(), Function(Itm) CDec(CType(Itm.Tag, PublicSabteVamSaveItem).Id) = CDec(Deal("Id")))
+        Finally
+            List.Close()
         End Try
     End Sub
 End Class
