@@ -191,52 +191,6 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 38: the exchange's voucher texts name the first owner (the voucher's seller, "خريد از")
-    ' as seller and the second as buyer, on a save and on an edit.
-    <Fact>
-    Public Sub ExchangeVoucherNamesTheFirstOwnerAsSeller()
-        Dim List As FrmSabteChangeMelk = Open(New FrmSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId})
-        Dim Frm As New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId, .GetSetLst = Lv(List)}
-        Try
-            Open(Frm)
-            Dim Listing1 As PublicFacilityHomeStaticSaveItem = FillExchange(Frm)
-            Dim Listing2 As PublicFacilityHomeStaticSaveItem = Find(Frm, "txtIdForosh2").Tag
-            Dim Parties As String = " خريدار " & Listing2.Persons.FN_LN & " فروشنده " & Listing1.Persons.FN_LN
-            Check(Frm, "CheckForoshandeSabet", True)
-            SetText(Frm, "UltraMskSabetForooshande", "700000")
-            Check(Frm, "CheckKarshenasSabet", True)
-            SetText(Frm, "UltraMskSabetKarshenas", "100000")
-            Raise(Frm, "BtnAccept_Click")
-            NoErrors()
-            Dim Id As Object = Scalar("SELECT Id FROM tblSabteChangeMelk WHERE IdFacilityHome1 = @l", "@l", Listing1.Id)
-            Dim IdSanad As Object = Scalar("SELECT IdSanad FROM tblSabteChangeMelk WHERE Id = @i", "@i", Id)
-            Dim Sql As String = "SELECT Description FROM tblSanadDetails WHERE IdSanad = @s AND IdKol IN (103, 105)"
-            Assert.Equal(2, Table(Sql, "@s", IdSanad).Rows.Count)
-            For Each R As DataRow In Table(Sql, "@s", IdSanad).Rows
-                Assert.Contains(Parties, CStr(R("Description")))
-            Next
-
-            Assert.True(List.RefreshData(ConnStr, ""))
-            Dim Itm As ListViewItem = Nothing
-            For Each R As ListViewItem In Lv(List).Items
-                If CDec(CType(R.Tag, PublicSabteChangeMelkSaveItem).Id) = CDec(Id) Then Itm = R
-            Next
-            Dim Edit As FrmAddEditSabteChangeMelk = Open(New FrmAddEditSabteChangeMelk With {.GetSetUserName = "admin", .GetSetNewSalId = SalId,
-                                                              .GetSetProperties = Itm.Tag, .GetSetItem = Itm, .GetSetFormMode = FrmAddEditSabteChangeMelk.FormMode.EditMode})
-            SetText(Edit, "UltraMskSabetForooshande", "900000")
-            Raise(Edit, "BtnAccept_Click")
-            NoErrors()
-            Assert.Equal(2, Table(Sql, "@s", IdSanad).Rows.Count)
-            For Each R As DataRow In Table(Sql, "@s", IdSanad).Rows
-                Assert.Contains(Parties, CStr(R("Description")))
-            Next
-            Edit.Close()
-        Finally
-            Frm.Close()
-            List.Close()
-        End Try
-    End Sub
-
     <Fact>
     Public Sub DealEditedByOneUserCanThenBeEditedByAnother()
         Dim Deal As DataRow = OtherDealTests.SaveDeal(New FrmAddEditSabteForooshRahnEjare With {.GetSetUserName = "admin", .GetSetNewSalId = SalId},

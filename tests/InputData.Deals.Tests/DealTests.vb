@@ -85,6 +85,7 @@ Public Class DealTests
         Try
             Open(Frm)
             Dim Listing1 As PublicFacilityHomeStaticSaveItem = FillExchange(Frm)
+            Dim Listing2 As PublicFacilityHomeStaticSaveItem = Find(Frm, "txtIdForosh2").Tag
             SetText(Frm, "TxtIdRahgiri", "X-" & Listing1.Id)
             Assert.Equal(1000000000D, CDec(Find(Frm, "UltraMskPriceSub2").Text))
             Check(Frm, "CheckForoshandeSabet", True)
@@ -100,6 +101,14 @@ Public Class DealTests
             Assert.Equal(1, Deal.Rows.Count)
             Dim IdSanad As Object = Deal.Rows(0)("IdSanad")
             Assert.Equal(New List(Of String) From {"101:700000:0", "101:800000:0", "102:0:100000", "103:100000:0", "105:0:700000", "105:0:800000"}, SanadRows(IdSanad))
+            ' Issue 38: the voucher's texts name the first owner ("خريد از") as seller and the second as buyer, on the save and on the edit.
+            Dim Parties As String = " خريدار " & Listing2.Persons.FN_LN & " فروشنده " & Listing1.Persons.FN_LN
+            Dim TextsNameTheParties As Action = Sub()
+                                                    For Each R As DataRow In Table("SELECT Description FROM tblSanadDetails WHERE IdSanad = @s AND IdKol IN (103, 105)", "@s", IdSanad).Rows
+                                                        Assert.Contains(Parties, CStr(R("Description")))
+                                                    Next
+                                                End Sub
+            TextsNameTheParties()
             Assert.Equal(1000000000D, CDec(Deal.Rows(0)("PriceSub")))
             ' The list shows the new exchange at once.
             Dim Shown As Boolean = False
@@ -125,6 +134,7 @@ Public Class DealTests
             Raise(Edit, "BtnAccept_Click")
             NoErrors()
             Assert.Equal(New List(Of String) From {"101:800000:0", "101:900000:0", "102:0:100000", "103:100000:0", "105:0:800000", "105:0:900000"}, SanadRows(IdSanad))
+            TextsNameTheParties()
             Assert.Equal(900000D, CDec(Scalar("SELECT PriceNerkhSabetForoshande FROM tblSabteChangeMelk WHERE Id = @i", "@i", Deal.Rows(0)("Id"))))
             ' The list row shows the edit (UpdateDirectItem) and keeps its voucher number.
             Assert.Equal("900000", Itm.SubItems(23).Text)
