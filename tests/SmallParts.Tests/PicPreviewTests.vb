@@ -67,10 +67,8 @@ Public Class PicPreviewTests
     ' A customer's file (its bytes from the listing's file list) is opened with the program the user set for it in tblPathSoftware.
     <Fact>
     Public Sub CustomersPictureOpensWithTheUsersProgram()
-        Dim User As String = UniqueName("pic")
         Dim Dir As String = Path.Combine(Path.GetTempPath(), UniqueName("viewer"))
         Directory.CreateDirectory(Dir)
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Temp"))
         Dim Viewer As String = Path.Combine(Dir, "viewer.sh"), Seen As String = Path.Combine(Dir, "seen.png")
         File.WriteAllText(Viewer, "#!/bin/sh" & vbLf & "cp ""$1"" """ & Seen & """" & vbLf)
         Process.Start("chmod", "+x """ & Viewer & """").WaitForExit()
@@ -79,33 +77,23 @@ Public Class PicPreviewTests
             Bmp.Save(Ms, Imaging.ImageFormat.Png)
             Picture = Ms.ToArray()
         End Using
-        Scalar("INSERT INTO tblPathSoftware (Name, Path, UserName) VALUES ('viewer.sh', @p, @u)", "@p", Viewer, "@u", User)
-        Dim Frm As New frmPerviewOnlyImageOfCustomer With {.GetSetFile = Picture, .GetSetRow = "1", .GetSetUserName = User}
-        Dim Clicked As Boolean = False
         Try
-            Driving(Sub() Frm.ShowDialog(), Sub()
-                                                If Not Clicked Then
-                                                    CType(Find(Frm, "CmbSoftware"), ComboBox).SelectedIndex = 0
-                                                    Clicked = True
-                                                    ClickLater(Frm, "btnEdit")
-                                                ElseIf File.Exists(Seen) And Frm.Enabled Then
-                                                    Frm.Close()
-                                                End If
-                                            End Sub)
+            ViewWith(Viewer, Picture)
             NoErrors()
             Assert.Equal(Picture, File.ReadAllBytes(Seen))
+            ' The file written for the user's program (Temp\ViewFile.POU) is deleted once the program has closed.
+            Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Temp", "ViewFile.POU")))
         Finally
-            Scalar("DELETE FROM tblPathSoftware WHERE UserName = @u", "@u", User)
             Directory.Delete(Dir, True)
         End Try
     End Sub
 
-    ' The user's program for a customer's file is Viewer: frmPerviewOnlyImageOfCustomer opens the file with it; the form is closed once its worker has finished.
-    Private Shared Sub ViewWith(ByVal Viewer As String)
+    ' The user's program for a customer's file (Content) is Viewer: frmPerviewOnlyImageOfCustomer opens the file with it; the form is closed once its worker has finished.
+    Private Shared Sub ViewWith(ByVal Viewer As String, ByVal Content() As Byte)
         Dim User As String = UniqueName("pic")
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Temp"))
         Scalar("INSERT INTO tblPathSoftware (Name, Path, UserName) VALUES ('viewer', @p, @u)", "@p", Viewer, "@u", User)
-        Dim Frm As New frmPerviewOnlyImageOfCustomer With {.GetSetFile = New Byte() {1, 2, 3}, .GetSetRow = "1", .GetSetUserName = User}
+        Dim Frm As New frmPerviewOnlyImageOfCustomer With {.GetSetFile = Content, .GetSetRow = "1", .GetSetUserName = User}
         Dim Worker As ComponentModel.BackgroundWorker = CType(GetType(frmPerviewOnlyImageOfCustomer).GetProperty("BackgroundWorker1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm), ComponentModel.BackgroundWorker)
         Dim Clicked As Boolean = False, Done As Boolean = False
         AddHandler Worker.RunWorkerCompleted, Sub() Done = True
@@ -124,18 +112,10 @@ Public Class PicPreviewTests
         End Try
     End Sub
 
-    ' The file written for the user's program (Temp\ViewFile.POU) is deleted once the program has closed.
-    <Fact>
-    Public Sub CustomersFileIsDeletedAfterItsProgramCloses()
-        ViewWith("/bin/true")
-        NoErrors()
-        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Temp", "ViewFile.POU")))
-    End Sub
-
     ' A program that cannot be started (its file is gone) is reported to the user.
     <Fact>
     Public Sub ProgramThatCannotStartIsReported()
-        ViewWith(Path.Combine(Path.GetTempPath(), UniqueName("gone"), "viewer.sh"))
+        ViewWith(Path.Combine(Path.GetTempPath(), UniqueName("gone"), "viewer.sh"), New Byte() {1, 2, 3})
         Assert.Contains(Messages, Function(M) M.StartsWith(DialogDescription.Resources.CaptionError))
     End Sub
 End Class
