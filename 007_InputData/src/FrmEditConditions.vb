@@ -109,7 +109,7 @@ Public Class FrmEditConditions
         Dim ReturnData As New ResultBack.PublicResultBack
         Try
             With LdI
-                Me.txtDate.Text = ToLocalDate(.DateStep)
+                Me.txtDate.Text = New ClassDateTime().GetshamsiHistory(.DateStep)
                 Me.txtIncrease.Text = .IncreaseStep
                 Me.UltraMskPrice.Text = .PriceStep
             End With
@@ -120,11 +120,6 @@ Public Class FrmEditConditions
         Finally
             LoadDateConditions = ReturnData
         End Try
-    End Function
-
-    Private Function ToLocalDate(ByVal d As Date) As String
-        Dim pc As New System.Globalization.PersianCalendar()
-        Return pc.GetYear(d).ToString("0000") & "/" & pc.GetMonth(d).ToString("00") & "/" & pc.GetDayOfMonth(d).ToString("00")
     End Function
 
     Private Sub UltraMskPrice_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles UltraMskPrice.KeyUp
