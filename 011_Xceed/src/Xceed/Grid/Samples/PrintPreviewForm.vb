@@ -62,7 +62,7 @@ Namespace Xceed.Grid.Samples
 					Me.printPreviewControl1.Document.Print()
 				End If
 			Catch ex As Exception
-				System.Windows.Forms.MessageBox.Show(ex.Message)
+				DialogDescription.Show.InfoMsgBox(ex.Message)
 			End Try
 		End Sub
 
@@ -180,7 +180,7 @@ Namespace Xceed.Grid.Samples
 						ShowPageOption()
 				End Select
 			Catch ex As Exception
-				System.Windows.Forms.MessageBox.Show(ex.Message)
+				DialogDescription.Show.InfoMsgBox(ex.Message)
 			End Try
 		End Sub
 
