@@ -297,8 +297,8 @@ Public Class FrmGozareshMandePersonsRiz
 #End Region
 #Region "Reportdesc2"
     Private Function RetReportDesc2() As String
-        ' The description text is built from NewSalId, not from the year chosen in CmbSal.
-        Return GetDateForReport(Me.NewSalId)
+        ' The description text is built from the year chosen in CmbSal.
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 #End Region
 
@@ -312,7 +312,7 @@ Public Class FrmGozareshMandePersonsRiz
             ' Rows are sorted by person first and then by date, so each person's entries stay
             ' together in date order.
             Result = FillDt(StrSearch, ConnStr, " ORDER BY IdPersons,SanadDate")
-            ' Only a failure in FillDt shows the no-data message. An empty table still goes on to
+            ' A failure in FillDt shows its error message. An empty table still goes on to
             ' open the report.
             If Result.Result = True And Result.ResultError = False Then
                 dt = CType(Result.Obj, DataTable)
@@ -331,6 +331,8 @@ Public Class FrmGozareshMandePersonsRiz
                     ShowReport(ConnStr, IdSal, dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
 
+            ElseIf Result.ResultError = True Then
+                DialogDescription.Show.ErrorMsgBox(Convert.ToString(Result.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -568,8 +570,8 @@ Public Class FrmGozareshMandePersonsRiz
         Dim b As Boolean = True
         If Me.RDDate.Checked = True Then
             ' With the mask 0000/00/00 an untouched box reads as spaces around the slashes, so
-            ' after Trim it equals "/  /". An empty single date fails here without any message,
-            ' while the range fields below show one.
+            ' after Trim it equals "/  /". An empty single date fails here with a message, as the
+            ' range fields below do.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim ValidData As New ValidationData
                 If ValidData.ValidData(txtDate.Text) = True Then
@@ -589,6 +591,8 @@ Public Class FrmGozareshMandePersonsRiz
                     Exit Function
                 End If
             Else
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox(, , "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 b = False
                 Exit Function
             End If
