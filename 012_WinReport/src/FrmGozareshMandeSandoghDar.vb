@@ -276,7 +276,7 @@ Public Class FrmGozareshMandeSandoghDar
         Return Me.Text
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
     Private Sub ShowReportPersons(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
@@ -317,6 +317,8 @@ Public Class FrmGozareshMandeSandoghDar
 
                     ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
+            ElseIf Records.ResultError Then
+                ShowMsg.ErrorMsgBox(CStr(Records.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 ShowMsg.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -397,7 +399,7 @@ Public Class FrmGozareshMandeSandoghDar
     End Function
 
     ''' <summary>
-    ''' The year shown here comes from NewSalId, the year set on the form, not from the CmbSal
+    ''' The year shown here comes from IdSal, which the caller takes from the CmbSal
     ''' selection. RdAllMah and RdSal give the same text.
     ''' </summary>
     Private Function GetDateForReport(ByVal IdSal As String) As String
@@ -567,7 +569,7 @@ Public Class FrmGozareshMandeSandoghDar
         ValidationPublicData = True
         If RDDate.Checked Then
             ' An empty box under the 0000/00/00 mask trims to "/  /". In that case single-date
-            ' mode returns False without showing a message.
+            ' mode shows a message and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim VD As New ValidationData
                 If VD.ValidData(txtDate.Text) Then
@@ -584,6 +586,8 @@ Public Class FrmGozareshMandeSandoghDar
                     Return False
                 End If
             Else
+                txtDate.Focus()
+                ShowMsg.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Return False
             End If
         End If
