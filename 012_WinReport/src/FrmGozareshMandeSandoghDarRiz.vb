@@ -270,14 +270,13 @@ Public Class FrmGozareshMandeSandoghDarRiz
         Return Me.Text
     End Function
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(GetSetNewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
 #Region "Report"
     ''' <summary>
     ''' Loads the rows, fills SanadDate2 with the Persian form of SanadDate, then opens the grid
-    ''' report. An empty result still opens the report, because only a failed query shows the
-    ''' not-found message.
+    ''' report. An empty result still opens the report, and a failed query shows its error.
     ''' </summary>
     Private Sub ShowReportPersons(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
         Progress.Value = 0
@@ -300,6 +299,8 @@ Public Class FrmGozareshMandeSandoghDarRiz
                     Next
                     ShowReport(ConnStr, IdSal, Dt1, CreateColumn(), RetReportDesc1(), RetReportDesc2())
                 End If
+            ElseIf ResualtBack.ResultError = True Then
+                Call DialogDescription.Show.ErrorMsgBox(CStr(ResualtBack.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 Call DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -545,8 +546,8 @@ Public Class FrmGozareshMandeSandoghDarRiz
     Public Function ValidationPublicData(ByVal IdSal As String, ByVal ConnStr As String) As Boolean
         Dim ReturnValue As Boolean = True
         If RDDate.Checked = True Then
-            ' An empty masked box trims to "/  /". In the single-date case this returns False
-            ' without any message.
+            ' An empty masked box trims to "/  /". In the single-date case this shows a message
+            ' and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 Dim Obj As New RequireClass.ValidationData
                 If Obj.ValidData(txtDate.Text) = True Then
@@ -563,6 +564,8 @@ Public Class FrmGozareshMandeSandoghDarRiz
                     Exit Function
                 End If
             Else
+                txtDate.Focus()
+                Call DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 ReturnValue = False
                 Exit Function
             End If
