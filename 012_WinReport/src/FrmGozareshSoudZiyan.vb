@@ -227,7 +227,7 @@ Public Class FrmGozareshSoudZiyan
     End Function
 
     Private Function RetReportDesc2() As String
-        Return GetDateForReport(NewSalId)
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
 
 #End Region
@@ -269,6 +269,8 @@ Public Class FrmGozareshSoudZiyan
                     Next
                     Me.ShowReport(ConnStr, IdSal, Dt, CreateColumn, RetReportDesc1, RetReportDesc2)
                 End If
+            ElseIf Result.ResultError Then
+                DialogDescription.Show.ErrorMsgBox(CStr(Result.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
                 DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
             End If
@@ -486,6 +488,8 @@ Public Class FrmGozareshSoudZiyan
                     Return Result
                 End If
             Else
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Result = False
                 Return Result
             End If
