@@ -324,8 +324,7 @@ Public Class FrmGozareshEjareRiz
             SavePub = Me.FillDt(StrSearch, ConnStr, " ORDER BY IdPersonForoshandeMoein")
 
 
-            ' Any FillDt failure, including a connection or SQL error, also takes the else branch.
-            ' FillDt returns Result False in those cases.
+            ' A FillDt failure, such as a connection or SQL error, shows its error message.
             If SavePub.Result = True And Not SavePub.ResultError = True Then
 
                 Dt = CType(SavePub.Obj, DataTable)
@@ -349,6 +348,8 @@ Public Class FrmGozareshEjareRiz
 
                 End If
 
+            ElseIf SavePub.ResultError = True Then
+                DialogDescription.Show.ErrorMsgBox(CStr(SavePub.Obj), True, "بروز خطا در هنگام دريافت اطلاعات.")
             Else
 
                 DialogDescription.Show.InfoMsgBox("اطلاعاتي يافت نگرديد.")
