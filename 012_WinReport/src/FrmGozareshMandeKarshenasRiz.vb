@@ -529,8 +529,8 @@ Public Class FrmGozareshMandeKarshenasRiz
                     Exit Function
                 End If
             Else
-                ' A blank single date returns False without any message, unlike the range fields
-                ' below.
+                txtDate.Focus()
+                DialogDescription.Show.ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 Result = False
                 Exit Function
             End If
