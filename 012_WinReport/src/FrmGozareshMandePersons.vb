@@ -526,7 +526,7 @@ Public Class FrmGozareshMandePersons
         Dim ValidationData2 As ValidationData
         If RDDate.Checked = True Then
             ' "/  /" is what an unfilled 0000/00/00 mask trims down to. For a single date, an
-            ' empty box returns False without showing any message.
+            ' empty box shows a message and returns False.
             If Trim(txtDate.Text) <> "/  /" Then
                 ValidationData = New ValidationData
                 If ValidationData.ValidData(txtDate.Text) = True Then
@@ -545,6 +545,8 @@ Public Class FrmGozareshMandePersons
                     Exit Function
                 End If
             Else
+                txtDate.Focus()
+                ErrorMsgBox("", False, "لطفا تاريخ را به طور صحيح وارد نماييد.")
                 ValidationPublicData = False
                 Exit Function
             End If
