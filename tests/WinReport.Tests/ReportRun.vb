@@ -2,7 +2,8 @@ Imports System.Drawing.Printing
 
 ''' <summary>
 ''' Runs a report form as FrmMain opens it (GetSetUserName, GetSetNewSalId, ShowDialog) and as the
-''' user works it: the default filters (the working year, all parties), then the preview button.
+''' user works it: the default filters (the working year, or the year picked as Year, all
+''' parties), then the preview button.
 ''' The report grid window (CssReportGridEX's FrmReportGridEX) is read and closed; with
 ''' WithPrintPreview its print preview (FrmPrintPreviewGrid) is opened from the grid's menu, its
 ''' header dialog (FrmStrHeader) confirmed and its document printed to a preview; with
@@ -11,6 +12,7 @@ Imports System.Drawing.Printing
 ''' </summary>
 Public Class ReportRun
     Public Table As DataTable
+    Public ReportDesc2 As String
     Public Messages As New List(Of String)
     Public PreviewPages As PreviewPageInfo()
     Public PrintedRows As Integer
@@ -21,7 +23,7 @@ Public Class ReportRun
         Return Table.AsEnumerable().Where(Function(R) Convert.ToString(R(Column)).Trim() = Value).ToArray()
     End Function
 
-    Public Shared Function Open(ByVal MakeForm As Func(Of Form), Optional ByVal WithPrintPreview As Boolean = False, Optional ByVal WithDesignedReport As Boolean = False) As ReportRun
+    Public Shared Function Open(ByVal MakeForm As Func(Of Form), Optional ByVal WithPrintPreview As Boolean = False, Optional ByVal WithDesignedReport As Boolean = False, Optional ByVal Year As String = Nothing) As ReportRun
         Return Ui.Run(Function()
                           Dim Run As New ReportRun
                           ' What frmLogin leaves for the session.
@@ -41,6 +43,10 @@ Public Class ReportRun
                               CallByName(Frm, "GetSetNewSalId", CallType.Let, Vouchers.IdSal)
                               AddHandler Frm.Shown, Sub()
                                                         Try
+                                                            If Year IsNot Nothing Then
+                                                                Dim Cmb As ComboBox = CType(Ui.Find(Frm, "CmbSal"), ComboBox)
+                                                                Cmb.SelectedItem = Cmb.Items.Cast(Of Object)().First(Function(S) CStr(S.Id) = Year)
+                                                            End If
                                                             Ui.Click(Frm, "BtnPreview_Click")
                                                         Finally
                                                             Frm.Close()
@@ -59,6 +65,7 @@ Public Class ReportRun
             Case "FrmReportGridEX"
                 Dim Grid As Object = Ui.Find(F, "WinGridEX1")
                 Run.Table = CType(Grid.DataSource, DataSet).Tables(CStr(Grid.DataMember)).Copy()
+                Run.ReportDesc2 = CType(F, Object).ReportDesc2
                 If WithPrintPreview Then
                     ' Opened after this tick, inside the grid window's own modal loop.
                     F.BeginInvoke(New MethodInvoker(Sub()

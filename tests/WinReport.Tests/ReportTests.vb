@@ -265,6 +265,24 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' ---------------------------------------------------------------- another working year
+
+    ' The user opens the report in the working year and picks a past year in its year box: the
+    ' report's header names the year whose rows it shows.
+    <Theory>
+    <InlineData("FrmGozareshSoudZiyan")>
+    <InlineData("FrmGozareshMandePersonsRiz")>
+    <InlineData("FrmGozareshMandeSandoghDar")>
+    <InlineData("FrmGozareshMandeSandoghDarRiz")>
+    Public Sub HeaderNamesTheYearPickedInTheForm(ByVal FormName As String)
+        Using D As New V
+            D.NewSal(1390, New Date(2011, 3, 21), New Date(2012, 3, 19))
+            Dim Run = ReportRun.Open(Function() CType(Activator.CreateInstance(GetType(FrmGozareshHazine).Assembly.GetType("WinReport." & FormName)), Form), Year:="1390")
+            NoMessages(Run)
+            Assert.Equal("در سال مالي 1390", Run.ReportDesc2)
+        End Using
+    End Sub
+
     ' ---------------------------------------------------------------- print preview
 
     <Fact>

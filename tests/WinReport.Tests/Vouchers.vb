@@ -55,6 +55,13 @@ Public NotInheritable Class Vouchers
     End Function
 
     ''' <summary>A voucher dated SanadDate; each line is (IdKol, Bedehkar, Bestankar, party columns...).</summary>
+    ''' <summary>A past working year beside the working year 1405, not the active one.</summary>
+    Public Sub NewSal(ByVal Id As Long, ByVal StartDay As Date, ByVal EndDay As Date)
+        Scalar("INSERT INTO tblSal (Id, StartDay, EndDay, IsActive) VALUES (@Id, @StartDay, @EndDay, 0)",
+               New SqlParameter("@Id", CStr(Id)), New SqlParameter("@StartDay", StartDay), New SqlParameter("@EndDay", EndDay))
+        Created.Insert(0, New KeyValuePair(Of String, Long)("tblSal", Id))
+    End Sub
+
     Public Function NewSanad(ByVal SanadDate As Date, ByVal Description As String, ByVal ParamArray Lines As Line()) As Long
         Dim IdSanad As Long = CLng(Scalar("INSERT INTO tblSanad (SanadDate, IdSal, Description, UserName) VALUES (@SanadDate, @IdSal, @Description, 'test'); SELECT SCOPE_IDENTITY()",
                                          New SqlParameter("@SanadDate", SanadDate), New SqlParameter("@IdSal", IdSal), New SqlParameter("@Description", Description)))
