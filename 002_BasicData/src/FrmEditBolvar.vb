@@ -99,13 +99,6 @@ Public Class FrmEditBolvar
     End Sub
 
     Private Sub BtnCance_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' If no row was assigned, GetSetItem is Nothing and the empty Catch skips the colour
-            ' reset.
-            Me.GetSetItem.ForeColor = DefaultForeColorForListViewItem
-            Me.GetSetItem.BackColor = DefaultBackColorForListViewItem
-        Catch
-        End Try
         Me.Close()
     End Sub
 

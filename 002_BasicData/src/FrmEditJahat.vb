@@ -136,14 +136,6 @@ Public Class FrmEditJahat
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' Failures are ignored so that Cancel always closes the dialog.
-            Me.GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
-            Me.GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
-        Catch ex As Exception
-
-        End Try
-
         Me.Close()
     End Sub
 

@@ -168,12 +168,6 @@ Public Class FrmEditKarbari
 
 #Region "دکمه عدم پذیرش و انصراف ذخیره اطلاعات"
     Private Sub BtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnCancel.Click
-        Try
-            ' The Try covers the case where no list item was assigned.
-            GetSetItem.ForeColor = DesignClass.DefaultForeColorForListViewItem
-            GetSetItem.BackColor = DesignClass.DefaultBackColorForListViewItem
-        Catch ex As Exception
-        End Try
         Me.Close()
     End Sub
 #End Region

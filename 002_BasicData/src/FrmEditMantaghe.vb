@@ -75,12 +75,6 @@ Public Class FrmEditMantaghe
         End Set
     End Property
     Private Sub BtnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' The Try covers the case where GetSetItem was never set.
-            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
-            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
-        Catch
-        End Try
         Me.Close()
     End Sub
     Private Sub BtnAccept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAccept.Click

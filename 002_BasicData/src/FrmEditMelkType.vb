@@ -91,11 +91,6 @@ Public Class FrmEditMelkType
         End If
     End Sub
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' The empty Catch lets Cancel close the form even when no row was given.
-            GetSetItem.ForeColor = Global.RequireClass.DesignClass.DefaultForeColorForListViewItem
-            GetSetItem.BackColor = Global.RequireClass.DesignClass.DefaultBackColorForListViewItem
-        Catch : End Try
         Close()
     End Sub
     Public Function UpdateDirectItem(ByVal Item As ListViewItem, ByVal Name As String) As Boolean

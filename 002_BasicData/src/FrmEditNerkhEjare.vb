@@ -22,8 +22,8 @@ Public Class FrmEditNerkhEjare
             Return MyItem
         End Get
         Set(ByVal value As ListViewItem)
-            ' Assigning the item highlights it in the list. Only BtnCancel_Click puts the default
-            ' colors back.
+            ' Assigning the item highlights it in the list. Only a close without a save puts the
+            ' default colors back.
             value.BackColor = BackColorForSelectItemOnListViewWhenUpdate
             value.ForeColor = ForeColorForSelectItemOnListViewWhenUpdate
             MyItem = value
@@ -215,11 +215,6 @@ Public Class FrmEditNerkhEjare
     End Function
 #End Region
     Private Sub BtnCancel_Click(sender As Object, e As EventArgs) Handles BtnCancel.Click
-        Try
-            GetSetItem.ForeColor = DefaultForeColorForListViewItem
-            GetSetItem.BackColor = DefaultBackColorForListViewItem
-        Catch ex As Exception
-        End Try
         Me.Close()
     End Sub
 #Region "SelectedEvent_keyPress"

@@ -130,11 +130,6 @@ Public Class FrmEditOstan
         LoadData(GetSetInfo)
     End Sub
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
-            GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
-        Catch
-        End Try
         Close()
     End Sub
     Private Sub FrmEditOstan_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed

@@ -200,15 +200,10 @@ Public Class FrmEditPersons
     End Sub
 
     ''' <summary>
-    ''' Esc also comes here, because this button is the form's CancelButton. The Try covers the case
-    ''' where no item was set.
+    ''' Esc also comes here, because this button is the form's CancelButton. FormClosed puts the
+    ''' row's colours back.
     ''' </summary>
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            GetSetItem.ForeColor = DefaultForeColorForListViewItem
-            GetSetItem.BackColor = DefaultBackColorForListViewItem
-        Catch ex As Exception
-        End Try
         Me.Close()
     End Sub
 

@@ -106,11 +106,6 @@ Public Class FrmEditShobe
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' Swallows the error when no list row was passed in, so cancel still closes the form.
-            GetSetItem.ForeColor = DesignClass.DefaultForeColorForListViewItem
-            GetSetItem.BackColor = DesignClass.DefaultBackColorForListViewItem
-        Catch : End Try
         Me.Close()
     End Sub
 

@@ -246,13 +246,6 @@ Public Class FrmEditStreet
     End Sub
     '----------------------------------------------------
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
-        Try
-            ' The Try covers the case where GetSetItem was never set.
-            Me.GetSetItem.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
-            Me.GetSetItem.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
-        Catch ex As Exception
-
-        End Try
         Me.Close()
     End Sub
     '---------------------------------------------->
