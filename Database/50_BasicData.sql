@@ -1,6 +1,6 @@
 DELIMITER $$
 
--- Amlak database: the procedures that the basic-data forms written for 002_BasicData call and that
+-- Amlak database: the procedures that the basic-data forms written for BasicData call and that
 -- 30_procedures.sql does not hold: adding persons, experts and facilities, editing a facility
 -- detail, and deleting from the lists whose delete procedure no given code names.
 -- The parameter for the caller's @X is p_X; Insert... end with SELECT LAST_INSERT_ID() AS Id.

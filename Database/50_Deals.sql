@@ -1,4 +1,4 @@
--- Deals and accounting (007_InputData): the procedures that 30_procedures.sql lacks.
+-- Deals and accounting (InputData): the procedures that 30_procedures.sql lacks.
 -- MariaDB dialect; the parameter for the caller's @X is p_X, OUTPUT parameters are INOUT.
 -- Voucher headings (tblKol): 100 cashiers, 101 persons, 102 experts, 103 expenses, 105 income.
 -- Operations (tblSanad.IdOperation, RequireClass.ArrOfOperationSoftWare): 8 rent received,

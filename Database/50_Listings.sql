@@ -1,6 +1,6 @@
 DELIMITER $$
 
--- Listings and applicants (007_InputData): the procedures that the entry forms call and 10_tables.sql/30_procedures.sql lack.
+-- Listings and applicants (InputData): the procedures that the entry forms call and 10_tables.sql/30_procedures.sql lack.
 -- The edit forms (FrmEditForosh, FrmEditForoshVam, ...) save a listing through Update<Listing>; the row's UserEditor and IdSaleStatus stay as they are.
 -- A property's facilities are written again on an edit: Delete<Link> removes the old rows first.
 

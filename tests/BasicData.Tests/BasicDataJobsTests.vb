@@ -353,7 +353,7 @@ Public Class BasicDataJobsTests
         End Try
     End Sub
 
-    ' The income headings that 012_WinReport picks in FrmDaramad: the headings under IdKol 105; the
+    ' The income headings that WinReport picks in FrmDaramad: the headings under IdKol 105; the
     ' picked rows come back in Tag with their Id and Name.
     <Fact>
     Public Sub IncomeHeadingsArePicked()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The report grid that 012_WinReport's detail reports open: the same window (FrmReportGridEX)
+''' The report grid that WinReport's detail reports open: the same window (FrmReportGridEX)
 ''' with the same arguments as CssReportGridEX.
 ''' </summary>
 Public Class DormeliaReportGridEX
