@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports Xunit
 
-' Back up and restore (issue 18): rows deleted after WinBackupOperation's backup come back after
+' Back up and restore: rows deleted after WinBackupOperation's backup come back after
 ' RestoreProject's restore from that file. Works on a scratch database through the server that the
 ' settings file (AppSettings.xml) names, the SQL Server stand-in.
 Public Class BackupRestoreTests

@@ -151,7 +151,7 @@ Public Class NerkhTests
         End Try
     End Sub
 
-    ' Issue 32: in picking mode, Enter on a group hands the caller the group (the node's Tag) as a
+    ' In picking mode, Enter on a group hands the caller the group (the node's Tag) as a
     ' double-click does; the deal forms' rate buttons look for a PublicNerkhGroupSaveItem.
     <Fact>
     Public Sub EnterPicksTheGroupAsADoubleClickDoes()

@@ -2,9 +2,9 @@ Imports Xunit
 Imports InputData
 Imports RequireClass.SaveItem
 
-' Issue 21: the commission by rate is worked out from the band's own rate (tblNerkh.Name), not
+' The commission by rate is worked out from the band's own rate (tblNerkh.Name), not
 ' from its group's name; the exchange form takes a second exchange after a save; saving an edited
-' deal ends its edit mark (UserEditor), so another user can edit it next. Issue 32: the amount by
+' deal ends its edit mark (UserEditor), so another user can edit it next. The amount by
 ' rate agrees with the rate table as FrmNewNerkh stores it, for each side from its own group.
 Public Class DealFaultTests
 
@@ -42,7 +42,7 @@ Public Class DealFaultTests
         Assert.True(Picked)
     End Sub
 
-    ' Issue 32: each band the price wholly passes adds its own commission (PriceNerkh), and the
+    ' Each band the price wholly passes adds its own commission (PriceNerkh), and the
     ' buyer's rate button loads the buyer's bands, which the price box works out again.
     <Fact>
     Public Sub SellerAndBuyerCommissionByRateComeFromTheirOwnGroupsBands()
@@ -73,7 +73,7 @@ Public Class DealFaultTests
             Raise(Frm, "UltraMskPriceKol_KeyUp", KeyArgs())
             Assert.Equal(50000D, CDec(Find(Frm, "UltraMskPriceNerkhForoshande").Text))
             Assert.Equal(30000D, CDec(Find(Frm, "UltraMskPriceNerkhKharidar").Text))
-            ' Issue 35: the rate box takes the band that holds the price, and the deal keeps its Id.
+            ' The rate box takes the band that holds the price, and the deal keeps its Id.
             Assert.Equal(2D, CDec(Find(Frm, "txtNerkhForoshande").Text))
 
             Raise(Frm, "BtnAccept_Click")
@@ -89,7 +89,7 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 35: a price that no band holds unticks each side's rate, leaving 0 and the form's message.
+    ' A price that no band holds unticks each side's rate, leaving 0 and the form's message.
     <Fact>
     Public Sub APriceAboveTheRateTableUnticksTheRate()
         Dim IdGroup As Decimal = ThreeBands()
@@ -114,7 +114,7 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 32: the goodwill sale's price box takes a band's rate as a percent, as its rate buttons do.
+    ' The goodwill sale's price box takes a band's rate as a percent, as its rate buttons do.
     <Fact>
     Public Sub GoodwillSaleCommissionByRateFollowsTheRetypedPrice()
         Dim IdGroup As Decimal = ThreeBands()
@@ -136,7 +136,7 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 38: a rate button of the other deals takes the band that holds the price, not the
+    ' A rate button of the other deals takes the band that holds the price, not the
     ' table's last band, and an expert rate chosen before works its share out from the new total.
     <Theory>
     <InlineData("FrmAddEditSabteForooshVam")>
@@ -235,7 +235,7 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 27: an emptied amount box gets its form's own message, where the checks used to convert
+    ' An emptied amount box gets its form's own message, where the checks used to convert
     ' the empty text as well and end in an exception.
     <Fact>
     Public Sub AnEmptyAmountGetsTheFormsMessage()
@@ -265,7 +265,7 @@ Public Class DealFaultTests
         End Try
     End Sub
 
-    ' Issue 38: the tenant's mortgage rate picked after the rent commission takes the band that
+    ' The tenant's mortgage rate picked after the rent commission takes the band that
     ' holds the price, and the tenant's total keeps the rent commission.
     <Fact>
     Public Sub TenantRatePickedAfterTheRentKeepsTheRentInTheTotal()

@@ -101,7 +101,7 @@ Public Class DealTests
             Assert.Equal(1, Deal.Rows.Count)
             Dim IdSanad As Object = Deal.Rows(0)("IdSanad")
             Assert.Equal(New List(Of String) From {"101:700000:0", "101:800000:0", "102:0:100000", "103:100000:0", "105:0:700000", "105:0:800000"}, SanadRows(IdSanad))
-            ' Issue 38: the voucher's texts name the first owner ("خريد از") as seller and the second as buyer, on the save and on the edit.
+            ' The voucher's texts name the first owner ("خريد از") as seller and the second as buyer, on the save and on the edit.
             Dim Parties As String = " خريدار " & Listing2.Persons.FN_LN & " فروشنده " & Listing1.Persons.FN_LN
             Dim TextsNameTheParties As Action = Sub()
                                                     For Each R As DataRow In Table("SELECT Description FROM tblSanadDetails WHERE IdSanad = @s AND IdKol IN (103, 105)", "@s", IdSanad).Rows
@@ -147,7 +147,7 @@ Public Class DealTests
         End Try
     End Sub
 
-    ' Issue 30: a payment condition edited in the exchange's list (its menu's edit, FrmEditSabteChangeMelkConditions)
+    ' A payment condition edited in the exchange's list (its menu's edit, FrmEditSabteChangeMelkConditions)
     ' keeps its row number and is stored with the Gregorian date of the Shamsi date typed.
     <Fact>
     Public Sub ExchangeConditionEditedInItsListIsStored()
