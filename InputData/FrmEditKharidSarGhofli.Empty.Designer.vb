@@ -1,4 +1,0 @@
-Partial Class FrmEditKharidSarGhofli
-    Inherits System.Windows.Forms.Form
-
-End Class
