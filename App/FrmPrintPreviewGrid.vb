@@ -166,7 +166,7 @@ Public Class FrmPrintPreviewGrid
             If m_gridPrintDocument.DefaultPageSettings.Bounds.Width > 0 Then
                 ' Fits the page width to the control. For example, 572 / 850 gives a zoom of about
                 ' 0.67.
-                Me.printPreviewControl1.Zoom = CType(printPreviewControl1.Width / m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double)
+                Me.printPreviewControl1.Zoom = printPreviewControl1.Width / m_gridPrintDocument.DefaultPageSettings.Bounds.Width
             End If
         Catch ex As Exception
             InfoMsgBox(ex.Message)
@@ -296,7 +296,7 @@ Public Class FrmPrintPreviewGrid
         ' Select Case. Parse errors reach the caller's Try.
         Dim strZoom As String = Regex.Replace(Me.comboBox1.Text, "[^1234567890.]", String.Empty)
         If strZoom <> String.Empty Then
-            Dim d As Double = (CType(Double.Parse(strZoom), Double) / 100)
+            Dim d As Double = (Double.Parse(strZoom) / 100)
             ' Tiny values are raised to the floor. For example, "1%" gives 0.01, which becomes
             ' 0.02.
             If d > MINIMUM_ZOOM_FACTOR Then
@@ -310,23 +310,23 @@ Public Class FrmPrintPreviewGrid
                     printPreviewControl1.Columns = 1
                     printPreviewControl1.Rows = 1
                     If Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width > 0 Then
-                        Me.printPreviewControl1.Zoom = CType(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double)
+                        Me.printPreviewControl1.Zoom = printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width
                     End If
                 Case "كل صفحه"
                     printPreviewControl1.Columns = 1
                     printPreviewControl1.Rows = 1
                     ' Takes the smaller of the width and height ratios, so the whole page is
                     ' visible. For example, Min(572/850, 330/1100) is about 0.3.
-                    Me.printPreviewControl1.Zoom = System.Math.Min(CType(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double), CType(printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height, Double))
+                    Me.printPreviewControl1.Zoom = System.Math.Min(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height)
                 Case "دو صفحه"
                     printPreviewControl1.Columns = 2
                     printPreviewControl1.Rows = 1
                     ' Two or four pages share the same area, so the single-page fit is halved.
-                    Me.printPreviewControl1.Zoom = System.Math.Min(CType(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double), CType(printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height, Double)) * 0.5
+                    Me.printPreviewControl1.Zoom = System.Math.Min(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height) * 0.5
                 Case "چهار صفحه"
                     printPreviewControl1.Columns = 2
                     printPreviewControl1.Rows = 2
-                    Me.printPreviewControl1.Zoom = System.Math.Min(CType(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, Double), CType(printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height, Double)) * 0.5
+                    Me.printPreviewControl1.Zoom = System.Math.Min(printPreviewControl1.Width / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Width, printPreviewControl1.Height / Me.m_gridPrintDocument.DefaultPageSettings.Bounds.Height) * 0.5
                 Case Else
             End Select
         End If

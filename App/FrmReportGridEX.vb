@@ -193,7 +193,7 @@ Public Class FrmReportGridEX
         Try
             Dt.Columns.Add(CreateOneDTColumnPlus("Radif", GetType(Int64), "رديف", Nothing))
             For i As Integer = 0 To LV.Columns.Count - 1
-                Dim ItemLV As System.Windows.Forms.ColumnHeader = CType(LV.Columns(i), System.Windows.Forms.ColumnHeader)
+                Dim ItemLV As System.Windows.Forms.ColumnHeader = LV.Columns(i)
                 ' A Tag that is not a PublicDataTypeForColumn throws, and the error is returned
                 ' through Res.
                 Dim TagIteLV As SaveItem.PublicDataTypeForColumn = CType(ItemLV.Tag, SaveItem.PublicDataTypeForColumn)

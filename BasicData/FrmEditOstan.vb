@@ -105,7 +105,7 @@ Public Class FrmEditOstan
             ' Trimmed; the text box MaxLength of 50 matches the VarChar(50) parameter.
             SqlCom.Parameters("@Name").Value = Trim(txtname.Text)
             ' Only the short date text is stored, so the time of day is dropped.
-            SqlCom.Parameters("@MDate").Value = Trim(CDate(Date.Now).ToShortDateString)
+            SqlCom.Parameters("@MDate").Value = Trim(Date.Now.ToShortDateString)
             SqlCom.Parameters("@SDate").Value = New RequireClass.ClassDateTime().GetshamsiHistory(SqlCom.Parameters("@MDate").Value)
             SqlCom.Parameters("@UserName").Value = GetSetUserName
             MyConnection.Open()

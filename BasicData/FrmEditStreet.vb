@@ -140,7 +140,7 @@ Public Class FrmEditStreet
             mystreet.Bolvar.Name = CType(txtBolvar.Tag.Name, String)
             mystreet.Bolvar.Id = CType(txtBolvar.Tag.Id, Decimal)
 
-            mystreet.Name = CType(Name, String)
+            mystreet.Name = Name
 
 
             ' Sub-items 1 to 5 must follow the calling list's column order: Ostan, Shahr,
@@ -197,12 +197,12 @@ Public Class FrmEditStreet
             '----------------------------------------------------->
             cm.Parameters("@Id").Value = GetSetProperties.Id
             cm.Parameters("@IdBolvar").Value = sv.Id
-            cm.Parameters("@Name").Value = CType(Trim(txtname.Text), String)
+            cm.Parameters("@Name").Value = Trim(txtname.Text)
             cm.Parameters("@MDate").Value = DateTime.Now.ToShortDateString
             ' @SDate is computed from the value just placed in @MDate, so these two lines must
             ' stay in this order.
             cm.Parameters("@SDate").Value = New RequireClass.ClassDateTime().GetshamsiHistory(cm.Parameters("@MDate").Value)
-            cm.Parameters("@UserName").Value = CType(Me.GetSetUserName, String)
+            cm.Parameters("@UserName").Value = Me.GetSetUserName
             '-------------------------------->
             cn.Open()
             cm.ExecuteNonQuery()

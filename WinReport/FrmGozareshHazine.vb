@@ -355,7 +355,7 @@ Public Class FrmGozareshHazine
     End Function
     Private Function GetNameForCompany(ByVal IdSal As String, ByVal ConnStr As String) As String
         Dim Ds As CompanyManagement.ManageData = New CompanyManagement.ManageData(DesignClass.GetSetIdCoPro, ConnStr)
-        Dim Obj As SaveItem.PublicSaveCoPro = CType(Ds.LoadSaveItem(Ds.FillDSMain), SaveItem.PublicSaveCoPro)
+        Dim Obj As SaveItem.PublicSaveCoPro = Ds.LoadSaveItem(Ds.FillDSMain)
         If Obj IsNot Nothing Then
             Return Obj.CName
         End If

@@ -360,7 +360,7 @@ Public Class FrmGozareshMandePersons
     Private Function GetNameForCompany(ByVal IdSal As String, ByVal ConnStr As String) As String
 
         Dim md As New ManageData(DesignClass.GetSetIdCoPro, ConnStr)
-        Dim SC As PublicSaveCoPro = CType(md.LoadSaveItem(md.FillDSMain), PublicSaveCoPro)
+        Dim SC As PublicSaveCoPro = md.LoadSaveItem(md.FillDSMain)
 
         If SC IsNot Nothing Then
             Return SC.CName

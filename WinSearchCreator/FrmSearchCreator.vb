@@ -742,7 +742,7 @@ Public Class FrmSearchCreator
                 If Not CreateLocationGB Is Nothing Then
                     Dim CmbComboConj As New ComboBox
                     CreateLocationGB.Tag.Tag7 = CmbComboConj
-                    CmbComboConj.Parent = CType(CreateLocationGB, GroupBox)
+                    CmbComboConj.Parent = CreateLocationGB
                     CmbComboConj.FormattingEnabled = True
                     CmbComboConj.DropDownStyle = ComboBoxStyle.DropDownList
                     CmbComboConj.Location = New System.Drawing.Point(6, 19)
@@ -798,14 +798,14 @@ Public Class FrmSearchCreator
     Private Sub CreateFirstEnveironment(ByRef GB As GroupBox, ByVal Location As Point)
         Dim NewGBox As New ListItem
         Dim LbField As New Label()
-        LbField.Parent = CType(GB, GroupBox)
+        LbField.Parent = GB
         LbField.AutoSize = True
         LbField.Location = New System.Drawing.Point(588, 20)
         LbField.Size = New System.Drawing.Size(40, 13)
         LbField.Text = "فيلد ها"
         NewGBox.Tag = LbField
         Dim NewCmbField As New ComboBox
-        NewCmbField.Parent = CType(GB, GroupBox)
+        NewCmbField.Parent = GB
         NewCmbField.DropDownStyle = ComboBoxStyle.DropDownList
         NewCmbField.FormattingEnabled = True
         NewCmbField.Location = New System.Drawing.Point(442, 18)
@@ -813,21 +813,21 @@ Public Class FrmSearchCreator
         NewGBox.Tag2 = NewCmbField
 
         Dim lbl As New Label()
-        lbl.Parent = CType(GB, GroupBox)
+        lbl.Parent = GB
         lbl.AutoSize = True
         lbl.Location = New System.Drawing.Point(399, 20)
         lbl.Size = New System.Drawing.Size(37, 13)
         lbl.Text = "شرايط"
         NewGBox.Tag3 = lbl
         Dim CmbComboCompare As New ComboBox
-        CmbComboCompare.Parent = CType(GB, GroupBox)
+        CmbComboCompare.Parent = GB
         CmbComboCompare.DropDownStyle = ComboBoxStyle.DropDownList
         CmbComboCompare.FormattingEnabled = True
         CmbComboCompare.Location = New System.Drawing.Point(277, 18)
         CmbComboCompare.Size = New System.Drawing.Size(116, 21)
         NewGBox.Tag4 = CmbComboCompare
         Dim LbValue As New Label()
-        LbValue.Parent = CType(GB, GroupBox)
+        LbValue.Parent = GB
         LbValue.AutoSize = True
         LbValue.Location = New System.Drawing.Point(239, 20)
         LbValue.Size = New System.Drawing.Size(32, 13)
