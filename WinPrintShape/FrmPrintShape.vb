@@ -66,10 +66,10 @@ Public Class FrmPrintShape
                 SVData = Manage.LoadSaveItem(Manage.FillDSMain())
             End If
             If SVData Is Nothing Then SVData = New PublicSaveCoPro
-            txtCName.Text = CStr(If(SVData.CName, ""))
-            txtRDownRight.Text = CStr(If(SVData.RDownRight, ""))
-            txtRDownCenter.Text = CStr(If(SVData.RDownCenter, ""))
-            txtRDownLeft.Text = CStr(If(SVData.RDownLeft, ""))
+            txtCName.Text = If(SVData.CName, "")
+            txtRDownRight.Text = If(SVData.RDownRight, "")
+            txtRDownCenter.Text = If(SVData.RDownCenter, "")
+            txtRDownLeft.Text = If(SVData.RDownLeft, "")
             ChkIsDate.Checked = ToBool(SVData.IsDate)
             ChkIsPCount.Checked = ToBool(SVData.IsPCount)
         Catch ex As Exception
@@ -98,12 +98,12 @@ Public Class FrmPrintShape
 
     Private Shared Sub AddParameters(ByVal Cmd As SqlCommand, ByVal Sv As PublicSaveCoPro)
         Cmd.Parameters.Add("@Id", SqlDbType.Decimal).Value = CDec(Val(CStr(If(DesignClass.GetSetIdCoPro, 0))))
-        Cmd.Parameters.Add("@CName", SqlDbType.NVarChar, 200).Value = CStr(Sv.CName)
-        Cmd.Parameters.Add("@IsDate", SqlDbType.Bit).Value = CBool(Sv.IsDate)
-        Cmd.Parameters.Add("@IsPCount", SqlDbType.Bit).Value = CBool(Sv.IsPCount)
-        Cmd.Parameters.Add("@RDownCenter", SqlDbType.NVarChar, 200).Value = CStr(Sv.RDownCenter)
-        Cmd.Parameters.Add("@RDownLeft", SqlDbType.NVarChar, 200).Value = CStr(Sv.RDownLeft)
-        Cmd.Parameters.Add("@RDownRight", SqlDbType.NVarChar, 200).Value = CStr(Sv.RDownRight)
+        Cmd.Parameters.Add("@CName", SqlDbType.NVarChar, 200).Value = Sv.CName
+        Cmd.Parameters.Add("@IsDate", SqlDbType.Bit).Value = Sv.IsDate
+        Cmd.Parameters.Add("@IsPCount", SqlDbType.Bit).Value = Sv.IsPCount
+        Cmd.Parameters.Add("@RDownCenter", SqlDbType.NVarChar, 200).Value = Sv.RDownCenter
+        Cmd.Parameters.Add("@RDownLeft", SqlDbType.NVarChar, 200).Value = Sv.RDownLeft
+        Cmd.Parameters.Add("@RDownRight", SqlDbType.NVarChar, 200).Value = Sv.RDownRight
     End Sub
 
     Private Sub BtnAccept_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnAccept.Click

@@ -67,10 +67,10 @@ Public Class FrmSetting
             FillCombo(CmbViewStyle, GetType(UltraExplorerBarViewStyle), New Dictionary(Of Integer, String) From {
                       {0, "پيش فرض"}}, DesignClass.GetSetUltraExplorerBarViewStyle)
             Dim Item As SaveItem.PublicCustomizeSaveItem = New DesignClass().LoadEditableData(ConnStr())
-            txtPathToSave.Text = CStr(If(Item.SharePathToDefault, ""))
-            txtRDownRight.Text = CStr(If(Item.RDownRight, ""))
-            txtRDownCenter.Text = CStr(If(Item.RDownCenter, ""))
-            txtRDownLeft.Text = CStr(If(Item.RDownLeft, ""))
+            txtPathToSave.Text = If(Item.SharePathToDefault, "")
+            txtRDownRight.Text = If(Item.RDownRight, "")
+            txtRDownCenter.Text = If(Item.RDownCenter, "")
+            txtRDownLeft.Text = If(Item.RDownLeft, "")
         Catch ex As Exception
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بروز خطا در بار گزاري تنظيمات نرم افزار.")
         End Try
