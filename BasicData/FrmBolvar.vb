@@ -103,8 +103,7 @@ Public Class FrmBolvar
 
 #Region "Fill data on lst and DataTable"
     Public Function RefreshData(ByVal ConnStr As String, ByVal StrSearch As String) As Boolean
-        Dim Ds As DataSet = FillDs(StrSearch)
-        Return FillLst(Ds)
+        Return FillLst(FillDs(StrSearch))
     End Function
     Private Function FillDs(ByVal StrSe As String) As DataSet
         Dim Ds As New DataSet

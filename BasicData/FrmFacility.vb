@@ -129,10 +129,7 @@ Public Class FrmFacility
     End Sub
 
     Public Function RefreshData(ByVal ConnStr, ByVal StrSearch) As Boolean
-        Dim DSF As RequireClass.LoadClass.LoadDSTable.FillDs = New RequireClass.LoadClass.LoadDSTable.FillDs
-        Dim ds As DataSet = DSF.FillDsFacility(ConnStr, StrSearch, False)
-
-        Return FillLst(ds)
+        Return FillLst((New RequireClass.LoadClass.LoadDSTable.FillDs).FillDsFacility(ConnStr, StrSearch, False))
     End Function
 
     Private Function FillLst(ByVal ds As DataSet) As Boolean

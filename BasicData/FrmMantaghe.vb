@@ -118,9 +118,7 @@ Public Class FrmMantaghe
     End Property
 
     Public Function RefreshData(ByVal ConnStr As String, ByVal StrSearch As String) As Boolean
-        Dim FillDs As New LoadClass.LoadDSTable.FillDs
-        Dim dsDataList As DataSet = FillDs.FillDsMantaghe(ConnStr, StrSearch, False)
-        Return FillLst(dsDataList)
+        Return FillLst((New LoadClass.LoadDSTable.FillDs).FillDsMantaghe(ConnStr, StrSearch, False))
     End Function
 
     Private Function FillLst(ByVal ds As DataSet) As Boolean

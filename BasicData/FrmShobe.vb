@@ -106,8 +106,7 @@ Public Class FrmShobe
   End Sub
   Public Function RefreshData(ByVal ConnStr As String, ByVal StrSearch As String) As Boolean
 
-    Dim ds As DataSet = New RequireClass.LoadClass.LoadDSTable.FillDs().FillDsShobe(ConnStr, StrSearch, False)
-    Return (FillLst(ds))
+    Return FillLst(New RequireClass.LoadClass.LoadDSTable.FillDs().FillDsShobe(ConnStr, StrSearch, False))
   End Function
   Private Function FillLst(ByVal ds As DataSet) As Boolean
     Try

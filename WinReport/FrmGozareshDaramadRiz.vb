@@ -235,14 +235,11 @@ Public Class FrmGozareshDaramadRiz
         Return Lst
     End Function
     Private Function RetReportDesc1() As String
-        Dim RetStrReportDescing1 As String = Me.Text
-
-        Return RetStrReportDescing1
+        Return Me.Text
     End Function
     Private Function RetReportDesc2() As String
         ' The subtitle uses the year chosen in CmbSal, the same year the query uses.
-        Dim RetStrReportDescing2 As String = GetDateForReport(CmbSal.SelectedItem.Id)
-        Return RetStrReportDescing2
+        Return GetDateForReport(CmbSal.SelectedItem.Id)
     End Function
     Private Sub ShowReportDaramad(ByVal StrSearch As String, ByVal ConnStr As String, ByVal IdSal As String, ByVal Progress As ProgressBar)
         Progress.Value = 0

@@ -149,8 +149,7 @@ Public Class FrmQuickSearchByName
             Next
             If Parts.Count = 0 Then Parts.Add("1 = 0")
         End If
-        Dim Filter As String = If(Parts.Count > 0, " ( " & String.Join(" Or ", Parts) & " ) ", "")
-        Return Filter
+        Return If(Parts.Count > 0, " ( " & String.Join(" Or ", Parts) & " ) ", "")
     End Function
 
     Private Shared Function IsText(ByVal DataType As CssEnum.ShareCssEnum.DataType) As Boolean
