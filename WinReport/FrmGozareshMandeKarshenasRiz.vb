@@ -282,7 +282,7 @@ Public Class FrmGozareshMandeKarshenasRiz
                 Dt = Result.Obj
                 If Not Dt Is Nothing Then
                     For I As Integer = 0 To Dt.Rows.Count - 1
-                        Dim DesSanadDate2 As String = RCD.GetshamsiHistory(Dt.Rows(I).Item("SanadDate")) : Dt.Rows(I).Item("SanadDate2") = DesSanadDate2
+                        Dt.Rows(I).Item("SanadDate2") = RCD.GetshamsiHistory(Dt.Rows(I).Item("SanadDate"))
 
                         Dt.AcceptChanges()
                         ' Percent done after each row: with 3 rows the bar reads 33, 67, 100. With

@@ -290,9 +290,7 @@ Public Class FrmGozareshMandeSandoghDarRiz
                 If Not Dt1 Is Nothing Then
                     Dim _i As Integer
                     For _i = 0 To Dt1.Rows.Count - 1
-                        Dim DataRow As DataRow = Dt1.Rows(_i)
-                        Dim ResultString As String = Cd.GetshamsiHistory(DataRow("SanadDate"))
-                        Dt1.Rows(_i).Item("SanadDate2") = ResultString
+                        Dt1.Rows(_i).Item("SanadDate2") = Cd.GetshamsiHistory(Dt1.Rows(_i)("SanadDate"))
                         Dt1.AcceptChanges()
                         ' Percent of rows done. With 3 rows the bar reads 33, 67 and then 100.
                         Progress.Value = CInt(((_i + 1) * 100) / Dt1.Rows.Count)
