@@ -65,8 +65,8 @@ Partial Public Class FrmAddEditSabteForooshVam
             ' and Name, read late-bound. DataValidationUltraGroupBox4 and
             ' DataValidationUltraGroupBox8 check that Tag is set.
             If CType(Me.CheckForoshandeNerkh, CheckBox).Checked = True Then
-                SaveItem.NerkhForoshande.Id = CType(txtNerkhForoshande.Tag, Object).Id
-                SaveItem.NerkhForoshande.Name = CType(txtNerkhForoshande.Tag, Object).Name
+                SaveItem.NerkhForoshande.Id = txtNerkhForoshande.Tag.Id
+                SaveItem.NerkhForoshande.Name = txtNerkhForoshande.Tag.Name
                 SaveItem.PriceNerkhForoshande = Trim(UltraMskPriceNerkhForoshande.Text)
             Else
                 ' An unchecked option stores Id 0, an empty name and price 0, so every row fills
@@ -82,8 +82,8 @@ Partial Public Class FrmAddEditSabteForooshVam
                 SaveItem.PriceNerkhSabetForoshande = 0
             End If
             If CType(Me.CheckKharidarNerkh, CheckBox).Checked = True Then
-                SaveItem.NerkhKharidar.Id = CType(txtNerkhKharidar.Tag, Object).Id
-                SaveItem.NerkhKharidar.Name = CType(txtNerkhKharidar.Tag, Object).Name
+                SaveItem.NerkhKharidar.Id = txtNerkhKharidar.Tag.Id
+                SaveItem.NerkhKharidar.Name = txtNerkhKharidar.Tag.Name
 
                 SaveItem.PriceNerkhKharidar = Trim(UltraMskPriceNerkhKharidar.Text)
             Else
@@ -97,8 +97,8 @@ Partial Public Class FrmAddEditSabteForooshVam
                 SaveItem.PriceNerkhSabetKharidar = 0
             End If
             If CType(Me.CheckKarshenasNerkh, CheckBox).Checked = True Then
-                SaveItem.NerkhKarshenas.Id = CType(txtNerkhKarshenas.Tag, Object).Id
-                SaveItem.NerkhKarshenas.Name = CType(txtNerkhKarshenas.Tag, Object).Name
+                SaveItem.NerkhKarshenas.Id = txtNerkhKarshenas.Tag.Id
+                SaveItem.NerkhKarshenas.Name = txtNerkhKarshenas.Tag.Name
                 SaveItem.PriceNerkhKarshenas = Trim(UltraMskPriceNerkhKarshenas.Text)
             Else
                 SaveItem.NerkhKarshenas.Id = 0

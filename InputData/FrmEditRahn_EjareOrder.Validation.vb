@@ -151,7 +151,7 @@ Partial Public Class FrmEditRahn_EjareOrder
 
                 UltraMskPriceEjareMax.Focus()
                 Res = False
-            ElseIf Convert.ToDecimal(UltraMskPriceEjareMax.Text) < CType(Convert.ToDecimal(UltraMskPriceEjareMin.Text), Decimal) Then
+            ElseIf Convert.ToDecimal(UltraMskPriceEjareMax.Text) < Convert.ToDecimal(UltraMskPriceEjareMin.Text) Then
                 ErrorMsgBox("", False, "حداكثر مبلغ اجاره از حداقل مبلغ اجاره كمتر مي باشد.لطفا بررسي شود.")
                 UltraMskPriceEjareMax.Focus()
                 Res = False
@@ -169,7 +169,7 @@ Partial Public Class FrmEditRahn_EjareOrder
 
                 UltraMskPriceRahnMax.Focus()
                 Res = False
-            ElseIf Convert.ToDecimal(UltraMskPriceRahnMax.Text) < CType(Convert.ToDecimal(UltraMskPriceRahnMin.Text), Decimal) Then
+            ElseIf Convert.ToDecimal(UltraMskPriceRahnMax.Text) < Convert.ToDecimal(UltraMskPriceRahnMin.Text) Then
                 ErrorMsgBox("", False, "حداكثر مبلغ رهن از حداقل مبلغ رهن كمتر مي باشد.لطفا بررسي شود.")
                 UltraMskPriceRahnMax.Focus()
                 Res = False

@@ -266,7 +266,7 @@ Public Class FrmForoshPhone
 
 
                 Dim LV As New ListViewItem
-                LV.Text = String.Format("{0:D" & CStr(ds.Tables(1).Rows.Count).Length & "}", CInt(i) + 1)
+                LV.Text = String.Format("{0:D" & CStr(ds.Tables(1).Rows.Count).Length & "}", i + 1)
                 LV.SubItems.Add((New ClassDateTime).GetshamsiHistory([Structure].DateOperation))
                 LV.SubItems.Add([Structure].Persons.Name)
                 LV.SubItems.Add([Structure].Persons.Family)

@@ -638,7 +638,7 @@ Public Class FrmForoshVam
             Cmd.Parameters("@PriceMin").Value = Trim(CStr(Sv.PriceMin))
             Cmd.Parameters("@PriceMax").Value = Trim(CStr(Sv.PriceMax))
             Cmd.Parameters("@IdSaleStatus").Value = 1
-            Cmd.Parameters("@MDate").Value = Trim(CStr(System.DateTime.Now.ToShortDateString))
+            Cmd.Parameters("@MDate").Value = Trim(System.DateTime.Now.ToShortDateString)
             Cmd.Parameters("@SDate").Value = New RequireClass.ClassDateTime().GetshamsiHistory(Cmd.Parameters("@MDate").Value)
 
             Cmd.Parameters("@UserName").Value = GetSetUserName

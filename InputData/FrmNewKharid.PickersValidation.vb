@@ -78,7 +78,7 @@ Partial Public Class FrmNewKharid
                 TxtAddressPersons.Text = SV.Address
                 ' StaticDataValidation decides whether a buyer is chosen from this Tag, not from
                 ' the name text.
-                txtPersons.Tag = CType(SV, PublicPersonsSaveItem)
+                txtPersons.Tag = SV
 
             Else
 

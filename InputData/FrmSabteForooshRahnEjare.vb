@@ -425,7 +425,7 @@ Public Class FrmSabteForooshRahnEjare
             If ResultFindUserEditorForDateGhati.Result = True And ResultFindUserEditorForDateGhati.ResultError = False Then
                 DateGhati = ResultFindUserEditorForDateGhati.Obj.DateGhati
             End If
-            If DateGhati < (New ClassDateTime).GetshamsiHistory(DirectCast(LVData.SelectedItems(i).Tag, Object).DateSabt) Then
+            If DateGhati < (New ClassDateTime).GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim TedadRakord As Boolean = (New FindItem).FindInSanadForDaryaftKomisiyoun_PardakhtKarshenas_IdSabteRahnEjare(ConnStr, LVData.SelectedItems(i).Tag.Id)
                 If TedadRakord = True Then
                     InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & " دريافت كميسيون يا پرداخت به كارشناس صورت گرفته است.")
@@ -507,7 +507,7 @@ Public Class FrmSabteForooshRahnEjare
             If ResultFindUserEditorForDateGhati.Result = True And ResultFindUserEditorForDateGhati.ResultError = False Then
                 DateGhati = ResultFindUserEditorForDateGhati.Obj.DateGhati
             End If
-            If DateGhati < (New ClassDateTime).GetshamsiHistory(DirectCast(LVData.SelectedItems(i).Tag, Object).DateSabt) Then
+            If DateGhati < (New ClassDateTime).GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
                 Dim TedadRakord As Boolean = (New FindItem).FindInSanadForDaryaftKomisiyoun_PardakhtKarshenas_IdSabteRahnEjare(ConnStr, LVData.SelectedItems(i).Tag.Id)
                 If TedadRakord = True Then
                     InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & " دريافت كميسيون يا پرداخت به كارشناس صورت گرفته است.")

@@ -272,7 +272,7 @@ Public Class FrmSabteForooshSarGhofli
                     ItemSv.TelForoshande = ItemSv.Foroshande.Persons.TelNumber1 + "," + ItemSv.Foroshande.Persons.TelNumber2
                 End If
                 ItemLst = New ListViewItem
-                ItemLst.Text = String.Format("{0:D" & CType(ds.Tables(1).Rows.Count, Integer).ToString.Length & "}", i + 1)
+                ItemLst.Text = String.Format("{0:D" & ds.Tables(1).Rows.Count.ToString.Length & "}", i + 1)
                 ItemLst.SubItems.Add(CType(ItemSv.IdSanad, String))
                 ItemLst.SubItems.Add(New ClassDateTime().GetshamsiHistory(ItemSv.DateSabt))
                 ItemLst.SubItems.Add(CType(ItemSv.Foroshande.Id, String))

@@ -273,7 +273,7 @@ Partial Public Class FrmSearchKharid
                 ' The dates are compared as text, so the order only holds while both use the same
                 ' zero-padded layout; for example "1399/02/05" sorts before "1399/11/01", but an
                 ' unpadded "1399/2/5" would sort after it.
-                If CStr(DateRahnEjare2.Text) < CStr(DateRahnEjare1.Text) Then
+                If DateRahnEjare2.Text < DateRahnEjare1.Text Then
                     BadVal = DateRahnEjare1.Text
                     DateRahnEjare1.Text = DateRahnEjare2.Text
                     DateRahnEjare2.Text = BadVal

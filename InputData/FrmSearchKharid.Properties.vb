@@ -137,7 +137,7 @@ Partial Class FrmSearchKharid
             Dim myHeight As Integer = 80
             Dim mCreate As Boolean = False
             Dim i As Integer
-            For i = 0 To CInt(ds.Tables(1).Rows.Count - 1)
+            For i = 0 To ds.Tables(1).Rows.Count - 1
 
                 Dim lst As New WinCreatorComponent.ListView
                 Dim lbl As New Label
@@ -214,7 +214,7 @@ Partial Class FrmSearchKharid
             Dim myHeight As Integer = 80
             Dim mCreate As Boolean = False
             Dim i As Integer
-            For i = 0 To CInt(ds.Tables(1).Rows.Count - 1)
+            For i = 0 To ds.Tables(1).Rows.Count - 1
 
                 Dim lst As New WinCreatorComponent.ListView
                 Dim lbl As New Label
