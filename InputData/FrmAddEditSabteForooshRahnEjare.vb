@@ -72,10 +72,9 @@ Partial Public Class FrmAddEditSabteForooshRahnEjare
     Private IdSabteRahnEjare As Object
     Private IdSanad As Object
     ''' <summary>
-    ''' Starts at the enum's zero value, so a caller that does not set it gets that member, not an
-    ''' explicit choice.
+    ''' Starts at Non, so a caller that does not set it gets that member, not an explicit choice.
     ''' </summary>
-    Public GetSetAmlakOperation As ShareCssEnum.AmlakOperation = 0
+    Public GetSetAmlakOperation As ShareCssEnum.AmlakOperation = ShareCssEnum.AmlakOperation.Non
     Private Radif As String
     Private MyItem As System.Windows.Forms.ListViewItem
     ''' <summary>

@@ -201,7 +201,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
             ' A new record has no editor yet.
             cmd.Parameters("@UserEditor").Value = DBNull.Value
             'sal 89/06/03 
-            cmd.Parameters("@IdOperation").Value = OperationSoftWare.ArrOfOperationSoftWare(5).Id
+            cmd.Parameters("@IdOperation").Value = OperationSoftWare.ArrOfOperationSoftWare(CssEnum.ShareCssEnum.OperationEnum.OperationInputEdit).Id
 
 
             cmd.Parameters("@IdSabtePishForoshOut").Value = 0

@@ -67,10 +67,9 @@ Partial Public Class FrmAddEditSabtePishForoosh
     Private IdSabtePishForosh As Object
     Private IdSanad As Object
     ''' <summary>
-    ''' The field is set to 0, not to a named member, so whichever AmlakOperation member has value 0
-    ''' applies until the caller assigns another.
+    ''' Starts at Non and stays there until the caller assigns another operation.
     ''' </summary>
-    Public GetSetAmlakOperation As AmlakOperation = 0
+    Public GetSetAmlakOperation As AmlakOperation = AmlakOperation.Non
     Private Radif As String
     Private MyItem As ListViewItem
 

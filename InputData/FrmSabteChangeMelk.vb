@@ -56,7 +56,7 @@ Public Class FrmSabteChangeMelk
     Private Sub LVData_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LVData.KeyDown
 
         If DoubleClickOrEnter = True Then
-            If e.KeyCode = 13 Then
+            If e.KeyCode = Keys.Enter Then
                 If LVData.SelectedItems.Count > 0 Then
                     Me.Tag = LVData.SelectedItems
                 Else
