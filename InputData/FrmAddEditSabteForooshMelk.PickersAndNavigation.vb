@@ -28,8 +28,8 @@ Partial Public Class FrmAddEditSabteForooshMelk
                     SaveItemNerkhGroup = DirectCast(FrmS.Tag, SaveItem.PublicNerkhGroupSaveItem)
                 ElseIf TypeOf FrmS.Tag Is ListView.SelectedListViewItemCollection Then
                     Dim ItemC As ListView.SelectedListViewItemCollection = CType(FrmS.Tag, ListView.SelectedListViewItemCollection)
-                    Dim SaveItemNkhFwrshndh As SaveItem.PublicNerkhSaveItem = CType(ItemC(0).Tag, SaveItem.PublicNerkhSaveItem)
-                    SaveItemNerkhGroup = SaveItemNkhFwrshndh.NerkhGroup
+                    Dim SelectedNerkh As SaveItem.PublicNerkhSaveItem = CType(ItemC(0).Tag, SaveItem.PublicNerkhSaveItem)
+                    SaveItemNerkhGroup = SelectedNerkh.NerkhGroup
                 End If
                 Me.ArrayOfListViewKharidar.Clear()
                 Me.ArrayOfListViewKharidar = New FindItem().FindNerkh(Me.ConnStr, SaveItemNerkhGroup.Id)

@@ -128,17 +128,17 @@ Partial Public Class FrmAddEditSabteForooshMelk
     ''' </summary>
     Public Function LoadAllUc(ByVal LdI As SaveItem.PublicSabteMelkSaveItem) As ResultBack.PublicResultBackProfessional
         ' The filter is built from the numeric Id, for example "Id = 42", and sorted by Id.
-        Dim Rsmn As ResultBack.PublicResultBackProfessional = New FillDs().FillDtVIEW_SabteMelk(ConnStr, "Id = " & LdI.Id, "Id")
+        Dim Rs As ResultBack.PublicResultBackProfessional = New FillDs().FillDtVIEW_SabteMelk(ConnStr, "Id = " & LdI.Id, "Id")
 
         ' Only the first matching row is used. When no row matches, or the fill fails, the fill
         ' result is returned as it came back.
-        If Rsmn.Result = True And Rsmn.ResultError = False Then
-            Dim Dt As DataTable = Rsmn.Obj
+        If Rs.Result = True And Rs.ResultError = False Then
+            Dim Dt As DataTable = Rs.Obj
             If Dt.Rows.Count > 0 Then
-                Rsmn = RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
+                Rs = RequireClass.SaveItem.PublicSVKarshenasCalc.RetArrOfSVKarshenasCalcDynamics(Dt.Rows(0), -1)
             End If
 
         End If
-        Return Rsmn
+        Return Rs
     End Function
 End Class

@@ -307,7 +307,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
     ''' </summary>
     Public Function ValidationMainData() As Boolean
 
-        Dim StySal As New RequireClass.SaveItem.PublicSalSaveItem
+        Dim SalItem As New RequireClass.SaveItem.PublicSalSaveItem
 
         ValidationMainData = True
         If Trim(txtDate.Text) <> "/  /" Then
@@ -317,11 +317,11 @@ Partial Public Class FrmAddEditSabteForooshPhone
                 ' Both flags must agree. A load that reports Result True together with ResultError
                 ' True is treated as a failure.
                 If ResultGetSal.Result = True And ResultGetSal.ResultError = False Then
-                    StySal = ResultGetSal.Obj
+                    SalItem = ResultGetSal.Obj
                     ' If the date falls outside the period, only the range message is shown.
                     ' IsActive is checked only for a date inside StartDay and EndDay.
-                    If Trim(txtDate.Text) >= StySal.StartDay And Trim(txtDate.Text) <= StySal.EndDay Then
-                        If StySal.IsActive = False Then
+                    If Trim(txtDate.Text) >= SalItem.StartDay And Trim(txtDate.Text) <= SalItem.EndDay Then
+                        If SalItem.IsActive = False Then
                             DialogDescription.Show.ErrorMsgBox("", False, "دوره كاري جاري از سوي مدير سيستم غير فعال شده است. از اين رو امكان ثبت اطلاعات در اين تاريخ وجود ندارد.")
                             ValidationMainData = False
                             txtDate.Focus()
@@ -330,7 +330,7 @@ Partial Public Class FrmAddEditSabteForooshPhone
                             Exit Function
                         End If
                     Else
-                        DialogDescription.Show.ErrorMsgBox("", False, "محدوده تاريخ در دوره كاري جاري بين " & StySal.StartDay & " تا " & StySal.EndDay & " مي باشد.")
+                        DialogDescription.Show.ErrorMsgBox("", False, "محدوده تاريخ در دوره كاري جاري بين " & SalItem.StartDay & " تا " & SalItem.EndDay & " مي باشد.")
                         ValidationMainData = False
                         txtDate.Focus()
                         Exit Function

@@ -16,9 +16,9 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
 
         ' These casts run before the Try, so a Tag of another type throws to the caller without
         ' the error box. A Tag of Nothing only fails once its Id is read for a ticked rate box.
-        Dim CD6 As SaveItem.PublicNerkhSaveItem = DirectCast(txtNerkhForoshande.Tag, SaveItem.PublicNerkhSaveItem)
-        Dim CD7 As SaveItem.PublicNerkhSaveItem = DirectCast(txtNerkhKharidar.Tag, SaveItem.PublicNerkhSaveItem)
-        Dim CD8 As SaveItem.PublicNerkhKarshenasSaveItem = DirectCast(txtNerkhKarshenas.Tag, SaveItem.PublicNerkhKarshenasSaveItem)
+        Dim SVNerkhForoshande As SaveItem.PublicNerkhSaveItem = DirectCast(txtNerkhForoshande.Tag, SaveItem.PublicNerkhSaveItem)
+        Dim SVNerkhKharidar As SaveItem.PublicNerkhSaveItem = DirectCast(txtNerkhKharidar.Tag, SaveItem.PublicNerkhSaveItem)
+        Dim SVNerkhKarshenas As SaveItem.PublicNerkhKarshenasSaveItem = DirectCast(txtNerkhKarshenas.Tag, SaveItem.PublicNerkhKarshenasSaveItem)
         Dim ResultBack1 As New ResultBack.PublicResultBackProfessional
         Dim CmdAddEdit As New SqlCommand
         Dim cnn_TakProv_Add As New SqlConnection
@@ -112,7 +112,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             ' becomes DBNull and its amount becomes 0. When a fixed box is unticked, its amount
             ' becomes 0.
             If CheckForoshandeNerkh.Checked = True Then
-                CmdAddEdit.Parameters("@IdNerkhForoshande").Value = Trim(CD6.Id)
+                CmdAddEdit.Parameters("@IdNerkhForoshande").Value = Trim(SVNerkhForoshande.Id)
                 CmdAddEdit.Parameters("@PriceNerkhForoshande").Value = Convert.ToDecimal(Trim(UltraMskPriceNerkhForoshande.Text))
             Else
                 CmdAddEdit.Parameters("@IdNerkhForoshande").Value = DBNull.Value
@@ -126,7 +126,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
 
             If CheckKharidarNerkh.Checked = True Then
-                CmdAddEdit.Parameters("@IdNerkhKharidar").Value = Trim(CD7.Id)
+                CmdAddEdit.Parameters("@IdNerkhKharidar").Value = Trim(SVNerkhKharidar.Id)
                 ' Unlike the seller's amounts, the buyer's amounts go in as trimmed strings. They
                 ' are converted to decimal only when the command runs, so bad text fails at
                 ' ExecuteNonQuery.
@@ -143,7 +143,7 @@ Partial Public Class FrmAddEditSabteForooshSarGhofli
             End If
 
             If CheckKarshenasNerkh.Checked = True Then
-                CmdAddEdit.Parameters("@IdNerkhKarshenas").Value = Trim(CD8.Id)
+                CmdAddEdit.Parameters("@IdNerkhKarshenas").Value = Trim(SVNerkhKarshenas.Id)
                 CmdAddEdit.Parameters("@PriceNerkhKarshenas").Value = Convert.ToDecimal(Trim(UltraMskPriceNerkhKarshenas.Text))
             Else
                 CmdAddEdit.Parameters("@IdNerkhKarshenas").Value = DBNull.Value

@@ -355,8 +355,8 @@ Partial Public Class FrmAddEditSabtePishForoosh
     Private Sub UltraMskPriceKol_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles UltraMskPriceKol.KeyUp
         Dim AmadeSazi As Boolean = False
         Dim AmadeSaziOrKhaali As Boolean = False
-        Dim Nerkhsaveiro As Boolean = False
-        Dim Nerkhsaveiro2 As Boolean = False
+        Dim VojodNerkhForoshande As Boolean = False
+        Dim VojodNerkhKharidar As Boolean = False
         Try
             ' An empty price is written back as 0 so the Decimal conversions below do not throw.
             If UltraMskPriceKol.Text = "" Then
@@ -381,7 +381,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                         UltraMskPriceNerkhForoshande.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) / 100 + (objtag.PriceTajamo - objtag.PriceNerkh)))
                         txtNerkhForoshande.Tag = objtag
                         UltraMskPriceKolForoshande.Text = Convert.ToDecimal(UltraMskPriceNerkhForoshande.Text) + Convert.ToDecimal(UltraMskSabetForooshande.Text)
-                        Nerkhsaveiro = True
+                        VojodNerkhForoshande = True
                         Exit For
                     End If
                 Next
@@ -389,7 +389,7 @@ Partial Public Class FrmAddEditSabtePishForoosh
                 ' was ticked, this raises CheckForoshandeNerkh_CheckedChanged, which clears
                 ' ArrayOfListViewForoshande. Later price edits then skip the seller block until
                 ' bands are loaded again.
-                If Nerkhsaveiro = False Then
+                If VojodNerkhForoshande = False Then
                     txtNerkhForoshande.Text = ""
                     txtNerkhForoshande.Tag = Nothing
                     UltraMskPriceNerkhForoshande.Text = 0
@@ -413,11 +413,11 @@ Partial Public Class FrmAddEditSabtePishForoosh
                         UltraMskPriceNerkhKharidar.Text = CDec(((Price - objtag.PriceAz) * Convert.ToDecimal(objtag.Name) / 100 + (objtag.PriceTajamo - objtag.PriceNerkh)))
                         txtNerkhKharidar.Tag = objtag
                         UltraMskPriceKolKharidar.Text = Convert.ToDecimal(UltraMskPriceNerkhKharidar.Text) + Convert.ToDecimal(UltraMskSabetKharidar.Text)
-                        Nerkhsaveiro2 = True
+                        VojodNerkhKharidar = True
                         Exit For
                     End If
                 Next
-                If Nerkhsaveiro2 = False Then
+                If VojodNerkhKharidar = False Then
                     txtNerkhKharidar.Text = ""
                     txtNerkhKharidar.Tag = Nothing
                     UltraMskPriceNerkhKharidar.Text = 0

@@ -259,12 +259,12 @@ Public Class FrmDaryaftEjare
     End Sub
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         For i As Integer = 0 To LVData.SelectedItems.Count - 1
-            Dim Lo As New FrmEditDaryaftEjare
-            Lo.GetSetUserName = Me.GetSetUserName
-            Lo.GetSetRadif = LVData.SelectedItems(i).Text
-            Lo.GetSetProperties = CType(LVData.SelectedItems(i).Tag, RequireClass.SaveItem.PublicDaryaftEjareSaveItem)
-            Lo.GetSetNewSalId = Me.GetSetNewSalId
-            Lo.GetSetItem = LVData.SelectedItems(i)
+            Dim FrmEdit As New FrmEditDaryaftEjare
+            FrmEdit.GetSetUserName = Me.GetSetUserName
+            FrmEdit.GetSetRadif = LVData.SelectedItems(i).Text
+            FrmEdit.GetSetProperties = CType(LVData.SelectedItems(i).Tag, RequireClass.SaveItem.PublicDaryaftEjareSaveItem)
+            FrmEdit.GetSetNewSalId = Me.GetSetNewSalId
+            FrmEdit.GetSetItem = LVData.SelectedItems(i)
             Dim DateGhati As String
             Dim rsltGhati As RequireClass.ResultBack.PublicResultBackProfessional = New RequireClass.FindItem().FindUserEditorForDateGhati(ConnStr)
             If rsltGhati.Result = True And rsltGhati.ResultError = False Then
@@ -277,8 +277,8 @@ Public Class FrmDaryaftEjare
                 Else
                     Try
                         If ActiveUserEditor(CStr(LVData.SelectedItems(i).Tag.Id), Me.GetSetUserName) = True Then
-                            Lo.ShowDialog()
-                            Lo.Dispose()
+                            FrmEdit.ShowDialog()
+                            FrmEdit.Dispose()
                         Else
                             Call DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
                         End If
@@ -337,7 +337,7 @@ Public Class FrmDaryaftEjare
         ShowFrmQuickSearch()
     End Sub
     Public Sub DelData()
-        Dim Safar As String = ""
+        Dim ErrDescription As String = ""
         Dim myErr As String = ""
         For i As Integer = 0 To LVData.SelectedItems.Count - 1
             Dim DateGhati As String
@@ -353,7 +353,7 @@ Public Class FrmDaryaftEjare
                     Dim rslt As RequireClass.ResultBack.PublicResultBack = Me.ExcuteDelData(CDec(LVData.SelectedItems(i).Tag.Id))
                     If rslt.Result = False Then
                         myErr = myErr & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(i).Text & " وجود ندارد." & vbCrLf
-                        Safar &= "رديف " & LVData.SelectedItems(i).Text & " :" & rslt.Description & vbCrLf
+                        ErrDescription &= "رديف " & LVData.SelectedItems(i).Text & " :" & rslt.Description & vbCrLf
                     End If
                 End If
             Else
@@ -361,7 +361,7 @@ Public Class FrmDaryaftEjare
             End If
         Next
         If myErr <> "" Then
-            Call DialogDescription.Show.ErrorMsgBox(Safar, True, myErr)
+            Call DialogDescription.Show.ErrorMsgBox(ErrDescription, True, myErr)
         End If
     End Sub
     Public Function ExcuteDelData(ByVal IdSanad As Decimal) As RequireClass.ResultBack.PublicResultBack

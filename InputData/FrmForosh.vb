@@ -504,11 +504,11 @@ Public Class FrmForosh
                     Dim Svi As RequireClass.SaveItem.PublicFacilityHomeStaticSaveItem = LVData.SelectedItems.Item(J).Tag
                     Rb = AddDataStatic_Copy(Svi, GetSetUserName)
                     If Rb.Result = True And Rb.ResultError = False Then
-                        Dim FoohForArray As ArrayList = New RequireClass.FindItem().FindForoshHome(ConnStr, Svi.Id)
+                        Dim ForoshHomeArray As ArrayList = New RequireClass.FindItem().FindForoshHome(ConnStr, Svi.Id)
 
-                        For [iF] = 0 To FoohForArray.Count - 1
-                            Dim SvFoohdr As RequireClass.ResultBack.PublicResultBackProfessional = AddDataDynamic_Copy(FoohForArray([iF]), Rb.Obj, GetSetUserName)
-                            If SvFoohdr.Result = True And SvFoohdr.ResultError = False Then
+                        For [iF] = 0 To ForoshHomeArray.Count - 1
+                            Dim ResultDynamic As RequireClass.ResultBack.PublicResultBackProfessional = AddDataDynamic_Copy(ForoshHomeArray([iF]), Rb.Obj, GetSetUserName)
+                            If ResultDynamic.Result = True And ResultDynamic.ResultError = False Then
                             Else
                                 Exit Sub
                             End If

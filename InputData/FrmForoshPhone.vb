@@ -316,17 +316,17 @@ Public Class FrmForoshPhone
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         Dim i As Integer
         For i = 0 To LVData.SelectedItems.Count - 1
-            Dim FEditPhone95 As New FrmEditForoshPhone
-            FEditPhone95.GetSetUserName = GetSetUserName
-            FEditPhone95.GetSetNewSalId = GetSetNewSalId
-            FEditPhone95.GetSetRadif = LVData.SelectedItems(i).Text
-            FEditPhone95.GetSetProperties = CType(LVData.SelectedItems(i).Tag, SaveItem.PublicPhoneSaveItem)
-            FEditPhone95.GetSetItem = LVData.SelectedItems(i)
+            Dim FEditPhone As New FrmEditForoshPhone
+            FEditPhone.GetSetUserName = GetSetUserName
+            FEditPhone.GetSetNewSalId = GetSetNewSalId
+            FEditPhone.GetSetRadif = LVData.SelectedItems(i).Text
+            FEditPhone.GetSetProperties = CType(LVData.SelectedItems(i).Tag, SaveItem.PublicPhoneSaveItem)
+            FEditPhone.GetSetItem = LVData.SelectedItems(i)
             If ActiveUserEditor(CStr(LVData.SelectedItems(i).Tag.Id), GetSetUserName) Then
-                FEditPhone95.ShowDialog()
+                FEditPhone.ShowDialog()
             Else : DialogDescription.Show.InfoMsgBox(" ركورد رديف " + LVData.SelectedItems(i).Text + " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
-            FEditPhone95.Dispose()
+            FEditPhone.Dispose()
         Next
     End Sub
 

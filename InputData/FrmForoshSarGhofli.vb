@@ -19,8 +19,8 @@ Public Class FrmForoshSarGhofli
         Get
             Return SVSarGhofli
         End Get
-        Set(ByVal SprpertiesFill As RequireClass.SaveItem.PublicSarGhofliSaveItem)
-            SVSarGhofli = SprpertiesFill
+        Set(ByVal value As RequireClass.SaveItem.PublicSarGhofliSaveItem)
+            SVSarGhofli = value
         End Set
     End Property
 
@@ -281,18 +281,18 @@ Public Class FrmForoshSarGhofli
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         For i As Integer = 0 To LVData.SelectedItems.Count - 1
-            Dim EditSalForm As New FrmEditForoshSarGhofli
-            EditSalForm.GetSetUserName = GetSetUserName
-            EditSalForm.GetSetNewSalId = GetSetNewSalId
-            EditSalForm.GetSetRadif = LVData.SelectedItems.Item(i).Text
-            EditSalForm.GetSetProperties = LVData.SelectedItems.Item(i).Tag
-            EditSalForm.GetSetItem = LVData.SelectedItems.Item(i)
+            Dim EditForm As New FrmEditForoshSarGhofli
+            EditForm.GetSetUserName = GetSetUserName
+            EditForm.GetSetNewSalId = GetSetNewSalId
+            EditForm.GetSetRadif = LVData.SelectedItems.Item(i).Text
+            EditForm.GetSetProperties = LVData.SelectedItems.Item(i).Tag
+            EditForm.GetSetItem = LVData.SelectedItems.Item(i)
             If ActiveUserEditor(LVData.SelectedItems.Item(i).Tag.Id, GetSetUserName) Then
-                EditSalForm.ShowDialog()
+                EditForm.ShowDialog()
             Else
                 DialogDescription.Show.InfoMsgBox(" ركورد رديف " & LVData.SelectedItems.Item(i).Text & " توسط كاربر " & Svitem.UserEditor & " درحال ويرايش است ")
             End If
-            EditSalForm.Dispose()
+            EditForm.Dispose()
         Next
     End Sub
 
@@ -343,9 +343,9 @@ Public Class FrmForoshSarGhofli
 
             For i As Integer = 0 To LVData.SelectedItems.Count - 1
                 If ActiveUserEditor(LVData.SelectedItems.Item(i).Tag.Id, GetSetUserName) Then
-                    Dim Sargfl As RequireClass.SaveItem.PublicSarGhofliSaveItem = LVData.SelectedItems.Item(i).Tag
+                    Dim Svi As RequireClass.SaveItem.PublicSarGhofliSaveItem = LVData.SelectedItems.Item(i).Tag
                     Dim DataResult As RequireClass.ResultBack.PublicResultBackProfessional
-                    DataResult = AddDataStatic_Copy(Sargfl, GetSetUserName)
+                    DataResult = AddDataStatic_Copy(Svi, GetSetUserName)
                     If DataResult.Result = False Then
                         RefreshData(GetSetStrSearch, GetSetStrSearch2)
                         Exit Sub

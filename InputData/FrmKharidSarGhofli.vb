@@ -489,17 +489,17 @@ Public Class FrmKharidSarGhofli
 
     Sub DelData()
         Dim Str As String = ""
-        Dim oka As String = ""
+        Dim ErrDescription As String = ""
         Dim obj As RequireClass.ResultBack.PublicResultBack
         For i = 0 To LVData.SelectedItems.Count - 1
             obj = ExcuteDelData(LVData.SelectedItems(i).Tag.Id)
             If obj.Result = False Then
                 Str = Str & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems(i).Text & " وجود ندارد." & vbNewLine
-                oka = oka & "رديف " & LVData.SelectedItems(i).Text & " :" & obj.Description & vbNewLine
+                ErrDescription = ErrDescription & "رديف " & LVData.SelectedItems(i).Text & " :" & obj.Description & vbNewLine
             End If
         Next
         If Str <> "" Then
-            ErrorMsgBox(oka, True, Str)
+            ErrorMsgBox(ErrDescription, True, Str)
         End If
     End Sub
 

@@ -285,11 +285,11 @@ Public Class FrmPardakhtEjare
     End Sub
     '*****************************************************************************************************
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
-        Dim SvF As New FrmNewPardakhtEjare
-        SvF.GetSetUserName = GetSetUserName
-        SvF.GetSetNewSalId = GetSetNewSalId
-        SvF.GetSetLst = LVData
-        SvF.ShowDialog()
+        Dim Frm As New FrmNewPardakhtEjare
+        Frm.GetSetUserName = GetSetUserName
+        Frm.GetSetNewSalId = GetSetNewSalId
+        Frm.GetSetLst = LVData
+        Frm.ShowDialog()
     End Sub
     '*****************************************************************************************************
     Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click, BtnCancle.Click

@@ -346,30 +346,30 @@ Public Class FrmPardakhtKarshenas
     End Sub
 
     Sub DelData()
-        Dim Mozi As String = ""
-        Dim Tid As String
+        Dim ErrMsg As String = ""
+        Dim DateGhati As String
         Dim str As String = ""
         For i As Integer = 0 To LVData.SelectedItems.Count - 1
             Dim R As PublicResultBackProfessional
 
             R = New FindItem().FindUserEditorForDateGhati(ConnStr)
             If R.Result = True And R.ResultError = False Then
-                Tid = CStr(R.Obj.DateGhati)
+                DateGhati = CStr(R.Obj.DateGhati)
             End If
 
-            If Tid < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems.Item(i).Tag.DateSabt) = True Then
+            If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems.Item(i).Tag.DateSabt) = True Then
                 Dim Res1 As PublicResultBack
                 Res1 = Me.ExcuteDelData(LVData.SelectedItems.Item(i).Tag.Id)
                 If Res1.Result = False Then
-                    Mozi = Mozi & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems.Item(i).Text & " وجود ندارد." & vbCrLf
+                    ErrMsg = ErrMsg & "امكان حذف اطلاعات موجود در رديف " & LVData.SelectedItems.Item(i).Text & " وجود ندارد." & vbCrLf
                     str = str & "رديف " & LVData.SelectedItems.Item(i).Text & " :" & Res1.Description & vbCrLf
                 End If
             Else
-                InfoMsgBox("كليه عملياتها تا تاريخ" & Tid & "قطعي شده اند.")
+                InfoMsgBox("كليه عملياتها تا تاريخ" & DateGhati & "قطعي شده اند.")
             End If
         Next
-        If Mozi <> "" Then
-            ErrorMsgBox(str, True, Mozi)
+        If ErrMsg <> "" Then
+            ErrorMsgBox(str, True, ErrMsg)
         End If
     End Sub
 

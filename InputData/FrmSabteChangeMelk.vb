@@ -960,18 +960,18 @@ Public Class FrmSabteChangeMelk
     Private Sub TSMReportDesigner_Click(sender As System.Object, e As System.EventArgs) Handles TSMReportDesigner.Click
 
         Try
-            Dim FrmDslnL As New FrmManageDesignReport
-            FrmDslnL.GetSetParentObject = Me
-            FrmDslnL.TopMost = Me.TopMost
-            FrmDslnL.GozareshDesc1 = Me.Text
-            FrmDslnL.GozareshDesc2 = ""
-            FrmDslnL.GetSetUserName = GetSetUserName
-            FrmDslnL.GetSetParentObject = Me
-            FrmDslnL.GetSetLst = LVData
-            FrmDslnL.CreateSumOfValue = False
-            FrmDslnL.FormModel = FrmManageDesignReport.Model.OnlyView
-            FrmDslnL.ParentName = Me.Name
-            FrmDslnL.ShowDialog()
+            Dim FrmDesignReport As New FrmManageDesignReport
+            FrmDesignReport.GetSetParentObject = Me
+            FrmDesignReport.TopMost = Me.TopMost
+            FrmDesignReport.GozareshDesc1 = Me.Text
+            FrmDesignReport.GozareshDesc2 = ""
+            FrmDesignReport.GetSetUserName = GetSetUserName
+            FrmDesignReport.GetSetParentObject = Me
+            FrmDesignReport.GetSetLst = LVData
+            FrmDesignReport.CreateSumOfValue = False
+            FrmDesignReport.FormModel = FrmManageDesignReport.Model.OnlyView
+            FrmDesignReport.ParentName = Me.Name
+            FrmDesignReport.ShowDialog()
         Catch ex As Exception
             ErrorMsgBox(ex.Message, True, "بروز خطا در هنگام طراحي گزارش .")
 

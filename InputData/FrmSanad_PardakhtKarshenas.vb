@@ -307,10 +307,10 @@ Public Class FrmSanad_PardakhtKarshenas
             dct1.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.Long
             LVData.Columns("1").Tag = dct1
             LVData.Columns.Add("2", "نوع معامله", 150)
-            Dim dct333 As New RequireClass.SaveItem.PublicDataTypeForColumn
-            dct333.ColumnName = "NameMoeinDaramad"
-            dct333.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.String
-            LVData.Columns("2").Tag = dct333
+            Dim dct2 As New RequireClass.SaveItem.PublicDataTypeForColumn
+            dct2.ColumnName = "NameMoeinDaramad"
+            dct2.DataType = RequireClass.CssEnum.ShareCssEnum.DataType.String
+            LVData.Columns("2").Tag = dct2
             LVData.Columns.Add("3", "مبلغ كميسيون كارشناس", 200)
             Dim dct3 As New RequireClass.SaveItem.PublicDataTypeForColumn
             dct3.ColumnName = "Bedehkar"

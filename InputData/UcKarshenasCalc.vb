@@ -241,12 +241,12 @@ Public Class UcKarshenasCalc
 
 #Region "Events"
     Private Sub CheckAllowUC_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckAllowUC.CheckedChanged
-        Dim On1 As Boolean = CheckAllowUC.Checked
-        txtKarshenas.Enabled = On1
-        BtnKarshenas.Enabled = On1
-        CheckKarshenasNerkh.Enabled = On1
-        CheckKarshenasSabet.Enabled = On1
-        If Not On1 Then
+        Dim Allowed As Boolean = CheckAllowUC.Checked
+        txtKarshenas.Enabled = Allowed
+        BtnKarshenas.Enabled = Allowed
+        CheckKarshenasNerkh.Enabled = Allowed
+        CheckKarshenasSabet.Enabled = Allowed
+        If Not Allowed Then
             txtKarshenas.Text = ""
             txtKarshenas.Tag = Nothing
             CheckKarshenasNerkh.Checked = False
