@@ -131,7 +131,7 @@ Public Class FrmSanad_DaryaftPardakhtEjare
     Private Function RefreshData(ByVal IdSearch As Decimal, ByVal IdOperationForm1 As Decimal, ByVal IdOperationForm2 As Decimal)
         Return FillLst(FillDs(IdSearch, IdOperationForm1, IdOperationForm2))
     End Function
-    Private Function FillDs(ByVal StrSe As Decimal, ByVal StrSe2 As Decimal, ByVal StrSe3 As Decimal)
+    Private Function FillDs(ByVal IdPersons As Decimal, ByVal IdOperation1 As Decimal, ByVal IdOperation2 As Decimal)
         Dim ds As New DataSet
         Dim dt As New DataTable
         Dim dt1 As New DataTable
@@ -161,9 +161,9 @@ Public Class FrmSanad_DaryaftPardakhtEjare
                     & "(IdSabtePhone Is NULL) Or (IdSabteVam IS NULL) OR(IdSabteSarGhofli IS NULL) OR (IdSabtePishForoosh IS NULL) OR (IdSabteRahnEjare IS NULL) OR (IdHazine is Null) OR (IdKarshenas is null) ) And (" + SalStr + ") " _
                     & " GROUP BY  IdRelationIdSanad,IdSabteMelk, IdSabteChangeMelk, IdSabtePhone, IdSabteVam, IdSabteSarGhofli, IdSabtePishForoosh, IdSabteRahnEjare," _
                     & "IdPersonForoshandeMoein,IdPersonKharidarMoein, NameKharidar, FamilyKharidar, TelNumber1Kharidar, TelNumber2Kharidar, FaxNumberKharidar, MobilKharidar, AddressKharidar HAVING (SUM(Bestankar)-SUM(Bedehkar) <> 0)"
-                cmd.Parameters.AddWithValue("@IdPersons", StrSe)
-                cmd.Parameters.AddWithValue("@IdOperation1", StrSe2)
-                cmd.Parameters.AddWithValue("@IdOperation2", StrSe3)
+                cmd.Parameters.AddWithValue("@IdPersons", IdPersons)
+                cmd.Parameters.AddWithValue("@IdOperation1", IdOperation1)
+                cmd.Parameters.AddWithValue("@IdOperation2", IdOperation2)
                 ' The empty table takes index 0, so the query result that Fill adds lands at index
                 ' 1, which is where FillLst reads it. Removing this line moves the result to index
                 ' 0.

@@ -119,7 +119,7 @@ Public Class FrmSanad_PardakhtKarshenas
         ' so the window shows no rows and this returns False.
         Return FillLst(FillDs(IdSearch))
     End Function
-    Private Function FillDs(ByVal StrSe As Decimal) As Object
+    Private Function FillDs(ByVal IdKarshenas As Decimal) As Object
         Dim ds As New DataSet
         Dim dt As New DataTable
         Dim da As New SqlDataAdapter
@@ -145,7 +145,7 @@ Public Class FrmSanad_PardakhtKarshenas
                 ' miladi, and both ends are inclusive.
                 cmd.Parameters.AddWithValue("@StartDay", New RequireClass.ClassDateTime().miladi(s1.StartDay))
                 cmd.Parameters.AddWithValue("@EndDay", New RequireClass.ClassDateTime().miladi(s1.EndDay))
-                cmd.Parameters.AddWithValue("@IdKarshenas", CStr(StrSe))
+                cmd.Parameters.AddWithValue("@IdKarshenas", CStr(IdKarshenas))
                 ' The empty table takes index 0, so Fill puts the query result in a new table at
                 ' index 1, which is the one FillLst reads. Removing this line shifts that index.
                 ds.Tables.Add(dt)
