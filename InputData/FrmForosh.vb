@@ -263,7 +263,7 @@ Public Class FrmForosh
             Dim item As ListViewItem
             LVData.Items.Clear()
 
-            Dim IdSaved As Boolean = False
+            Dim rowSelected As Boolean = False
             For I = 0 To ds.Tables(1).Rows.Count - 1
                 Dim sv As New RequireClass.SaveItem.PublicFacilityHomeStaticSaveItem
                 sv.Id = ds.Tables(1).Rows(I)("Id")
@@ -408,14 +408,14 @@ Public Class FrmForosh
                 item.BackColor = RequireClass.DesignClass.DefaultBackColorForListViewItem
                 item.ForeColor = RequireClass.DesignClass.DefaultForeColorForListViewItem
                 LVData.Items.Add(item)
-                If Not GetSetSV Is Nothing And IdSaved = False Then
+                If Not GetSetSV Is Nothing And rowSelected = False Then
                     If GetSetSV.Id = sv.Id Then
                         item.Selected = True
-                        IdSaved = True
+                        rowSelected = True
                     End If
                 End If
             Next
-            If IdSaved = False Then
+            If rowSelected = False Then
 
                 If LVData.Items.Count > 0 Then
                     LVData.Items.Item(0).Selected = True

@@ -175,7 +175,7 @@ Public Class FrmSabteForooshMelk
         Try
             LVData.Items.Clear()
 
-            Dim InTime = False
+            Dim rowSelected = False
 
             For i As Integer = 0 To ds.Tables(1).Rows.Count - 1
 
@@ -361,16 +361,16 @@ Public Class FrmSabteForooshMelk
                 Li.ForeColor = DefaultForeColorForListViewItem
                 LVData.Items.Add(Li)
 
-                If Not GetSetSV Is Nothing And InTime = False Then
+                If Not GetSetSV Is Nothing And rowSelected = False Then
                     If GetSetSV.Id = MyTmpSV.Id Then
                         Li.Selected = True
-                        InTime = True
+                        rowSelected = True
                     End If
                 End If
 
             Next
 
-            If InTime = False Then
+            If rowSelected = False Then
                 If LVData.Items.Count > 0 Then
                     LVData.Items(0).Selected = True
                 End If

@@ -144,7 +144,7 @@ Public Class FrmSabtePishForoosh
         Try
             LVData.Items.Clear()
             Dim itmx As System.Windows.Forms.ListViewItem
-            Dim mIdProperties As Boolean = False
+            Dim rowSelected As Boolean = False
             For I As Integer = 0 To ds.Tables(1).Rows.Count - 1
 
                 Dim mSV As New SaveItem.PublicSabtePishForooshSaveItem
@@ -326,14 +326,14 @@ Public Class FrmSabtePishForoosh
                 itmx.ForeColor = DefaultForeColorForListViewItem
 
                 LVData.Items.Add(itmx)
-                If GetSetSV IsNot Nothing And mIdProperties = False Then
+                If GetSetSV IsNot Nothing And rowSelected = False Then
                     If GetSetSV.Id = mSV.Id Then
                         itmx.Selected = True
-                        mIdProperties = True
+                        rowSelected = True
                     End If
                 End If
             Next
-            If mIdProperties = False Then
+            If rowSelected = False Then
                 If LVData.Items.Count > 0 Then
                     LVData.Items.Item(0).Selected = True
                 End If
