@@ -224,12 +224,12 @@ Partial Public Class FrmEditRahn_EjareOrder
             ' lists already placed stay on the panel.
             ArryOfListView.Clear()
             Dim Top As Integer = 50
-            Dim LabW As Integer = 30
-            Dim LabInT As Integer = 10
-            Dim LabY As Integer = 30
+            Dim LstLeft As Integer = 30
+            Dim HorizontalSpace As Integer = 10
+            Dim VerticalSpace As Integer = 30
 
-            Dim LabX As Integer = 157
-            Dim LstW As Integer = 80
+            Dim LstWidth As Integer = 157
+            Dim LstHeight As Integer = 80
             Dim Selected As Boolean = False
             For i As Integer = 0 To ds.Tables(1).Rows.Count - 1
                 Dim Lst As New WinCreatorComponent.ListView
@@ -275,10 +275,10 @@ Partial Public Class FrmEditRahn_EjareOrder
                 FillLst(New FillDs().FillDsFacilityDetails(ConnStr, "", StrSe, False), Lst)
                 Selected = True
 
-                LabNam.Size = New Size(LabX, LabNam.Height)
-                Lst.Size = New Size(LabX, LstW)
-                LabNam.Location = New Point(LabW, Top)
-                Lst.Location = New Point(LabW, Top + LabNam.Height)
+                LabNam.Size = New Size(LstWidth, LabNam.Height)
+                Lst.Size = New Size(LstWidth, LstHeight)
+                LabNam.Location = New Point(LstLeft, Top)
+                Lst.Location = New Point(LstLeft, Top + LabNam.Height)
 
                 ' The lists are laid out in columns 157 pixels wide with 10-pixel gaps, starting
                 ' at x=30 and y=50. A new column is added only if two more would still fit;
@@ -286,11 +286,11 @@ Partial Public Class FrmEditRahn_EjareOrder
                 ' plus the 80-pixel list). With a 500-pixel panel, the first list is at 30
                 ' (30+314+20=364<500) and the second at 197 (197+334=531), so the third wraps to
                 ' y=160.
-                If LabW + 2 * Lst.Width + 2 * LabInT < mPanel.Width Then
-                    LabW = LabW + Lst.Width + LabInT
+                If LstLeft + 2 * Lst.Width + 2 * HorizontalSpace < mPanel.Width Then
+                    LstLeft = LstLeft + Lst.Width + HorizontalSpace
                 Else
-                    LabW = 30
-                    Top = LabY + LstW + Top
+                    LstLeft = 30
+                    Top = VerticalSpace + LstHeight + Top
                 End If
 
                 ' Kept in creation order, matching the panel layout.

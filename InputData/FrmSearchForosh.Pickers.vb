@@ -19,9 +19,9 @@ Partial Public Class FrmSearchForosh
             Dim mAddPointY As Integer = 50
             Dim mSpace As Integer = 10
 
-            Dim mWidthLst As Integer = 30
-            Dim mHeightLst As Integer = 157
-            Dim mWidth As Integer = 80
+            Dim mVerticalSpace As Integer = 30
+            Dim mListWidth As Integer = 157
+            Dim mListHeight As Integer = 80
 
             Dim Mfirst As Boolean = False
 
@@ -71,8 +71,8 @@ Partial Public Class FrmSearchForosh
                 Mfirst = True
 
                 ' Label and list are both 157 px wide, and the list is 80 px tall.
-                lbl.Size = New Size(mHeightLst, lbl.Height)
-                Lst.Size = New Size(mHeightLst, mWidth)
+                lbl.Size = New Size(mListWidth, lbl.Height)
+                Lst.Size = New Size(mListWidth, mListHeight)
 
                 lbl.Location = New Point(mAddPointX, mAddPointY)
                 ' The list sits directly under its label, so the label's height sets the vertical
@@ -88,7 +88,7 @@ Partial Public Class FrmSearchForosh
                     mAddPointX = 30
                     ' The row pitch is 30 + 80 = 110 px: the list's 80 px height plus 30 px for
                     ' the label above the next row.
-                    mAddPointY = mWidthLst + mWidth + mAddPointY
+                    mAddPointY = mVerticalSpace + mListHeight + mAddPointY
 
                 End If
 
