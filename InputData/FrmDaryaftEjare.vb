@@ -271,8 +271,8 @@ Public Class FrmDaryaftEjare
                 DateGhati = rsltGhati.Obj.DateGhati
             End If
             If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
-                Dim reccreator As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
-                If reccreator = True Then
+                Dim findSanad As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
+                If findSanad = True Then
                     Call DialogDescription.Show.InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & "پرداخت اجاره صورت گرفته است و امكان ويرايش اطلاعات وجود ندارد.")
                 Else
                     Try
@@ -346,8 +346,8 @@ Public Class FrmDaryaftEjare
                 DateGhati = rsltGhati.Obj.DateGhati
             End If
             If DateGhati < New RequireClass.ClassDateTime().GetshamsiHistory(LVData.SelectedItems(i).Tag.DateSabt) Then
-                Dim reccreator As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
-                If reccreator = True Then
+                Dim findSanad As Boolean = New RequireClass.FindItem().FindInSanadForDaryaft_PardakhtEjare(ConnStr, CDec(LVData.SelectedItems(i).Tag.Id))
+                If findSanad = True Then
                     Call DialogDescription.Show.InfoMsgBox(" براي ركورد رديف " & LVData.SelectedItems(i).Text & "پرداخت اجاره صورت گرفته است و امكان حذف اطلاعات وجود ندارد.")
                 Else
                     Dim rslt As RequireClass.ResultBack.PublicResultBack = Me.ExcuteDelData(CDec(LVData.SelectedItems(i).Tag.Id))
