@@ -1,6 +1,6 @@
 ''' <summary>
 ''' What the contract price boxes of the sale, the exchange and the rent deal share: a side's
-''' commission by rate worked out again for a new price, as the first-commit price KeyUp does.
+''' commission by rate worked out again for a new price, as the other deal forms' price KeyUp does.
 ''' </summary>
 Friend Module DealNerkh
 
