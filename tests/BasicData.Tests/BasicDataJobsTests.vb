@@ -1,7 +1,7 @@
 Imports Xunit
 Imports BasicData
 
-' One test per basic-data job of FrmMain (../shared/JOBS.md, "Basic data"): each list form adds,
+' One test per basic-data job of FrmMain (its Basic data menu): each list form adds,
 ' finds (quick search and its search form), edits and deletes a row, seen so in its list and in the
 ' database. Parents that a row needs (a province for a city ...) are put in the tables first and
 ' picked in their own list forms, as the new forms do.
