@@ -194,7 +194,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "ثبت ويرايش اطلاعات مربوط به متقاضي رهن و اجاره با شكست روبه رو گرديد.")
             EditDataStatic = False
         Finally
-            EditDataStatic = True
             If Cnn.State = ConnectionState.Open Then
                 Cnn.Close()
             End If
@@ -224,6 +223,7 @@ Partial Public Class FrmEditRahn_EjareOrder
             Cmd.Parameters.Add("@IdRahnEjareForOrderFacilityHome", SqlDbType.Decimal)
             Cmd.Parameters.Item("@IdRahnEjareForOrderFacilityHome").Value = IdRahnEjareForOrderFacilityHome
             Cmd.ExecuteNonQuery()
+            DeleteDataDynamic = True
 
         Catch ex As Exception
 
@@ -231,7 +231,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "حذف اطلاعات مربوط به امكانات براي خريد در به روز رساني با شكست مواجه گرديد.")
 
         Finally
-            DeleteDataDynamic = True
             If Cnn.State = ConnectionState.Open Then
                 Cnn.Close()
             End If
@@ -316,7 +315,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             EditDataDynamic = False
 
         Finally
-            EditDataDynamic = True
             If Cnn.State = ConnectionState.Open Then
                 Cnn.Close()
             End If
@@ -346,7 +344,7 @@ Partial Public Class FrmEditRahn_EjareOrder
             Cmd.Parameters.Add("@IdRahnEjareForOrderFacilityHome", SqlDbType.Decimal)
             Cmd.Parameters.Item("@IdRahnEjareForOrderFacilityHome").Value = IdRahnEjareForOrderFacilityHome
             Cmd.ExecuteNonQuery()
-
+            DeleteDataMantaghe = True
 
         Catch ex As Exception
 
@@ -354,7 +352,6 @@ Partial Public Class FrmEditRahn_EjareOrder
             DialogDescription.Show.ErrorMsgBox(ex.Message, True, "حذف اطلاعات مربوط به منطقه براي خريد در به روز رساني با شكست مواجه گرديد.")
 
         Finally
-            DeleteDataMantaghe = True
             If Cnn.State = ConnectionState.Open Then
                 Cnn.Close()
             End If

@@ -443,6 +443,8 @@ Public Class FrmForoshVam
                 Return False
             End If
         Catch ex
+            DialogDescription.Show.ErrorMsgBox(ex.Message, True, "بررسي وضعيت ويرايش ركورد با شكست روبه رو گرديد.")
+            Return False
         End Try
     End Function
 

@@ -6,7 +6,7 @@ Partial Public Class FrmSearchRahn_Ejare
 
     ''' <summary>
     ''' The parameters are column names placed verbatim into the clause. The result is empty when no
-    ''' filter is set. Any exception is swallowed and the clause built so far is returned.
+    ''' filter is set. Any exception is passed on to the caller.
     ''' </summary>
     Private Function CreateAllStaticSearch(ByVal IdStreet As String, ByVal IdPersons As String, ByVal IdMelkType As String, ByVal Area As String, ByVal Estates As String, ByVal OfStates As String, ByVal BedRooms As String, ByVal Infrastructure As String, ByVal PriceEjare As String, ByVal PriceMinEjare As String, ByVal PriceMinRahn As String, ByVal PriceRahn As String, ByVal Okaziyon As String, ByVal DateForosh As String) As String
         Dim All As String = ""
@@ -58,8 +58,8 @@ Partial Public Class FrmSearchRahn_Ejare
                     DynamicSearchMantaghe = "(" & DynamicSearchMantaghe & "(" & IdStreet & " =" & Me.ArrayOfMantaghe.Item(Me.ArrayOfMantaghe.Count - 1).Id & " ))"
                 Else
                     ' With a single selected id the loop adds nothing and the clause is just "(X =
-                    ' id)". If Tag is set but the list is empty, Item(-1) throws and the function
-                    ' returns whatever clause was built before this point.
+                    ' id)". If Tag is set but the list is empty, Item(-1) throws and the exception
+                    ' is passed on to the caller.
                     DynamicSearchMantaghe = "(" & IdStreet & " = " & Me.ArrayOfMantaghe.Item(Me.ArrayOfMantaghe.Count - 1).Id & ")"
                 End If
             Else
@@ -281,8 +281,10 @@ Partial Public Class FrmSearchRahn_Ejare
             End If
 
         Catch ex As Exception
+            Throw
         End Try
-        ' On an exception this is the partial clause up to the failing step, not an empty string.
+        ' An exception in any step ends building and is passed on to the caller, so no partial
+        ' clause is returned.
         Return All
     End Function
 

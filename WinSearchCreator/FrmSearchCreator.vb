@@ -272,8 +272,7 @@ Public Class FrmSearchCreator
 
     ''' <summary>
     ''' Builds " ( column operator value )" for one condition, plus " And" or " Or" when Tag7 is
-    ''' set. Any exception returns an empty string, so that condition and its conjunction drop out
-    ''' of the result.
+    ''' set. Any exception is passed on, so BtnSearch_Click reports it and hands back no filter.
     ''' </summary>
     Public Function CreateSearchForOneGroup(
        ByVal DG As GroupBox) As String
@@ -378,7 +377,7 @@ Public Class FrmSearchCreator
             CreateSearchForOneGroup = SearchString
 
         Catch ex As Exception
-            Return ""
+            Throw
         End Try
     End Function
 

@@ -2,7 +2,8 @@ Imports Xunit
 Imports InputData
 
 ' One editor at a time: while a user has a row open in its edit form (UserEditor holds the user),
-' another user's list neither opens it for editing nor deletes it; closing the form frees the row.
+' another user's list neither opens it for editing nor deletes it; closing the form frees the row. A
+' row deleted meanwhile is reported as an error when a stale list tries to edit it.
 Public Class OneEditorTests
     <Fact>
     Public Sub ARowOpenForEditingIsLockedForOtherUsers()
@@ -40,6 +41,11 @@ Public Class OneEditorTests
             ClickMenu(Other, "ToolStripMenuItem4")
             NoErrors()
             Assert.Equal(0, Count("tblVam", "Id", Id))
+
+            ' The first list still shows the deleted row: editing it there reports the failed check, not another editor.
+            SelectOnly(Lv(Mine1), Itm)
+            ClickMenu(Mine1, "ToolStripMenuItem3")
+            Assert.Contains(Messages, Function(M) M.StartsWith(DialogDescription.Resources.CaptionError))
         Finally
             If Other IsNot Nothing Then Other.Close()
             Mine1.Close()

@@ -65,7 +65,14 @@ Public Class RahnEjareTests
                                                            .GetSetMantaghe = New RequireClass.FindItem().FindMantagheForRahnEjareForOrder(ConnStr, Itm.Tag.Id),
                                                            .GetSetMelkType = New RequireClass.FindItem().FindMelkTypeForRahnEjareForOrder(ConnStr, Itm.Tag.Id)},
             "UltraMskPriceRahnMax", "300000000", "PriceRahnMax", Nothing,
-            Sub(Edit) SetText(Edit, "txtDate", "1405/09/20"),
+            Sub(Edit)
+                ' A save of the fixed fields that fails (an empty deposit) answers False, so Accept stops.
+                Dim E As FrmEditRahn_EjareOrder = Edit
+                SetText(Edit, "UltraMskPriceRahnMax", "")
+                Answering(Sub() Assert.False(E.EditDataStatic(E.GetSetProperties.Id)))
+                SetText(Edit, "UltraMskPriceRahnMax", "300000000")
+                SetText(Edit, "txtDate", "1405/09/20")
+            End Sub,
             Sub(Id) Assert.Equal("1405/09/20", RowWith(Lv(List), Desc).SubItems(1).Text))
     End Sub
 End Class
